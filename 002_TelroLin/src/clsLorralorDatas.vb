@@ -232,7 +232,7 @@ Public Class clsLorralorDatas
                     For Each objDt In objHccs
                         If objDt.IndexNo = intCnt Then
                             objDt.ItemType = strSetValue
-                            Select Case StrConv(node.ParentNode.Name, VbStrConv.Lowercase)
+                            Select Case StrConv(strSetValue, VbStrConv.Lowercase)
                                 Case StrConv("MTEXT", VbStrConv.Lowercase)
                                     objDt.ItemTypeMode = enmItemType.enmMText
                                 Case StrConv("SELECTION", VbStrConv.Lowercase)
