@@ -71,11 +71,12 @@ Public Class clsImgDatas
         Set(ByVal Value As String)
             ' The path is always stored, but the image is loaded only if the file exists. A load
             ' failure is ignored and keeps the previous image. Image.FromFile keeps the file open
-            ' while the image is alive.
+            ' while the image is alive. GDI+ gets the path with the system's separator, as Mono
+            ' does not map "\" for it.
             On Error Resume Next
             mstrBackGroundTifFile = Value
             If System.IO.File.Exists(Value) Then
-                mobjBackGroundTif = Drawing.Image.FromFile(Value)
+                mobjBackGroundTif = Drawing.Image.FromFile(Value.Replace("\"c, System.IO.Path.DirectorySeparatorChar))
             End If
         End Set
     End Property
@@ -968,6 +969,7 @@ Label:
         Dim ep As EncoderParameters
         ' No bitmap means no file is written and no error is raised.
         If objBmp Is Nothing Then Exit Sub
+        strSaveFileName = strSaveFileName.Replace("\"c, System.IO.Path.DirectorySeparatorChar)
 
         Try
             Select Case intImgType
