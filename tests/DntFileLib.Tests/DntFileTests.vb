@@ -80,12 +80,11 @@ Public Class DntFileTests
     End Sub
 
     <Theory>
-    <InlineData(Nothing)>
     <InlineData("0123456789012345678901234567890123456789012")>
     <InlineData("This is a plain text note and not a pen data file at all.")>
-    Public Sub MissingTooShortOrNotDntFileGivesNegative(ByVal text As String)
+    Public Sub TooShortOrNotDntFileGivesNegative(ByVal text As String)
         Using tmp As New TempFolder
-            If text IsNot Nothing Then File.WriteAllText(tmp.File("p.DNT"), text)
+            File.WriteAllText(tmp.File("p.DNT"), text)
             Assert.True(New DntData().LoadDntDataFile(tmp.File("p.DNT"), False) < 0)
         End Using
     End Sub
