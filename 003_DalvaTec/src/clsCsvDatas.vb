@@ -6,6 +6,33 @@ Imports System.Text
 Imports Microsoft.VisualBasic.FileIO
 
 ''' <summary>
+''' One CSV row. DataValues is created on first read, so its getter never returns Nothing, even
+''' after being set to Nothing.
+''' </summary>
+Public Class clsCsvData
+	
+	Public Key As String 'データフィールド
+    Public RowIndex As Long         'マッピングデータのインデックス
+
+    Public ItemName As String       'ITEMキー
+    Public ItemData As String       'データ
+
+	Private mvarclsDataValues As clsDataValues 'ローカルコピー
+	Public Property DataValues() As clsDataValues
+		Get
+			If mvarclsDataValues Is Nothing Then
+				mvarclsDataValues = New clsDataValues
+			End If
+			DataValues = mvarclsDataValues
+		End Get
+		Set(ByVal value As clsDataValues)
+			mvarclsDataValues = value
+		End Set
+    End Property
+
+End Class
+
+''' <summary>
 ''' Keyed wrapper over a VB Collection of clsCsvData. Keys compare without regard to case and must
 ''' be unique.
 ''' </summary>

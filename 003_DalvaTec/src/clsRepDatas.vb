@@ -1826,3 +1826,10 @@ Err_Renamed:
     End Sub
 
 End Class
+
+' 宣言だけのローカル変数の型（メンバーは使われない）
+Friend Class clsParameters : End Class
+Friend Class clsParameter : End Class
+Friend Class clsTran : End Class
+Friend Class clsFieldTypes : End Class
+Friend Class clsDBCommand : End Class

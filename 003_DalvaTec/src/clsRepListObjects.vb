@@ -1121,3 +1121,8 @@ ErrorHandler:
 
     End Function
 End Class
+
+''' <summary>
+''' tbl_RepListObjectsTxt の一覧（clsZalviNixDB.RepListObjectsTxts の型。メンバーは使われない）
+''' </summary>
+Public Class clsRepListObjectTxts : End Class

@@ -117,6 +117,35 @@ Public Module modVeldeBexEnum
         enmLongText = 7
         enmDateNum = 8
         enmIntText = 9
+        ' CaltaBex の呼び名（使い方から同じ値）
+        TypeLong = enmNumeric
+        TypeIntegerarraY = enmNumeric
+        TypeUnSignLong = enmNumeric
+        LongDataType = enmNumeric
+        enmLong = enmNumeric
+        TypeDOUBLE = enmDecimel
+        TypeDate = enmDate
+        enmDateTime = enmDate
+        TypeText = enmText
+        TypeString = enmText
+        enmString = enmText
+        TypeYesNo = enmCheck
+        TypeImageString = enmImage
+        ' 一覧で数値として並べる列
+        enmOnsNumber = enmNumeric
+        enmOnsTorokuNo = enmNumeric
+        enmOnsRenban = enmNumeric
+        enmOnsTax = enmDecimel
+        enmOnsNengappi = enmDateNum
+    End Enum
+
+    ''' <summary>
+    ''' clsRepUpLoadDnts のエラー番号（ほかのクラスの glngERR_* と同じ値）
+    ''' </summary>
+    Public Enum enmErrorCd
+        enmGetCol_Success = glngPROC_OK
+        enmRmvCol_Failure = glngERR_DELT_COL
+        enmDBCreateDyn_Err = glngERR_MAKE_SQL
     End Enum
 
 
@@ -221,6 +250,13 @@ Public Module modVeldeBexEnum
         enmWatchDoc = 500
 
         enmNodeSync = 600
+        ' CaltaBex の呼び名（情報は enmNormal、DB の操作は enmSystemDB、ユーザの操作は enmInportUser）
+        sysinfo = enmNormal
+        enmInfo = enmNormal
+        Commit = enmSystemDB
+        acs_Delete = enmSystemDB
+        enmInportData = enmSystemDB
+        UserDelete = enmInportUser
 
     End Enum
 
@@ -489,19 +525,19 @@ ErrorHandle:
 
         Select Case strDataType
             Case "A"
-                lngDataType = clsOnsBaseTable.enmDataTypes.enmAtoNo
+                lngDataType = enmDBDataType.enmAtoNo
             Case "N"
-                lngDataType = clsOnsBaseTable.enmDataTypes.enmNumeric
+                lngDataType = enmDBDataType.enmNumeric
             Case "G"
-                lngDataType = clsOnsBaseTable.enmDataTypes.enmDecimel
+                lngDataType = enmDBDataType.enmDecimel
             Case "D"
-                lngDataType = clsOnsBaseTable.enmDataTypes.enmDate
+                lngDataType = enmDBDataType.enmDate
             Case "T"
-                lngDataType = clsOnsBaseTable.enmDataTypes.enmTextC
+                lngDataType = enmDBDataType.enmText
             Case "C"
-                lngDataType = clsOnsBaseTable.enmDataTypes.enmCheck
+                lngDataType = enmDBDataType.enmCheck
             Case "I"
-                lngDataType = clsOnsBaseTable.enmDataTypes.enmImage
+                lngDataType = enmDBDataType.enmImage
                 ' Image fields always report 255 figures, whatever the name held. Unknown type
                 ' codes leave lngDataType at the 0 set above.
                 lngDataFigures = 255
