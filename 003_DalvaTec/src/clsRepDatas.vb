@@ -1032,7 +1032,7 @@ Err_Renamed:
 
         For Each objRepF In objRepFs
 
-            If StrConv(objRepF.FieldName, vbLowerCase) <> "atno" And Left(objRepF.FieldName, 2) = "C_" Then
+            If StrConv(objRepF.FieldName, vbLowerCase) <> "atno" And objRepF.FIndexNo > 10 Then
                 strEntai = IIf(Trim(strEntai) <> "", strEntai & ", ", strEntai)
                 strEntai = strEntai & objRepF.FieldName & " = " & "@" & objRepF.FieldName
             End If

@@ -434,7 +434,7 @@ ErrorHandler:
             objWork.username = Trim("" & dr.Item("username"))
             objWork.RepID = Trim("" & dr.Item("RepID"))
             objWork.RepName = Trim("" & dr.Item("RepName"))
-            objWork.UpLoadDate = VB6.Format(dr.Item("Renewal"), "yyyy/MM/dd HH:mm:ss")
+            objWork.UpLoadDate = VB6.Format(dr.Item("UpLoadDate"), "yyyy/MM/dd HH:mm:ss")
             strWork = Trim("" & dr.Item("DntFileName"))
             ' Full-width backslashes in stored paths are turned into ordinary "\".
             If strWork.IndexOf("＼") >= 0 Then

@@ -546,10 +546,11 @@ Public Class clsZalviNixDB
                 strTypeStr = " VARCHAR(255) "
         End Select
 
-        strMySqlSentence = "ALTER TABLE `reportdb`.`" & strTableName & "` " & _
-                           "ADD COLUMN `" & objRepField.FieldName & "`" & _
+        ' テンプレートの表はそれぞれの .mdb にあるので、そのファイルへ Jet の DDL を送る
+        strMySqlSentence = "ALTER TABLE " & strTableName & " " & _
+                           "ADD COLUMN " & objRepField.FieldName & _
                            strTypeStr & " DEFAULT NULL "
-        lngRtn = fnCreateDataTable(strMySqlSentence)
+        lngRtn = fnCreateDataTable(strMySqlSentence, strTableName)
         AlterDataTable = lngRtn
 
         gobjLogging.ErrLog(0, "DB", "AlterDataTable;" & strTableName & "_" & objRepField.FieldName)
@@ -557,26 +558,28 @@ Public Class clsZalviNixDB
     End Function
 
 
-    Private Function fnCreateDataTable(ByVal strSql As String) As Long
+    Private Function fnCreateDataTable(ByVal strSql As String, Optional ByVal strRepTable As String = "") As Long
 
         Dim lngRtn As Long
         Dim cm As System.Data.OleDb.OleDbCommand
+        Dim objConn As System.Data.OleDb.OleDbConnection = gobjDBConnetction
 
         If gobjDBConnetction Is Nothing Then
             lngRtn = modDataBase.OpenDB(gstrDbPath, gstrDbFile, False)
         End If
+        If strRepTable <> "" Then lngRtn = OpenRepDb(gstrDbPath, strRepTable, objConn)
 
         Try
-            gobjDBConnetction.Open()
+            objConn.Open()
 
-            cm = New System.Data.OleDb.OleDbCommand(strSql, gobjDBConnetction)
+            cm = New System.Data.OleDb.OleDbCommand(strSql, objConn)
             lngRtn = cm.ExecuteNonQuery()
-            gobjDBConnetction.Close()
+            objConn.Close()
 
         Catch ex As Exception
             LogErrA(-1, "DB", "clsOnsReprtDB:fnCreateDataTable Method" & ex.GetHashCode & "//" & ex.Message)
             fnCreateDataTable = -1
-            gobjDBConnetction.Close()
+            objConn.Close()
             Exit Function
         End Try
 
@@ -696,11 +699,11 @@ Public Class clsZalviNixDB
         lngLinkRecFIndexNo = 0
         strLinkRecNoFieldName = ""
 
-        lngRepAtId = mvarclsRepLists.GetFileInport(strTableFile, strDBPath, objRmData, strRepId, strTableName, strCopyToFolder)
+        lngRepAtId = RepLists.GetFileInport(strTableFile, strDBPath, objRmData, strRepId, strTableName, strCopyToFolder)
         lngUpRecCount = lngRepAtId
 
-        lngRtn = mvarclsRepLists.Find("", strRepId, "", "", "", "")
-        For Each clsRepList In mvarclsRepLists
+        lngRtn = RepLists.Find("", strRepId, "", "", "", "")
+        For Each clsRepList In RepLists
             If clsRepList.RepID = strRepId Then
                 lngRepAtId = clsRepList.RepAtID
                 lngLinkRecFIndexNo = clsRepList.LinkRecFIndexNo
