@@ -2,7 +2,6 @@ Option Strict Off
 Option Explicit On
 
 
-Imports ADODB.DataTypeEnum
 Imports Microsoft.VisualBasic.Compatibility
 
 
