@@ -66,12 +66,11 @@ Namespace Global.System.Data.OleDb
         End Function
     End Class
 
+    ' 名前は使わない（順番で結び付ける）
     Friend Class OleDbParameter
-        Public ParameterName As String
         Public Value As Object
 
         Public Sub New(ByVal strName As String, ByVal objValue As Object)
-            ParameterName = strName
             Value = objValue
         End Sub
     End Class
@@ -104,7 +103,6 @@ Namespace Global.System.Data.OleDb
         End Sub
 
         Public Function ExecuteNonQuery() As Integer
-            If Connection.State <> ConnectionState.Open Then Throw New InvalidOperationException("ExecuteNonQuery requires an open connection.")
             Using objCmd As SqliteCommand = ToSqlite(Connection.Sqlite)
                 Return objCmd.ExecuteNonQuery()
             End Using
@@ -176,8 +174,9 @@ Namespace Global.System.Data.OleDb
             Return dtmValue.ToString(If(dtmValue.TimeOfDay.Ticks = 0, "yyyy\/MM\/dd", "yyyy\/MM\/dd HH:mm:ss"), CultureInfo.InvariantCulture)
         End Function
 
+        ' OleDb と同じく Nothing（値なし）は受けない。NULL は DBNull.Value で渡す
         Friend Function ToDbValue(ByVal objValue As Object) As Object
-            If objValue Is Nothing Then Return DBNull.Value
+            If objValue Is Nothing Then Throw New ArgumentException("Parameter has no default value.")
             If TypeOf objValue Is Date Then Return JetDate(CDate(objValue))
             If TypeOf objValue Is [Enum] Then Return Convert.ToInt64(objValue)
             If TypeOf objValue Is Boolean Then Return CInt(objValue)

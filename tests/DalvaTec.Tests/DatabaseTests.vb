@@ -15,7 +15,7 @@ Public Class DatabaseTests
     ' The template's fixed fields (as CaltaBex's template grid lists them), then the given user fields
     Private Shared ReadOnly FixedFields As String() = {"AtNo:0", "EventTime:3", "AddTime:3", "UserID:4", "RepATID:1", "RepID:4", "Sended:5", "DntFileName:4", "UploadLogID:1", "Renewal:3"}
 
-    ' Defines template T01 with its fields and creates its table, as CaltaBex's template screen does
+    ' Defines template 101 with its fields and creates its table, as CaltaBex's template screen does
     Private Shared Function NewTemplate(ByVal db As clsZalviNixDB, ParamArray ByVal userFields As String()) As String
         Dim repAtID As Long = db.RepLists.GetMaxRepID() + 1
         Dim tableName As String = "tbl_RepData_" & repAtID
@@ -46,19 +46,27 @@ Public Class DatabaseTests
                 names.Add(t.TableName.ToLower())
             Next
             Assert.Contains("tbl_replist", names)
-            Assert.Contains("tbl_repttocsvdata".Replace("tt", "t"), names)
+            Assert.Contains("tbl_reptocsvdata", names)
         End Using
     End Sub
 
     <Fact>
-    Public Sub UsersAddFindUpdateDelete()
+    Public Sub UsersAreAddedFoundUpdatedAndDeleted()
         Using tmp As New TempFolder
             Dim db As clsZalviNixDB = NewDb(tmp)
-            Dim u As clsUser = db.Users.Add("0001")
-            u.UserID = "0001" : u.UserName = "Sato" : u.Department = "Sales"
-            Assert.Equal(1, db.Users.Update("0001"))
+            For Each id As String In {"0001", "0002"}
+                Dim u As clsUser = db.Users.Add(id)
+                u.UserID = id : u.UserName = If(id = "0001", "Sato", "Ito") : u.Department = "Sales"
+            Next
+            Assert.Equal(2, db.Users.Update(""))
             Assert.Equal(1, db.Users.Find("", "Sat"))
-            Assert.Equal("Sales", db.Users("0001").Department)
+            Assert.Equal(2, db.Users.Find("000", "", "Sal"))
+            db.Users("0001").Department = "Stock"
+            Assert.Equal(1, db.Users.Update("0001"))
+            Assert.Equal(1, db.Users.Find("0001", "", "Sto"))
+            Assert.Equal("Sato", db.Users("0001").UserName)
+            Assert.Equal(1, db.Users.Delete("0001"))
+            Assert.Equal(1, db.Users.Find())
         End Using
     End Sub
 
@@ -127,7 +135,8 @@ Public Class DatabaseTests
         Using tmp As New TempFolder
             Dim db As clsZalviNixDB = NewDb(tmp)
             Dim up As clsRepUpLoad = db.RepUpLoads.Add("1")
-            up.RepID = "101" : up.userid = "0001" : up.UpLoadDate = #1/15/2024 10:30:00 AM# : up.DntFileName = "a.dnt"
+            up.RepID = "101" : up.RepName = "Daily" : up.userid = "0001" : up.username = "Sato" : up.UpLoadDate = #1/15/2024 10:30:00 AM#
+            up.DntFileName = "a.dnt" : up.CSVFileName = "a.csv" : up.ImgFileName = "a.jpg" : up.Comments = ""
             Assert.Equal(1, db.RepUpLoads.Update(""))
             Assert.Equal(1L, db.RepUpLoads.GetMaxRepID())
             Assert.Equal(1, db.RepUpLoads.Find("1"))
