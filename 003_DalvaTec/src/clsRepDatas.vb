@@ -1032,7 +1032,7 @@ Err_Renamed:
 
         For Each objRepF In objRepFs
 
-            If StrConv(objRepF.FieldName, vbLowerCase) <> "atno" And Left(objRepF.FieldName, 2) = "C_" Then
+            If StrConv(objRepF.FieldName, vbLowerCase) <> "atno" And objRepF.FIndexNo > 10 Then
                 strEntai = IIf(Trim(strEntai) <> "", strEntai & ", ", strEntai)
                 strEntai = strEntai & objRepF.FieldName & " = " & "@" & objRepF.FieldName
             End If
@@ -1826,3 +1826,10 @@ Err_Renamed:
     End Sub
 
 End Class
+
+' 宣言だけのローカル変数の型（メンバーは使われない）
+Friend Class clsParameters : End Class
+Friend Class clsParameter : End Class
+Friend Class clsTran : End Class
+Friend Class clsFieldTypes : End Class
+Friend Class clsDBCommand : End Class
