@@ -4,14 +4,6 @@ namespace LORRALOR.COMMON
 {
 
     /// <summary>
-    /// 画像ファイルの形式
-    /// </summary>
-    public enum IMGType
-    {
-        BMP, JPEG, GIF, PNG, TIFF
-    };
-
-    /// <summary>
     /// ハンドライティング認識処理の文字変換コード
     /// </summary>
     [Flags]

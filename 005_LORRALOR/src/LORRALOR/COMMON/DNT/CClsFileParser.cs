@@ -89,6 +89,79 @@ namespace LORRALOR.COMMON.DNT
         {
             m_strFileName = strFileName;
         }
+        /// <summary>
+        /// Reads the file set by SetFileName: header, point records turned upright by lRotation,
+        /// then one stroke per DNA500_AnalyzeAndLock. False when the file cannot be opened or is
+        /// not a DNT file.
+        /// </summary>
+        public unsafe bool DoParse()
+        {
+            IntPtr hInkfile = IntPtr.Zero;
+            try
+            {
+                hInkfile = DNA500_Open(m_strFileName);
+                if (hInkfile == IntPtr.Zero || DNA500_GetHeader(ref m_difHeader, hInkfile) != IF_TRUE)
+                {
+                    return false;
+                }
+                UInt32 ulSize = 0;
+                DNA500_GetStrokeSize(ref ulSize, ref m_difHeader, hInkfile);
+                PEN_STROKE_DATA[] FileStrokes = new PEN_STROKE_DATA[ulSize];
+                PEN_STROKE_DATA[] Rotated = new PEN_STROKE_DATA[ulSize];
+                fixed (PEN_STROKE_DATA* pFile = FileStrokes, pRotated = Rotated)
+                {
+                    ulSize = DNA500_GetStrokes(pFile, ref m_difHeader, ulSize, hInkfile);
+                    DNA500_RotateStrokes(pRotated, pFile, ulSize, ref m_difHeader);
+                }
+
+                m_nPntIndex = (int)ulSize;
+                m_pPage = new PMNTPAGE[ulSize];
+                for (int i = 0; i < ulSize; i++)
+                {
+                    m_pPage[i].uEvent = Rotated[i].usStatus;
+                    m_pPage[i].usColor = Rotated[i].usColor;
+                    m_pPage[i].x = (Int16)Rotated[i].x;
+                    m_pPage[i].y = (Int16)Rotated[i].y;
+                }
+
+                DNA500_SetStrokesBuffer(Rotated, ulSize);
+                System.Collections.Generic.List<CClsDNTStrokes> Strokes = new System.Collections.Generic.List<CClsDNTStrokes>();
+                UInt32 ulStrokeSize = 0;
+                UInt16 usPenColor = 0;
+                IntPtr ppesStrokes;
+                while ((ppesStrokes = DNA500_AnalyzeAndLock(ref ulStrokeSize, ref usPenColor)) != IntPtr.Zero)
+                {
+                    CClsDNTStrokes Stroke = new CClsDNTStrokes();
+                    Stroke.PenColor = usPenColor;
+                    PEN_EACH_STORKE_DATA* pPoint = (PEN_EACH_STORKE_DATA*)ppesStrokes;
+                    for (int i = 0; i < ulStrokeSize; i++)
+                    {
+                        Stroke.Add(pPoint[i].x, pPoint[i].y);
+                        m_nMinX = Math.Min(m_nMinX, pPoint[i].x);
+                        m_nMinY = Math.Min(m_nMinY, pPoint[i].y);
+                        m_nMaxX = Math.Max(m_nMaxX, pPoint[i].x);
+                        m_nMaxY = Math.Max(m_nMaxY, pPoint[i].y);
+                    }
+                    DNA500_Free(ppesStrokes);
+                    Strokes.Add(Stroke);
+                }
+                m_pStroke = Strokes.ToArray();
+                m_uStrokeNum = (UInt32)m_pStroke.Length;
+                return true;
+            }
+            catch (Exception)
+            {
+                return false;
+            }
+            finally
+            {
+                if (hInkfile != IntPtr.Zero)
+                {
+                    DNA500_Close(hInkfile);
+                }
+            }
+        }
+
         public INK_FILE_HEADER GetHeaderInfo()
         {
             return m_difHeader;
