@@ -2119,7 +2119,7 @@ namespace CALLAVIA
 			string CSVLine = "";
 			for (int i = 0; i < LORRALORData.PageCount; i++)
 			{
-				if (i == 0 && LORRALORData.PutTimestampToCSV) //変換日時を出力するかどうか
+				if (i % OrgLORRALORPageCount == 0 && LORRALORData.PutTimestampToCSV) //変換日時を出力するかどうか
 				{
 					if (CSVLine != "")
 					{
@@ -2128,7 +2128,7 @@ namespace CALLAVIA
 					string DateTimeStr = m_ConvertDateTime.ToString("yyyy/MM/dd HH:mm:ss");
 					CSVLine += ParseCsvFormat(DateTimeStr);
 				}
-				if (i == 0 && LORRALORData.PutFilenameToCSV) //帳票ファイル名を出力するかどうか
+				if (i % OrgLORRALORPageCount == 0 && LORRALORData.PutFilenameToCSV) //帳票ファイル名を出力するかどうか
 				{
 					if (CSVLine != "")
 					{
@@ -2241,8 +2241,7 @@ namespace CALLAVIA
 			}
 			catch (Exception)
 			{
-				// An XML write failure returns the CSV error code.
-				RetValue = ExitCodes.CSVFILE_ERROR;
+				RetValue = ExitCodes.XMLFILE_ERROR;
 			}
 
 			return RetValue;

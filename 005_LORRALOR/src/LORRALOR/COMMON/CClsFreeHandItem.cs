@@ -304,6 +304,9 @@ namespace LORRALOR.COMMON
             (r.Left + r.Right) * 96 / pd.DotPerInch,
             (r.Top + r.Bottom) * 96 / pd.DotPerInch, PixelFormat.Format24bppRgb);
         }
+        // The ink is drawn at 96 pixels per inch; a new bitmap under Mono reports 0 dpi, which the
+        // PNG resampling below divides by.
+        b.SetResolution(96, 96);
 
         Graphics g = Graphics.FromImage(b);
         if (m_ImageType.WithBackground && m_Background != null)

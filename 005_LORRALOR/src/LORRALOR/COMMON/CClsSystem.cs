@@ -618,8 +618,8 @@ namespace LORRALOR.COMMON
             {
 
                 // Options may start with "-" or "/" and are matched without regard to case. A bare
-                // "-" or "/" is ignored.
-                if (aArg.StartsWith("-") || aArg.StartsWith("/"))
+                // "-" or "/" is ignored. An argument with a second "/" is a Unix absolute path.
+                if (aArg.StartsWith("-") || (aArg.StartsWith("/") && aArg.IndexOf('/', 1) < 0))
                 {
 
                     if (aArg.Length > 1)
