@@ -101,10 +101,10 @@ namespace LORRALOR.COMMON
             set
             {
                 m_ViewScale = (value > 0) ? value : 100f;
-                string Text = m_ViewScale.ToString() + "%";
-                if (XLstScale.Items.Contains(Text) && (string)XLstScale.SelectedItem != Text)
+                string Percent = m_ViewScale.ToString() + "%";
+                if (XLstScale.Items.Contains(Percent) && (string)XLstScale.SelectedItem != Percent)
                 {
-                    XLstScale.SelectedItem = Text;
+                    XLstScale.SelectedItem = Percent;
                 }
                 ShowPage();
             }
