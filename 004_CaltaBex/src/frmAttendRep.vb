@@ -68,7 +68,7 @@ Public Class frmAttendRep
       blnSizeCheck = False
     End If
     lngRep = fnSetRepDataToCombo(cboRep, gobjRMData.RepLists, blnSizeCheck, mlngPaperSize, mlngPaperDirection)
-    FindDataToCombo(cboRep, mstrRepID)
+    modOnsNoteUsbCheck.FindDataToCombo(cboRep, mstrRepID)
     ' Widen the range before assigning Value: the designer limits are -10 to 10, and an offset
     ' outside them would throw, which On Error Resume Next silently skips.
     nudAxisX.Minimum = -100

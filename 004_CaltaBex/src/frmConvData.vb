@@ -1012,15 +1012,15 @@ Public Class frmConvData
         ' The extension picks the format, and any other extension is saved as JPEG.
         Select Case StrConv(strFileName, VbStrConv.Lowercase)
             Case ".jpg"
-                intImgFileTypeNo = DntFileLib.modDntFileLib.enmImgFileType.enmImgJPG
+                intImgFileTypeNo = DntFileLib.modDntFileLib.enmImgFileType.enmJpg
             Case ".bmp"
-                intImgFileTypeNo = DntFileLib.modDntFileLib.enmImgFileType.enmImgBMP
+                intImgFileTypeNo = DntFileLib.modDntFileLib.enmImgFileType.enmBmp
             Case ".gif"
-                intImgFileTypeNo = DntFileLib.modDntFileLib.enmImgFileType.enmImgGIF
+                intImgFileTypeNo = DntFileLib.modDntFileLib.enmImgFileType.enmGif
             Case ".tif"
-                intImgFileTypeNo = DntFileLib.modDntFileLib.enmImgFileType.enmImgTIF
+                intImgFileTypeNo = DntFileLib.modDntFileLib.enmImgFileType.enmTif
             Case Else
-                intImgFileTypeNo = DntFileLib.modDntFileLib.enmImgFileType.enmImgJPG
+                intImgFileTypeNo = DntFileLib.modDntFileLib.enmImgFileType.enmJpg
 
         End Select
         lngResult = mvarImages.fnSaveImage(strReturn, gobjInfo.InfoStd.JpegQuality, intImgFileTypeNo)

@@ -202,8 +202,8 @@ Public Class frmCsvAttend
         Dim lngCol As Integer = 0
         Dim lngRes As Long
 
-        Dim objCsvData As clsCsvData
-        Dim objDataValue As clsDataValue
+        Dim objCsvData As DalvaTec.clsCsvData
+        Dim objDataValue As DalvaTec.clsDataValue
 
 
         For Each objCsvData In objCsvFile.CsvHeaders

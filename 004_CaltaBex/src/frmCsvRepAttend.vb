@@ -428,7 +428,6 @@ ErrorHandler:
         Dim objCsvField As DalvaTec.clsCsvField
         Dim objCsvLists As DalvaTec.clsCsvLists
         Dim objCsvList As DalvaTec.clsCsvList
-        Dim objCsv As DalvaTec.clsCsv
 
         'データ項目の設定
         mstrDataType = fnArrayDataType() 'データタイプへの配列を返す
@@ -786,8 +785,6 @@ ErrorHandler:
         Dim lngRc As Long
         Dim strParam As String = ""
         Dim strSysCriteria As String = ""
-        Dim objField As DalvaTec.clsField
-        Dim objFields As DalvaTec.clsFields
         Dim objRepField As DalvaTec.clsRepField
         Dim objRepFields As DalvaTec.clsRepFields
         Dim objRepList As DalvaTec.clsRepList

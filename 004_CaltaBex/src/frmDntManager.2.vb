@@ -460,7 +460,7 @@ Partial Public Class frmDntManager
                 ' sets no file filter.
                 intPos = Me.cboUpLogTemplate.Text.IndexOf(":")
                 If intPos <> -1 Then
-                    strFimeName = Left(cboUpLogTemplate.Text, intPos)
+                    strFimeName = Strings.Left(cboUpLogTemplate.Text, intPos)
                     strTemplateName = Mid(cboUpLogTemplate.Text, intPos + 2)
                 Else
                     strFimeName = ""

@@ -396,10 +396,10 @@ Partial Public Class frmDntManager
 
                 ' A NumericUpDown throws when Value is outside its Minimum and Maximum. The Catch
                 ' below then skips the remaining fields and the image.
-                nudAxisX.Value = objRepList.XAxis()
-                nudAxisY.Value = objRepList.YAxis()
+                nudAxisX.Value = objRepList.XAxis
+                nudAxisY.Value = objRepList.YAxis
 
-                FindDataToCombo(cboSize, objRepList.PaperSize)
+                modDispCtrl.FindDataToCombo(cboSize, objRepList.PaperSize)
 
 
                 ' PaperType 0 selects optType1; any other value selects optType2.

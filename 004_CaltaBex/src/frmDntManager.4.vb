@@ -75,18 +75,18 @@ Partial Public Class frmDntManager
             If strFromChar = strToChar Then
                 strDataS = Year(datS)
                 strDataE = Month(datS)
-                strTemp = Day(datS)
+                strTemp = DateAndTime.Day(datS)
 
                 strFromChar = strFromChar
                 strToChar = ""
-                datS = DateSerial(Year(datS), Month(datS), Day(datS))
+                datS = DateSerial(Year(datS), Month(datS), DateAndTime.Day(datS))
                 strFromChar = Format(datS, "yyyy/MM/dd")
 
-                [datE] = DateSerial(Year(datS), Month(datS), Day(datS) + 1)
+                [datE] = DateSerial(Year(datS), Month(datS), DateAndTime.Day(datS) + 1)
 
                 strToChar = Format([datE], "yyyy/MM/dd")
             Else
-                [datE] = DateSerial(Year([datE]), Month([datE]), Day([datE]) + 1)
+                [datE] = DateSerial(Year([datE]), Month([datE]), DateAndTime.Day([datE]) + 1)
                 strToChar = Format([datE], "yyyy/MM/dd")
             End If
 
@@ -269,18 +269,18 @@ Partial Public Class frmDntManager
             If strFromChar = strToChar Then
                 strDataS = Year(datS)
                 strDataE = Month(datS)
-                strTemp = Day(datS)
+                strTemp = DateAndTime.Day(datS)
 
                 strFromChar = strFromChar
                 strToChar = ""
-                datS = DateSerial(Year(datS), Month(datS), Day(datS))
+                datS = DateSerial(Year(datS), Month(datS), DateAndTime.Day(datS))
                 strFromChar = Format(datS, "yyyy/MM/dd")
 
-                [datE] = DateSerial(Year(datS), Month(datS), Day(datS) + 1)
+                [datE] = DateSerial(Year(datS), Month(datS), DateAndTime.Day(datS) + 1)
 
                 strToChar = Format([datE], "yyyy/MM/dd")
             Else
-                [datE] = DateSerial(Year([datE]), Month([datE]), Day([datE]) + 1)
+                [datE] = DateSerial(Year([datE]), Month([datE]), DateAndTime.Day([datE]) + 1)
                 strToChar = Format([datE], "yyyy/MM/dd")
             End If
 

@@ -1071,7 +1071,7 @@ Public Class frmMain
                                 ' The JPEG takes the temp copy's base name and goes to the run
                                 ' folder.
                                 strJpgFile = strOutputPath & "\" & Path.GetFileNameWithoutExtension(strDntFileName) & ".JPG"
-                                lngLogID = objImage.fnSaveImage(strJpgFile, 60, DntFileLib.modDntFileLib.enmImgFileType.Jpeg)
+                                lngLogID = objImage.fnSaveImage(strJpgFile, 60, DntFileLib.modDntFileLib.enmImgFileType.enmJpg)
                                 dntFileLib1.ClearBuffer()
                                 dntFileLib1 = Nothing
                                 objImage = Nothing

@@ -145,7 +145,7 @@ Public Class frmTableSet
             ' Y is -200 to 200.
             nudAxisX.Value = rdo.XAxis
             nudAxisY.Value = rdo.YAxis
-            FindDataToCombo(cboSize, rdo.PaperSize)
+            modDispCtrl.FindDataToCombo(cboSize, rdo.PaperSize)
 
             ' PaperType 0 is optType1 (横) and anything else is optType2 (縦). cmdApply_Click saves
             ' the same mapping back.

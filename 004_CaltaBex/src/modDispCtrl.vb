@@ -542,4 +542,154 @@ Module modDispCtrl
         objList.Clear()
 
     End Sub
+
+    '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
+    'データ管理画面（frmDntManager, frmDataAttendToCsv）の一覧・コンボの初期化
+    '  blnCheck : 一覧にチェックボックスを付ける / コンボは先頭の実項目を選択する
+    '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
+    Private Sub sbInitListColumns(ByRef objList As ListView, ByVal blnCheck As Boolean, ByVal ParamArray strHeaders() As String)
+        sbSetListBase(objList)
+        objList.CheckBoxes = blnCheck
+        For Each strHeader As String In strHeaders
+            objList.Columns.Add(strHeader, strHeader, -2)
+        Next
+    End Sub
+
+    Public Sub sbInitListData(ByRef objList As ListView, ByVal blnCheck As Boolean)
+        ' 列はテンプレートの選択後に sbInitListRepData が作る
+        sbInitListColumns(objList, blnCheck)
+    End Sub
+
+    Public Sub sbInitresultListUser(ByRef objList As ListView, ByVal blnCheck As Boolean)
+        sbInitListColumns(objList, blnCheck, "ユーザID", "社員番号", "ユーザ名", "カナ", "部署", "更新日時")
+    End Sub
+
+    Public Sub sbInitresultListLog(ByRef objList As ListView, ByVal blnCheck As Boolean)
+        sbInitListColumns(objList, blnCheck, "日時", "エラーNo", "種別", "内容")
+    End Sub
+
+    Public Sub sbInitresultListTemplate(ByRef objList As ListView, ByVal blnCheck As Boolean)
+        sbInitListColumns(objList, blnCheck, "テンプレートID", "テンプレート名")
+    End Sub
+
+    Public Sub sbInitCsvList(ByRef objList As ListView, ByVal blnCheck As Boolean)
+        sbInitListColumns(objList, blnCheck, "ID", "コード", "タイトル", "ファイル名", "更新日時")
+    End Sub
+
+    Public Sub sbInitListUplog(ByRef objList As ListView, ByVal blnCheck As Boolean)
+        sbInitListColumns(objList, blnCheck, "登録日時", "ユーザID", "ユーザ名", "テンプレートID", "テンプレート名", _
+                          "ファイル名", "用紙", "X", "Y", "Dntファイル", "更新日時")
+    End Sub
+
+    Public Sub sbInitComboLogType(ByRef objCombo As ComboBox, ByVal blnCheck As Boolean)
+        ' 項目は "番号:種別名"（Val で番号を読む）。空欄は全種別
+        objCombo.Items.Clear()
+        objCombo.Items.AddRange(New String() {"", "0:正常", "100:システム", "130:DB", "160:A/C", "190:Form", _
+                                              "200:ユーザ", "300:Shop", "400:認証", "500:WatchDoc", "600:同期"})
+        objCombo.SelectedIndex = If(blnCheck, 1, 0)
+    End Sub
+
+    Public Sub sbInitComboUserDescription(ByRef objCombo As ComboBox, ByVal blnCheck As Boolean)
+        ' 登録済みユーザの部署の一覧。空欄は全部署
+        objCombo.Items.Clear()
+        objCombo.Items.Add("")
+        gobjRMData.UserDescriptions.Find("Department")
+        For Each objDesc As clsUserDescription In gobjRMData.UserDescriptions
+            If objDesc.DistinctData <> "" Then objCombo.Items.Add(objDesc.DistinctData)
+        Next
+        objCombo.SelectedIndex = If(blnCheck And objCombo.Items.Count > 1, 1, 0)
+    End Sub
+
+    ''' <summary>
+    ''' One column per field with ViewField >= 1 (every field when blnNoView), in RepFields order;
+    ''' the column sort and fnGetUpLogID count the visible fields in this same order.
+    ''' </summary>
+    Public Sub sbInitListRepData(ByRef objList As ListView, ByVal objRepFields As clsRepFields, ByVal blnNoView As Boolean)
+        sbInitListColumns(objList, False)
+        For Each objRepField As clsRepField In objRepFields
+            If blnNoView Or objRepField.ViewField >= 1 Then
+                objList.Columns.Add(objRepField.FieldName, If(objRepField.ColHeader <> "", objRepField.ColHeader, objRepField.FieldName), -2)
+            End If
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' One row per record with the values of the columns of sbInitListRepData (Text is the first,
+    ''' normally AtNo). With objListRecs, each record's AtNo also goes into the page-group row of
+    ''' its group number (the field marked LinkRecNo), in column 1 + intPageNo.
+    ''' </summary>
+    Public Sub sbILoadListRepData(ByRef objList As ListView, ByVal objRepFields As clsRepFields, ByVal objRepToCsvs As clsRepToCsvDatas, _
+                                  ByVal objRepDatas As clsRepDatas, ByVal lngCsvAtID As Long, ByVal blnNoView As Boolean, _
+                                  ByRef objListRecs As ListView, ByVal intPageNo As Integer, ByVal strOption As String)
+        Dim objItem As ListViewItem
+        Dim objRecItem As ListViewItem
+        Dim strGroup As String
+
+        objList.Items.Clear()
+        For Each objRepData As clsRepData In objRepDatas
+            objItem = Nothing
+            strGroup = ""
+            For Each objRepField As clsRepField In objRepFields
+                If objRepField.LinkRecNo <> 0 Then strGroup = fnGetRepDataValue(objRepData, objRepField.FieldName)
+                If blnNoView Or objRepField.ViewField >= 1 Then
+                    If objItem Is Nothing Then
+                        objItem = objList.Items.Add(fnGetRepDataValue(objRepData, objRepField.FieldName))
+                    Else
+                        objItem.SubItems.Add(fnGetRepDataValue(objRepData, objRepField.FieldName))
+                    End If
+                End If
+            Next
+            If Not objListRecs Is Nothing And intPageNo > 0 And strGroup <> "" Then
+                objRecItem = Nothing
+                For Each objFind As ListViewItem In objListRecs.Items
+                    If objFind.SubItems(1).Text = strGroup Then objRecItem = objFind
+                Next
+                If objRecItem Is Nothing Then
+                    objRecItem = objListRecs.Items.Add(CStr(objListRecs.Items.Count + 1))
+                    objRecItem.SubItems.Add(strGroup)
+                End If
+                Do While objRecItem.SubItems.Count < objListRecs.Columns.Count
+                    objRecItem.SubItems.Add("")
+                Loop
+                If 1 + intPageNo < objRecItem.SubItems.Count Then objRecItem.SubItems(1 + intPageNo).Text = CStr(objRepData.AtNo)
+            End If
+        Next
+    End Sub
+
+    ' 定型項目（FIndexNo 1-10）はレコードのメンバー、それ以外は DataValues から
+    Private Function fnGetRepDataValue(ByVal objRepData As clsRepData, ByVal strFieldName As String) As String
+        Select Case UCase(strFieldName)
+            Case "ATNO" : Return CStr(objRepData.AtNo)
+            Case "EVENTTIME" : Return Format(objRepData.EventTime, "yyyy/MM/dd HH:mm:ss")
+            Case "ADDTIME" : Return Format(objRepData.AddTime, "yyyy/MM/dd HH:mm:ss")
+            Case "USERID" : Return objRepData.UserID
+            Case "REPATID" : Return CStr(objRepData.RepAtID)
+            Case "REPID" : Return objRepData.RepID
+            Case "SENDED" : Return CStr(objRepData.Sended)
+            Case "DNTFILENAME" : Return objRepData.DntFileName
+            Case "UPLOADLOGID" : Return CStr(objRepData.UploadLogID)
+            Case "RENEWAL" : Return Format(objRepData.Renewal, "yyyy/MM/dd HH:mm:ss")
+        End Select
+        For Each objValue As clsDataValue In objRepData.DataValues
+            If objValue.FieldName = strFieldName Then Return objValue.DataValue
+        Next
+        Return ""
+    End Function
+
+    ''' <summary>Sorts the list by one column, ascending or descending.</summary>
+    Public Sub sbSortListView(ByRef objList As ListView, ByVal intColumn As Integer, ByVal blnAscending As Boolean)
+        Dim objSorter As New ListViewItemComparer
+        objSorter.Column = intColumn
+        objSorter.Order = If(blnAscending, SortOrder.Ascending, SortOrder.Descending)
+        objList.ListViewItemSorter = objSorter
+        objList.Sort()
+    End Sub
+
+    ''' <summary>
+    ''' Items "code:label" of the data-type combos; the codes are DalvaTec's enmDBDataType.
+    ''' </summary>
+    Public Function fnArrayDataType() As String()
+        Return New String() {"", "0:(A)オートNo", "1:(N)数", "2:(G)実数", "3:(D)日付/時刻型", "4:(T)文字型", _
+                             "5:(C)Yes/No型", "6:(I)画像", "7:長文字型", "8:日付数値型", "9:半角文字型"}
+    End Function
 End Module

@@ -22,6 +22,10 @@ Public Module modOnsNoteUsbCheck
         enmMailInk
         enmCallaVia
         enmAll
+        ' The product editions the splash names (frmMain shows 0 as MemoDB and 1 as FormDB).
+        enmMemo = 0
+        enmFormDB = 1
+        enmClientServer = 2
     End Enum
 
     Public Enum enmFileType
@@ -213,7 +217,7 @@ Public Module modOnsNoteUsbCheck
 
     End Function
 
-    Public Function CheckSplitData(ByVal strData As String, ByVal intDim As Short, ByRef strRes() As String, Optional ByRef strDelimiter As String = ",") As Integer
+    Private Function CheckSplitData(ByVal strData As String, ByVal intDim As Short, ByRef strRes() As String, Optional ByRef strDelimiter As String = ",") As Integer
 
         Dim i As Short
         Dim strArray() As String

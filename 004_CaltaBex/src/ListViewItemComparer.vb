@@ -1,10 +1,35 @@
 ''' <summary>
 ''' Orders ListViewItems by the text of one subitem, comparing digit runs inside the text by their
-''' numeric value.
+''' numeric value (Mode String), or the whole texts as numbers (Mode Integer).
 ''' </summary>
-Public Class clsLVSort
+Public Class ListViewItemComparer
 
     Implements IComparer
+
+    Public Enum ComparerMode
+        [String]
+        [Integer]
+    End Enum
+
+    ' Compare mode per column, taken when Column is set; a Mode set afterwards overrides it.
+    Public ColumnModes As ComparerMode()
+    Public Mode As ComparerMode = ComparerMode.String
+
+    ' The column to sort by; setting the same column again reverses the order.
+    Public Property Column() As Integer
+        Get
+            Return mKey
+        End Get
+        Set(ByVal Value As Integer)
+            If mKey = Value Then
+                mOrder = If(mOrder = SortOrder.Ascending, SortOrder.Descending, SortOrder.Ascending)
+            Else
+                mOrder = SortOrder.Ascending
+            End If
+            mKey = Value
+            If ColumnModes IsNot Nothing AndAlso Value < ColumnModes.Length Then Mode = ColumnModes(Value)
+        End Set
+    End Property
 
     '// ソートメソッド内で順序を上げ下げする
     Private mOrder As SortOrder = SortOrder.Ascending
@@ -48,8 +73,12 @@ Public Class clsLVSort
             lvi1 = CType(x, ListViewItem)
             lvi2 = CType(y, ListViewItem)
 
-            ret = CompareString(lvi1.SubItems(mKey).Text, _
-                                lvi2.SubItems(mKey).Text)
+            If Mode = ComparerMode.Integer Then
+                ret = Val(lvi1.SubItems(mKey).Text).CompareTo(Val(lvi2.SubItems(mKey).Text))
+            Else
+                ret = CompareString(lvi1.SubItems(mKey).Text, _
+                                    lvi2.SubItems(mKey).Text)
+            End If
 
             ' Descending order is made only by negating the ascending result.
             If mOrder = SortOrder.Descending Then
