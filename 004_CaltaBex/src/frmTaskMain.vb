@@ -60,14 +60,18 @@ Public Class frmTaskMain
         My.Settings.Save()
     End Sub
 
-    ''' <summary>The roots of the ready removable drives no larger than MaxDriveValue MB.</summary>
+    ''' <summary>
+    ''' The roots of the ready removable drives no larger than MaxDriveValue MB. Mono on Linux
+    ''' reports every disk file system as Fixed; there the notepad's FAT file system (Mono names it
+    ''' "msdos") marks the removable drive.
+    ''' </summary>
     Private Function fnGetNotePadDrives() As List(Of String)
         Dim objRoots As New List(Of String)
         Dim lngMax As Long = CLng(My.Settings.MaxDriveValue) * 1024 * 1024
 
         For Each objDrive As IO.DriveInfo In IO.DriveInfo.GetDrives()
             Try
-                If objDrive.DriveType = IO.DriveType.Removable AndAlso objDrive.IsReady AndAlso objDrive.TotalSize <= lngMax Then
+                If (objDrive.DriveType = IO.DriveType.Removable OrElse objDrive.DriveFormat = "msdos") AndAlso objDrive.IsReady AndAlso objDrive.TotalSize <= lngMax Then
                     objRoots.Add(objDrive.RootDirectory.FullName)
                 End If
             Catch ex As Exception
