@@ -230,4 +230,44 @@ Public Class clsXmlDatas
         Return lngCount
     End Function
 
+    ''' <summary>
+    ''' XMLファイルの書き込み（LoadXml が読む形式）。A missing folder returns False. With no
+    ''' entries, nothing is written, any existing file is kept, and True is returned.
+    ''' </summary>
+    Public Function SaveXml(ByVal strFileName As String) As Boolean
+        Dim lngCnt As Integer
+        Dim varRepXml() As clsXmlData
+        Dim varXmlData As clsXmlData
+        Dim mPath As String = ""
+
+        SaveXml = True
+        Dim objFS As FileStream
+        Dim objSer As XmlSerializer
+
+        On Error Resume Next
+
+        mPath = Path.GetDirectoryName(strFileName)
+        If Not System.IO.Directory.Exists(mPath) Then
+            Return False
+        End If
+        If mCol.Count > 0 Then
+            'バッファ確保
+            ReDim varRepXml(mCol.Count - 1)
+            lngCnt = 0
+            For Each varXmlData In mCol
+                varRepXml(lngCnt) = varXmlData
+                lngCnt = lngCnt + 1
+            Next
+            objSer = New XmlSerializer(GetType(clsXmlData()))
+            ' FileMode.Create truncates any existing file, so the file holds only this save.
+            objFS = New FileStream(strFileName, FileMode.Create)
+            objSer.Serialize(objFS, varRepXml)
+            objFS.Close()
+        End If
+
+        ' Errors are suppressed above, so this single check reports whether any step failed.
+        If Err.Number <> 0 Then SaveXml = False
+
+    End Function
+
 End Class

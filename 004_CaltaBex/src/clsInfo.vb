@@ -787,47 +787,14 @@ pExit:
 
 	End Sub
     ''' <summary>
-    ''' The default file is RepCnf.xml under the default path. A missing folder returns False. With
-    ''' no entries, nothing is written, any existing file is kept, and True is returned.
+    ''' The default file is RepCnf.xml under the default path. The format and the rules are those of
+    ''' clsXmlDatas.SaveXml in TelroLin, which CallaViaLib.SaveXml uses too.
     ''' </summary>
     Public Function SaveXml(Optional ByRef strFileName As String = "") As Boolean
-        Dim lngRet As Long
-        Dim lngCnt As Integer
-        Dim varRepXml() As clsXmlData
-        Dim varXmlData As clsXmlData
-        Dim mPath As String = ""
-
-        SaveXml = True
-        Dim objFS As FileStream
-        Dim objSer As XmlSerializer
-
-        On Error Resume Next
-
         If strFileName.Length = 0 Then
             strFileName = mstrAppDefaultPath & "\RepCnf.xml"
         End If
-        mPath = Path.GetDirectoryName(strFileName)
-        If Not System.IO.Directory.Exists(mPath) Then
-            Return False
-        End If
-        If mvarclsXmlDatas.Count > 0 Then
-            'バッファ確保
-            ReDim varRepXml(mvarclsXmlDatas.Count - 1)
-            lngCnt = 0
-            For Each varXmlData In mvarclsXmlDatas
-                varRepXml(lngCnt) = varXmlData
-                lngCnt = lngCnt + 1
-            Next
-            objSer = New XmlSerializer(GetType(clsXmlData()))
-            ' FileMode.Create truncates any existing file, so the file holds only this save.
-            objFS = New FileStream(strFileName, FileMode.Create)
-            objSer.Serialize(objFS, varRepXml)
-            objFS.Close()
-        End If
-
-        ' Errors are suppressed above, so this single check reports whether any step failed.
-        If Err.Number <> 0 Then SaveXml = False
-
+        Return mvarclsXmlDatas.SaveXml(strFileName)
     End Function
 
 #Region "全てのデータを削除するための関数"
