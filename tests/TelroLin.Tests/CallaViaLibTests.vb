@@ -1,0 +1,123 @@
+Imports System.IO
+Imports System.Text
+Imports TelroLin
+Imports Xunit
+
+''' <summary>
+''' CallaViaLib as CaltaBex uses it: CallaVia.exe (copied beside TelroLin.dll by the build) converts the test's own
+''' template and .dnt files. The recogniser stand-in reads the number of strokes in a box as its text.
+''' </summary>
+Public Class CallaViaLibTests
+
+    ' Three ID boxes of 10 x 10 mm.
+    Private Shared ReadOnly IdBoxes As String()() = {
+        New String() {"ID1", "MultiRecog", "文字数=1,1;変換タイプ=半角数字", "", "20,10,30,20"},
+        New String() {"ID2", "MultiRecog", "文字数=1,1;変換タイプ=半角数字", "", "40,10,50,20"},
+        New String() {"ID3", "MultiRecog", "文字数=1,1;変換タイプ=半角数字", "", "60,10,70,20"}}
+
+    ''' <summary>A one-page A4 landscape template with items: name, type, option, value, "X1,Y1,X2,Y2" in mm.</summary>
+    Private Shared Function Template(ByVal file As String, ByVal ParamArray items As String()()) As String
+        Dim xml As New StringBuilder("<?xml version=""1.0"" encoding=""utf-8""?><LORRALORData><LORRALORName>F</LORRALORName><LORRALORVersion>2.0.2.11015</LORRALORVersion>" &
+            "<PutTimestampToCSV>false</PutTimestampToCSV><PutFilenameToCSV>true</PutFilenameToCSV><DNTFileCaption>File</DNTFileCaption>" &
+            "<PageData><LORRALORPageData><PageWidth>297</PageWidth><PageHeight>210</PageHeight><ItemData>")
+        For Each i As String() In items
+            xml.AppendFormat("<LORRALORItemData><ItemName>{0}</ItemName><ItemType>{1}</ItemType><ItemOption>{2}</ItemOption><ItemValue>{3}</ItemValue><ItemRange>{4}</ItemRange></LORRALORItemData>", i)
+        Next
+        xml.Append("</ItemData></LORRALORPageData></PageData></LORRALORData>")
+        IO.File.WriteAllText(file, xml.ToString(), Encoding.UTF8)
+        Return file
+    End Function
+
+    ''' <summary>A .dnt file (2000 dpi, A4 landscape) with one horizontal 3 mm stroke of five points centred on each (x, y) in mm.</summary>
+    Private Shared Function Dnt(ByVal file As String, ByVal ParamArray centres As Single()()) As String
+        Using w As New BinaryWriter(IO.File.Create(file))
+            For Each v As UInteger In New UInteger() {0, 0, 0, 0, 2000, 23386, 16535, 0, CUInt(centres.Length * 40), 44, 0}
+                w.Write(v)
+            Next
+            For Each c As Single() In centres
+                For p As Integer = 0 To 4
+                    w.Write(CUShort(If(p = 0, 1, If(p = 4, 2, 0))))
+                    w.Write(CUShort(1))
+                    w.Write(CUShort(Math.Floor((c(0) - 1.5F + p * 0.75F) * 2000 / 25.4F)))
+                    w.Write(CUShort(Math.Floor(c(1) * 2000 / 25.4F)))
+                Next
+            Next
+        End Using
+        Return file
+    End Function
+
+    ''' <summary>1, 2 and 3 strokes centred in the three ID boxes, the whole page moved by (dx, dy) mm.</summary>
+    Private Shared Function IdPage(ByVal file As String, ByVal dx As Single, ByVal dy As Single) As String
+        Return Dnt(file, {25 + dx, 15 + dy}, {45 + dx, 14 + dy}, {45 + dx, 16 + dy}, {65 + dx, 13 + dy}, {65 + dx, 15 + dy}, {65 + dx, 17 + dy})
+    End Function
+
+    <Fact>
+    Public Sub ExchangeDntWritesTheConvertedRowsOrMinusOne()
+        Using tmp As New TempFolder
+            Dim form As String = Template(tmp.File("form.Lorralor"),
+                New String() {"Number", "MultiRecog", "文字数=1,1;変換タイプ=半角数字", "", "10,10,60,40"},
+                New String() {"Mark", "Selection", "選択タイプ=チェック", "1", "100,10,120,30"})
+            Dim page As String = Dnt(tmp.File("page.DNT"), {15.0F, 15}, {20.0F, 20}, {105.0F, 15})
+            Dim lib1 As New CallaViaLib
+            Assert.True(lib1.CallaViaInst)
+
+            Dim csv As String = lib1.ExchangeDnt(page, tmp.Path & "\page.CSV", form, 0, 0)
+
+            Assert.Equal(tmp.Path & "\page.CSV", csv)
+            Dim headers As clsCsvDatas = Nothing, rows As clsCsvDatas = Nothing
+            Assert.Equal(2, lib1.fnGetCsvFileData(tmp.File("page.CSV"), headers, rows))
+            Assert.Equal({"File", "Number", "Mark"}, headers(1).DataValues.Cast(Of clsDataValue).Select(Function(v) v.DataValue))
+            Assert.Equal({page, "2", "1"}, rows(1).DataValues.Cast(Of clsDataValue).Select(Function(v) v.DataValue))
+
+            Assert.Equal(-1, Val(lib1.ExchangeDnt(page, tmp.File("other.CSV"), tmp.File("none.Lorralor"), 0, 0)))
+            Assert.False(File.Exists(tmp.File("other.CSV")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CheckAxisRefMeasuresTheShiftAndChecIDRefReadsTheIdWithIt()
+        Using tmp As New TempFolder
+            Dim axis As String = Template(tmp.File("A4H.Lorralor"), IdBoxes)
+            Dim lib1 As New CallaViaLib
+            Dim x As Single, y As Single
+
+            Assert.Equal(1, lib1.CheckAxisRef(IdPage(tmp.File("straight.DNT"), 0, 0), axis, 0, 0, x, y))
+            Assert.Equal(0.0F, x, 1)
+            Assert.Equal(0.0F, y, 1)
+            Assert.Equal("1" & vbCrLf & "2" & vbCrLf & "3", lib1.ChecIDRef(tmp.File("straight.DNT"), axis, 0, 0))
+
+            ' Moved 5 mm right and 3 mm up, the strokes leave their boxes: the offset, scaled as the caller does, brings them back.
+            Dim moved As String = IdPage(tmp.File("moved.DNT"), 5, -3)
+            Assert.Equal("", lib1.ChecIDRef(moved, axis, 0, 0))
+            Assert.Equal(1, lib1.CheckAxisRef(moved, axis, 0, 0, x, y))
+            Assert.Equal({-5.0F, 3.0F}, {CSng(Math.Round(x * 2.5)), CSng(Math.Round(y * 2.5))})
+            Assert.Equal("1" & vbCrLf & "2" & vbCrLf & "3", lib1.ChecIDRef(moved, axis, -5, 3))
+            ' The default offset is applied before measuring, so only the rest is returned.
+            Assert.Equal(1, lib1.CheckAxisRef(moved, axis, -4, 2, x, y))
+            Assert.Equal({-1.0F, 1.0F}, {CSng(Math.Round(x * 2.5)), CSng(Math.Round(y * 2.5))})
+
+            Assert.Equal(-1, lib1.CheckAxisRef(moved, tmp.File("none.Lorralor"), 0, 0, x, y))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub NewPaperSettingRoundTripsThroughSaveXml()
+        Using tmp As New TempFolder
+            Dim lib1 As New CallaViaLib With {.RepDatas = New clsXmlDatas}
+            lib1.sbNewSetPaperSetting(1, 0)
+            lib1.sbNewSetPaperSetting(1, 0)
+            lib1.sbNewSetPaperSetting(0, 1)
+            lib1.RepDatas(1).RepAXisLorralorFileName = "\A4H.Lorralor"
+            lib1.RepDatas(1).DefX = 1.5F
+
+            Assert.True(lib1.SaveXml(tmp.File("RepCnf.xml")))
+            Assert.False(lib1.SaveXml(Path.Combine(tmp.File("none"), "RepCnf.xml")))
+
+            Dim loaded As New clsXmlDatas
+            Assert.Equal(2, loaded.LoadXml(tmp.File("RepCnf.xml")))
+            Assert.Equal({"1 1 0 10 \A4H.Lorralor 1.5", "2 0 1 1  0"},
+                loaded.Cast(Of clsXmlData).Select(Function(d) String.Join(" ", d.IndexNo, d.PaperSize, d.PapaerDirection, d.RepType, d.RepAXisLorralorFileName, d.DefX)))
+        End Using
+    End Sub
+
+End Class
