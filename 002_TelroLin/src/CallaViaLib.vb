@@ -159,7 +159,7 @@ Public Class CallaViaLib
             If objItems.Count = 0 OrElse objDnt.LoadDntDataFile(strDntFile, False) < 0 Then Return -1
             ReDim sngBox(objItems.Count, 3)
             ReDim intFound(objItems.Count)
-            ' 区切り（PenColor 0）ごとに1本のストロークとして項目に割り当てる
+            ' 区切り（PenColor 0）までを1本のストロークとして項目に割り当てる。最後のストロークも区切りで終える。
             objDnt.DntDataItems.Add(New DntFileLib.clsDntDataItem)
             For Each objPoint As DntFileLib.clsDntDataItem In objDnt.DntDataItems
                 If objPoint.PenColor <> 0 Then
@@ -190,7 +190,7 @@ Public Class CallaViaLib
     ''' <summary>
     ''' 1本のストロークを、中心がいちばん近い項目（範囲から AXIS_SEARCH_MM 以内）に加え、その項目の外接矩形（mm）を広げる。
     ''' </summary>
-    Private Sub sbAddStroke(ByVal objStroke As List(Of DntFileLib.clsDntDataItem), ByVal objItems As clsLorralorDatas, ByVal sngDefX As Single, ByVal sngDefY As Single, ByRef sngBox(,) As Single, ByRef intFound() As Integer)
+    Private Sub sbAddStroke(ByVal objStroke As List(Of DntFileLib.clsDntDataItem), ByVal objItems As clsLorralorDatas, ByVal sngDefX As Single, ByVal sngDefY As Single, ByVal sngBox(,) As Single, ByVal intFound() As Integer)
         Dim sngL As Single = objStroke.Min(Function(p) p.PenX) * DOT_MM + sngDefX
         Dim sngT As Single = objStroke.Min(Function(p) p.PenY) * DOT_MM + sngDefY
         Dim sngR As Single = objStroke.Max(Function(p) p.PenX) * DOT_MM + sngDefX
