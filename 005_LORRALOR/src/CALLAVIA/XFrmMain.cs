@@ -102,6 +102,9 @@ namespace CALLAVIA
             XMnuFileSeparator2.Visible = false;
             XMnuEdit.Visible = false;
             XMnuWindow.Visible = false;
+            // The read-only list's hidden Edit menu would replace the hidden one here; Mono keeps
+            // that merge after the list is disposed and then fails to show the next child window.
+            XMnuMain.AllowMerge = false;
 
             XMnuSaveAs.Enabled = false;
 
@@ -452,7 +455,7 @@ namespace CALLAVIA
 			string CSVLine = "";
 			for (int i = 0; i < LORRALORData.PageCount; i++)
 			{
-				if (i == 0 && LORRALORData.PutTimestampToCSV) //変換日時を出力するかどうか
+				if (i % OrgLORRALORPageCount == 0 && LORRALORData.PutTimestampToCSV) //変換日時を出力するかどうか
 				{
 					if (CSVLine != "")
 					{
@@ -461,7 +464,7 @@ namespace CALLAVIA
 					string DateTimeStr = m_ConvertDateTime.ToString("yyyy/MM/dd HH:mm:ss");
 					CSVLine += ParseCsvFormat(DateTimeStr);
 				}
-				if (i == 0 && LORRALORData.PutFilenameToCSV) //帳票ファイル名を出力するかどうか
+				if (i % OrgLORRALORPageCount == 0 && LORRALORData.PutFilenameToCSV) //帳票ファイル名を出力するかどうか
 				{
 					if (CSVLine != "")
 					{
@@ -1060,6 +1063,7 @@ namespace CALLAVIA
         {
 			this.Cursor = Cursors.WaitCursor;
 			XMnuSaveAs.Enabled = false;
+			XMnuOpenDNTFile.Enabled = true;
 
 			XPnlMain.Visible = false;
 
@@ -1120,16 +1124,16 @@ namespace CALLAVIA
                         {
                             INK_FILE_HEADER InfHeader = FileParser.GetHeaderInfo();
                             // Page width above 16500 selects the A4 defaults and anything else A5.
-                            // Only rotations 2 and 3 set margins here; other rotations keep the
-                            // template's margins.
                             if (InfHeader.lPageW > 16500)
                             {
                                 switch(InfHeader.lRotation)
                                 {
+                                    case 0:
                                     case 2:
                                         LORRALORData.PageData[PageIndex].MarginY = CClsSysInfo.A4MarginLeft;
                                         LORRALORData.PageData[PageIndex].MarginX = CClsSysInfo.A4MarginTop;
                                         break;
+                                    case 1:
                                     case 3:
                                         LORRALORData.PageData[PageIndex].MarginY = CClsSysInfo.A4MarginTop;
                                         LORRALORData.PageData[PageIndex].MarginX = CClsSysInfo.A4MarginLeft;
@@ -1140,10 +1144,12 @@ namespace CALLAVIA
                             {
                                 switch (InfHeader.lRotation)
                                 {
+                                    case 0:
                                     case 2:
                                         LORRALORData.PageData[PageIndex].MarginY = CClsSysInfo.A5MarginLeft;
                                         LORRALORData.PageData[PageIndex].MarginX = CClsSysInfo.A5MarginTop;
                                         break;
+                                    case 1:
                                     case 3:
                                             LORRALORData.PageData[PageIndex].MarginY = CClsSysInfo.A5MarginTop;
                                             LORRALORData.PageData[PageIndex].MarginX = CClsSysInfo.A5MarginLeft;
