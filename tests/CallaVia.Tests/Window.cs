@@ -117,7 +117,7 @@ namespace CallaVia.Tests
         {
             SavedSettings.Reset();
             MultiRecog.HandsCharacterInitialize();
-            Application.ThreadException += (s, e) => Console.Error.WriteLine("THREADEX " + e.Exception.Message + "\n" + Environment.StackTrace);
+            Application.ThreadException += Failed;
             timer.Interval = 50;
             timer.Tick += Answer;
             timer.Start();
@@ -230,10 +230,18 @@ namespace CallaVia.Tests
         }
 
         /// <summary>Raises a control's event the way its own input handling does (its protected On... method).</summary>
-        public void Raise(Control control, string onEvent, EventArgs e)
+        public void Raise(Control control, string onEvent, EventArgs e, params Action<Form>[] dialogs)
         {
             Perform(() => control.GetType().GetMethod(onEvent, BindingFlags.Instance | BindingFlags.NonPublic | BindingFlags.Public,
-                null, new[] { e.GetType() }, null).Invoke(control, new object[] { e }));
+                null, new[] { e.GetType() }, null).Invoke(control, new object[] { e }), dialogs);
+        }
+
+        /// <summary>A mouse click at a point of the control: button down, up, then the click.</summary>
+        public void Click(Control control, MouseButtons button, int x, int y, params Action<Form>[] dialogs)
+        {
+            Raise(control, "OnMouseDown", new MouseEventArgs(button, 1, x, y, 0));
+            Raise(control, "OnMouseUp", new MouseEventArgs(button, 1, x, y, 0));
+            Raise(control, "OnMouseClick", new MouseEventArgs(button, 1, x, y, 0), dialogs);
         }
 
         public static void Pump()
@@ -243,6 +251,12 @@ namespace CallaVia.Tests
                 Application.DoEvents();
                 System.Threading.Thread.Sleep(10);
             }
+        }
+
+        // An exception in an event handler, which the message loop would only print.
+        void Failed(object sender, System.Threading.ThreadExceptionEventArgs e)
+        {
+            unexpected.Add(e.Exception.ToString());
         }
 
         void Answer(object sender, EventArgs e)
@@ -280,6 +294,7 @@ namespace CallaVia.Tests
                 Main.Dispose();
             }
             timer.Dispose();
+            Application.ThreadException -= Failed;
             MultiRecog.HandsCharacterClose();
             Pump();
             Files.Dispose();

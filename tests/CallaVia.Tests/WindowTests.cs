@@ -153,8 +153,8 @@ namespace CallaVia.Tests
                 LORRALORData data = w.Child<XFrmList>().LORRALORData;
                 Assert.Equal("1.5,-2|0,0", string.Join("|", data.PageData.Select(p => p.MarginX + "," + p.MarginY)));
                 Assert.Contains("page1.DNT=1.5,-2", File.ReadAllLines(w.Files.File("CalibrationList.hcl")));
-                Assert.Equal("-2", Registry("A4MarginLeft"));
-                Assert.Equal("1.5", Registry("A4MarginTop"));
+                Assert.Equal("-2", Registry("", "A4MarginLeft"));
+                Assert.Equal("1.5", Registry("", "A4MarginTop"));
 
                 // Dragging the ink 48 pixels (12.7 mm at 96 dpi) right adds to the margins of the page shown.
                 Control picture = w.Child<XFrmImage>().PDFControl;
@@ -171,11 +171,11 @@ namespace CallaVia.Tests
             }
         }
 
-        static string Registry(string name)
+        static string Registry(string key, string name)
         {
-            using (Microsoft.Win32.RegistryKey key = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(@"SOFTWARE\LORRALOR2"))
+            using (Microsoft.Win32.RegistryKey settings = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(@"SOFTWARE\LORRALOR2\" + key))
             {
-                return Convert.ToString(key.GetValue(name));
+                return Convert.ToString(settings.GetValue(name));
             }
         }
 
@@ -199,6 +199,214 @@ namespace CallaVia.Tests
 
                 w.Menu("XMnuAppend", Yes, Window.Choose("out.csv"), Ok);
                 Assert.Equal(rows.Concat(rows.Skip(1)), File.ReadAllLines(csv, Encoding.GetEncoding("shift_jis")));
+            }
+        }
+    
+        [Fact]
+        public void SummaryWindowShowsTheTemplate()
+        {
+            using (Window w = new Window())
+            {
+                string[] f = Pages(w);
+                w.Start(f[0], f[1]);
+                w.Menu("XMnuDispLORRALORSummaryWindow");
+                XFrmLORRALORSummary summary = w.Child<XFrmLORRALORSummary>();
+                Assert.Equal("F", Window.Find<TextBox>(summary, "XTxtLORRALORName").Text);
+                Assert.True(Window.Find<TextBox>(summary, "XTxtLORRALORName").ReadOnly);
+                Assert.True(Window.Find<CheckBox>(summary, "XChkPutFilenameToCSV").Checked);
+                Assert.Equal("File", Window.Find<TextBox>(summary, "XTxtDNTFileCaption").Text);
+            }
+        }
+
+        [Fact]
+        public void ListAndImageFollowEachOthersPageAndItem()
+        {
+            using (Window w = new Window())
+            {
+                string[] f = Pages(w);
+                w.Start(f[0], f[1], f[2]);
+                XFrmList list = w.Child<XFrmList>();
+                XFrmImage image = w.Child<XFrmImage>();
+                TabControl tabs = Window.Find<TabControl>(list, "XTabPage");
+                DataGridView grid = Window.Find<DataGridView>(list, "XLstItemData");
+
+                tabs.SelectedIndex = 1;
+                Assert.Equal(2, image.NowPage);
+                w.Perform(() => Window.Find<ToolStrip>(image, "XPnlMovePage").Items["XBtnMoveFirstPage"].PerformClick());
+                Assert.Equal(1, list.NowPage);
+                Assert.Equal(0, tabs.SelectedIndex);
+
+                // A click on Mark (100,10)-(120,30) mm in the image selects its row; a row chosen in the list
+                // (Sign, 200 mm from the left) is framed red in the image, at 96 dpi.
+                w.Click(image.PDFControl, MouseButtons.Left, 400, 60);
+                Assert.Equal(new[] { 1 }, grid.SelectedRows.Cast<DataGridViewRow>().Select(r => r.Index));
+                System.Drawing.Rectangle cell = grid.GetCellDisplayRectangle(0, 2, false);
+                w.Click(grid, MouseButtons.Left, cell.X + 5, cell.Y + 5);
+                using (System.Drawing.Bitmap page = new System.Drawing.Bitmap(image.PDFControl.Width, image.PDFControl.Height))
+                {
+                    image.PDFControl.DrawToBitmap(page, new System.Drawing.Rectangle(System.Drawing.Point.Empty, page.Size));
+                    Assert.Equal(System.Drawing.Color.Red.ToArgb(), page.GetPixel(756, 100).ToArgb());
+                    Assert.NotEqual(System.Drawing.Color.Red.ToArgb(), page.GetPixel(378, 100).ToArgb());
+                }
+            }
+        }
+
+        [Fact]
+        public void ValueCorrectedByHandInTheListIsExported()
+        {
+            using (Window w = new Window())
+            {
+                string[] f = Pages(w);
+                w.Start(f[0], f[1]);
+                w.Menu("XMnuConvertAll", Yes, Ok);
+                XFrmList list = w.Child<XFrmList>();
+                DataGridView grid = Window.Find<DataGridView>(list, "XLstItemData");
+
+                w.Raise(grid, "OnCellMouseClick", new DataGridViewCellMouseEventArgs(1, 0, 5, 5, new MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)));
+                TextBox box = Window.Find<TextBox>(list, "XTxtOutputValue");
+                Assert.True(box.Visible);
+                Assert.Equal("2", box.Text);
+                box.Text = "7";
+                w.Raise(box, "OnLeave", EventArgs.Empty);
+                Assert.False(box.Visible);
+                Assert.Equal("7|1", Column(list, "XColOutputValue").Substring(0, 3));
+
+                w.Menu("XMnuCreateNewFile", Yes, Window.Choose("out.csv"), Ok);
+                string csv = Path.Combine(w.Files.File("form"), "Result", "CSV", "out.csv");
+                Assert.StartsWith(list.LORRALORData.PageData[0].DNTFileName + ",7,1,", File.ReadAllLines(csv)[1]);
+            }
+        }
+
+        [Fact]
+        public void DoubleClickOnAnImageValueOpensTheFile()
+        {
+            using (Window w = new Window())
+            {
+                string[] f = Pages(w);
+                // The desktop's opener, as Mono finds it on the PATH: it notes what it was asked to open.
+                string opener = w.Files.File("xdg-open");
+                File.WriteAllText(opener, "#!/bin/sh\necho \"$1\" > \"$0.log\"\n");
+                System.Diagnostics.Process.Start("chmod", "755 " + opener).WaitForExit();
+                string path = Environment.GetEnvironmentVariable("PATH");
+                Environment.SetEnvironmentVariable("PATH", w.Files.Folder + ":" + path);
+                try
+                {
+                    w.Start(f[0], f[1]);
+                    w.Menu("XMnuConvertAll", Yes, Ok);
+                    DataGridView grid = Window.Find<DataGridView>(w.Child<XFrmList>(), "XLstItemData");
+                    w.Raise(grid, "OnCellMouseDoubleClick", new DataGridViewCellMouseEventArgs(1, 2, 5, 5, new MouseEventArgs(MouseButtons.Left, 2, 5, 5, 0)));
+                    for (int i = 0; i < 100 && !File.Exists(opener + ".log"); i++)
+                    {
+                        Window.Pump();
+                    }
+                    Assert.Equal(Path.Combine(w.Files.File("form"), "Result", "Image", "001.png"), File.ReadAllText(opener + ".log").Trim());
+                }
+                finally
+                {
+                    Environment.SetEnvironmentVariable("PATH", path);
+                }
+            }
+        }
+
+        [Fact]
+        public void SortAndColumnsOfTheListAreSaved()
+        {
+            using (Window w = new Window())
+            {
+                string[] f = Pages(w);
+                w.Start(f[0], f[1]);
+                XFrmList list = w.Child<XFrmList>();
+                DataGridView grid = Window.Find<DataGridView>(list, "XLstItemData");
+                DataGridViewCellMouseEventArgs header = new DataGridViewCellMouseEventArgs(0, -1, 5, 5, new MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0));
+
+                w.Raise(grid, "OnColumnHeaderMouseClick", header);
+                Assert.Equal("Mark|Number|Sign", Column(list, "XColItemName"));
+                w.Raise(grid, "OnColumnHeaderMouseClick", header);
+                Assert.Equal("Sign|Number|Mark", Column(list, "XColItemName"));
+                Window.Item(grid.Columns[0].HeaderCell.ContextMenuStrip.Items, "XMnuShowItemOption").PerformClick();
+                Assert.False(grid.Columns["XColItemOption"].Visible);
+
+                w.Perform(list.Close);
+                Assert.Equal("Descending", Registry(@"CALLAVIA", "AttributeFormSortOrder"));
+                Assert.Equal("ItemName", Registry(@"CALLAVIA", "AttributeFormSortKey"));
+                Assert.Equal("False", Registry(@"CALLAVIA", "AttributeFormShowItemOption"));
+
+                // The list opened again keeps them.
+                w.Menu("XMnuDispListWindow");
+                list = w.Child<XFrmList>();
+                Assert.Equal("Sign|Number|Mark", Column(list, "XColItemName"));
+                Assert.False(Window.Find<DataGridView>(list, "XLstItemData").Columns["XColItemOption"].Visible);
+            }
+        }
+
+        [Fact]
+        public void PageSummaryIsEditedFromTheTab()
+        {
+            using (Window w = new Window())
+            {
+                string[] f = Pages(w);
+                w.Start(f[0], f[1], f[2]);
+                XFrmList list = w.Child<XFrmList>();
+                TabControl tabs = Window.Find<TabControl>(list, "XTabPage");
+                System.Drawing.Rectangle tab = tabs.GetTabRect(1);
+                Action<Form> summary = d =>
+                {
+                    Window.Find<TextBox>(d, "XTxtPageSummary").Text = "second sheet";
+                    Window.Find<Button>(d, "XBtnOk").PerformClick();
+                };
+                w.Click(tabs, MouseButtons.Right, tab.X + 5, tab.Y + 5, summary);
+                Assert.Equal("second sheet", list.LORRALORData.PageData[1].PageSummary);
+                Assert.Equal("second sheet", tabs.TabPages[1].ToolTipText);
+            }
+        }
+
+        [Fact]
+        public void OptionsAreKeptAndTheListFollows()
+        {
+            using (Window w = new Window())
+            {
+                string[] f = Pages(w);
+                w.Start(f[0], f[1]);
+                Action<Form> options = d =>
+                {
+                    Window.Find<TextBox>(d, "XTxtDNTInitialDirectory").Text = w.Files.Folder;
+                    Window.Find<CheckBox>(d, "XChkAddTime").Checked = false;
+                    Window.Find<ComboBox>(d, "XLstSortOrder").SelectedIndex = 2;
+                    Window.Find<ComboBox>(d, "XLstSortKey").SelectedIndex = 0;
+                    CheckedListBox columns = Window.Find<CheckedListBox>(d, "XLstDisplayOrder");
+                    columns.SelectedIndex = 4;
+                    Window.Find<Button>(d, "XBtnHide").PerformClick();
+                    Window.Find<Button>(d, "XBtnOk").PerformClick();
+                };
+                w.Menu("XMnuOption", options);
+                XFrmList list = w.Child<XFrmList>();
+                Assert.Equal("Sign|Number|Mark", Column(list, "XColItemName"));
+                Assert.False(Window.Find<DataGridView>(list, "XLstItemData").Columns["XColItemOption"].Visible);
+                Assert.Equal(w.Files.Folder, XClsAppInfo.DNTInitialDirectory);
+
+                // The pen-file copies are now named without the time.
+                w.Menu("XMnuConvertAll", Yes, Ok);
+                Assert.Equal(Path.Combine(w.Files.File("form"), "DNT", "form_" + DateTime.Now.ToString("yyyyMMdd") + "_page1.DNT"),
+                    list.LORRALORData.PageData[0].DNTFileName);
+            }
+        }
+
+        [Fact]
+        public void ExitAsksAboutUnsavedResultsAndKeepsTheWindowState()
+        {
+            using (Window w = new Window())
+            {
+                string[] f = Pages(w);
+                w.Start(f[0], f[1]);
+                w.Menu("XMnuConvertAll", Yes, Ok);
+                w.Main.Size = new System.Drawing.Size(700, 500);
+
+                w.Menu("XMnuExit", No);
+                Assert.True(w.Main.Visible);
+                w.Menu("XMnuExit", Yes);
+                Assert.True(w.Main.IsDisposed || !w.Main.Visible);
+                Assert.Equal("700", Registry("CALLAVIA", "WindowSizeWidth"));
+                Assert.Equal("500", Registry("CALLAVIA", "WindowSizeHeight"));
             }
         }
     }

@@ -1408,7 +1408,11 @@ namespace LORRALOR.COMMON
                             object objValue = XLstItemData.Rows[e.RowIndex].Cells["XColOutputValue"].Value;
                             if (System.IO.File.Exists(objValue.ToString()))
                             {
-                                System.Diagnostics.Process.Start(objValue.ToString());
+                                // Mono starts only programs this way; a file opens through the desktop's xdg-open.
+                                if (Environment.OSVersion.Platform == PlatformID.Unix)
+                                    System.Diagnostics.Process.Start("xdg-open", "\"" + objValue + "\"");
+                                else
+                                    System.Diagnostics.Process.Start(objValue.ToString());
                             }
                         }
                         catch (Exception)
