@@ -156,18 +156,22 @@ namespace CallaVia.Tests
                 Assert.Equal("-2", Registry("", "A4MarginLeft"));
                 Assert.Equal("1.5", Registry("", "A4MarginTop"));
 
-                // Dragging the ink 48 pixels (12.7 mm at 96 dpi) right adds to the margins of the page shown.
+                // A pen file without a calibration of its own reads the saved defaults back.
+                w.Menu("XMnuOpenDNTFile", Window.Choose(page3));
+                data = w.Child<XFrmList>().LORRALORData;
+                Assert.Equal(1.5f, data.PageData[0].MarginX);
+                Assert.Equal(-2f, data.PageData[0].MarginY);
+
+                // Dragging the ink 48 pixels (12.7 mm at 96 dpi) right adds to the margins of the page shown;
+                // calibration alone leaves nothing unsaved to ask about on exit.
                 Control picture = w.Child<XFrmImage>().PDFControl;
                 w.Raise(picture, "OnMouseDown", new MouseEventArgs(MouseButtons.Left, 1, 100, 100, 0));
                 w.Raise(picture, "OnMouseMove", new MouseEventArgs(MouseButtons.Left, 0, 148, 100, 0));
                 w.Raise(picture, "OnMouseUp", new MouseEventArgs(MouseButtons.Left, 1, 148, 100, 0));
                 Assert.Equal(14.2, data.PageData[0].MarginX, 1);
-                Assert.Contains("page1.DNT=" + data.PageData[0].MarginX + ",-2", File.ReadAllLines(w.Files.File("CalibrationList.hcl")));
-
-                // A pen file without a calibration of its own reads the saved defaults back.
-                w.Menu("XMnuOpenDNTFile", Window.Choose(page3));
-                Assert.Equal(1.5f, w.Child<XFrmList>().LORRALORData.PageData[0].MarginX);
-                Assert.Equal(-2f, w.Child<XFrmList>().LORRALORData.PageData[0].MarginY);
+                Assert.Contains("page3.DNT=" + data.PageData[0].MarginX + ",-2", File.ReadAllLines(w.Files.File("CalibrationList.hcl")));
+                w.Menu("XMnuExit");
+                Assert.False(w.Main.Visible);
             }
         }
 
@@ -323,7 +327,11 @@ namespace CallaVia.Tests
                 Assert.Equal("Mark|Number|Sign", Column(list, "XColItemName"));
                 w.Raise(grid, "OnColumnHeaderMouseClick", header);
                 Assert.Equal("Sign|Number|Mark", Column(list, "XColItemName"));
-                Window.Item(grid.Columns[0].HeaderCell.ContextMenuStrip.Items, "XMnuShowItemOption").PerformClick();
+                // A right click on a header opens the menu of columns to show.
+                ContextMenuStrip menu = grid.Columns[0].HeaderCell.ContextMenuStrip;
+                w.Raise(grid, "OnColumnHeaderMouseClick", new DataGridViewCellMouseEventArgs(1, -1, 5, 5, new MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0)));
+                Assert.True(menu.Visible);
+                Window.Item(menu.Items, "XMnuShowItemOption").PerformClick();
                 Assert.False(grid.Columns["XColItemOption"].Visible);
 
                 w.Perform(list.Close);

@@ -1409,6 +1409,9 @@ namespace CALLAVIA
 			// them.
 			LORRALORData.PageData[PageIndex].MarginX += e.Horizontal;
             LORRALORData.PageData[PageIndex].MarginY += e.Vertical;
+            // As with the dialog, calibration alone does not count as an unsaved change.
+            OldLORRALORData.PageData[PageIndex].MarginX = LORRALORData.PageData[PageIndex].MarginX;
+            OldLORRALORData.PageData[PageIndex].MarginY = LORRALORData.PageData[PageIndex].MarginY;
             string FileName = LORRALORData.PageData[PageIndex].DNTFileName;
 			SizeF theValue = new SizeF(LORRALORData.PageData[PageIndex].MarginX,
 				LORRALORData.PageData[PageIndex].MarginY);

@@ -2031,6 +2031,9 @@ namespace LORRALOR.COMMON
             // A right click on a header opens the context menu instead of sorting.
             if (e.Button == System.Windows.Forms.MouseButtons.Right)
             {
+                // Mono's grid does not open a header cell's context menu itself.
+                if (Environment.OSVersion.Platform == PlatformID.Unix)
+                    XMnuContext.Show(Cursor.Position);
                 return;
             }
             string colName = XLstItemData.Columns[e.ColumnIndex].Name;
