@@ -1,5 +1,6 @@
 using System;
 using System.Collections.Generic;
+using System.Drawing;
 using System.IO;
 using System.Linq;
 using System.Text;
@@ -48,6 +49,14 @@ namespace CallaVia.Tests
         static string ImagePage(Window w)
         {
             return Window.Find<ToolStrip>(w.Child<XFrmImage>(), "XPnlMovePage").Items["XLblPage"].Text;
+        }
+
+        static string Registry(string key, string name)
+        {
+            using (Microsoft.Win32.RegistryKey settings = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(@"SOFTWARE\LORRALOR2\" + key))
+            {
+                return Convert.ToString(settings.GetValue(name));
+            }
         }
 
         [Fact]
@@ -175,14 +184,6 @@ namespace CallaVia.Tests
             }
         }
 
-        static string Registry(string key, string name)
-        {
-            using (Microsoft.Win32.RegistryKey settings = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(@"SOFTWARE\LORRALOR2\" + key))
-            {
-                return Convert.ToString(settings.GetValue(name));
-            }
-        }
-
         [Fact]
         public void ExportCsvToANewFileThenAppend()
         {
@@ -205,7 +206,7 @@ namespace CallaVia.Tests
                 Assert.Equal(rows.Concat(rows.Skip(1)), File.ReadAllLines(csv, Encoding.GetEncoding("shift_jis")));
             }
         }
-    
+
         [Fact]
         public void SummaryWindowShowsTheTemplate()
         {
@@ -244,13 +245,13 @@ namespace CallaVia.Tests
                 // (Sign, 200 mm from the left) is framed red in the image, at 96 dpi.
                 w.Click(image.PDFControl, MouseButtons.Left, 400, 60);
                 Assert.Equal(new[] { 1 }, grid.SelectedRows.Cast<DataGridViewRow>().Select(r => r.Index));
-                System.Drawing.Rectangle cell = grid.GetCellDisplayRectangle(0, 2, false);
+                Rectangle cell = grid.GetCellDisplayRectangle(0, 2, false);
                 w.Click(grid, MouseButtons.Left, cell.X + 5, cell.Y + 5);
-                using (System.Drawing.Bitmap page = new System.Drawing.Bitmap(image.PDFControl.Width, image.PDFControl.Height))
+                using (Bitmap page = new Bitmap(image.PDFControl.Width, image.PDFControl.Height))
                 {
-                    image.PDFControl.DrawToBitmap(page, new System.Drawing.Rectangle(System.Drawing.Point.Empty, page.Size));
-                    Assert.Equal(System.Drawing.Color.Red.ToArgb(), page.GetPixel(756, 100).ToArgb());
-                    Assert.NotEqual(System.Drawing.Color.Red.ToArgb(), page.GetPixel(378, 100).ToArgb());
+                    image.PDFControl.DrawToBitmap(page, new Rectangle(Point.Empty, page.Size));
+                    Assert.Equal(Color.Red.ToArgb(), page.GetPixel(756, 100).ToArgb());
+                    Assert.NotEqual(Color.Red.ToArgb(), page.GetPixel(378, 100).ToArgb());
                 }
             }
         }
@@ -335,9 +336,9 @@ namespace CallaVia.Tests
                 Assert.False(grid.Columns["XColItemOption"].Visible);
 
                 w.Perform(list.Close);
-                Assert.Equal("Descending", Registry(@"CALLAVIA", "AttributeFormSortOrder"));
-                Assert.Equal("ItemName", Registry(@"CALLAVIA", "AttributeFormSortKey"));
-                Assert.Equal("False", Registry(@"CALLAVIA", "AttributeFormShowItemOption"));
+                Assert.Equal("Descending", Registry("CALLAVIA", "AttributeFormSortOrder"));
+                Assert.Equal("ItemName", Registry("CALLAVIA", "AttributeFormSortKey"));
+                Assert.Equal("False", Registry("CALLAVIA", "AttributeFormShowItemOption"));
 
                 // The list opened again keeps them.
                 w.Menu("XMnuDispListWindow");
@@ -356,7 +357,7 @@ namespace CallaVia.Tests
                 w.Start(f[0], f[1], f[2]);
                 XFrmList list = w.Child<XFrmList>();
                 TabControl tabs = Window.Find<TabControl>(list, "XTabPage");
-                System.Drawing.Rectangle tab = tabs.GetTabRect(1);
+                Rectangle tab = tabs.GetTabRect(1);
                 Action<Form> summary = d =>
                 {
                     Window.Find<TextBox>(d, "XTxtPageSummary").Text = "second sheet";
@@ -407,12 +408,12 @@ namespace CallaVia.Tests
                 string[] f = Pages(w);
                 w.Start(f[0], f[1]);
                 w.Menu("XMnuConvertAll", Yes, Ok);
-                w.Main.Size = new System.Drawing.Size(700, 500);
+                w.Main.Size = new Size(700, 500);
 
                 w.Menu("XMnuExit", No);
                 Assert.True(w.Main.Visible);
                 w.Menu("XMnuExit", Yes);
-                Assert.True(w.Main.IsDisposed || !w.Main.Visible);
+                Assert.False(w.Main.Visible);
                 Assert.Equal("700", Registry("CALLAVIA", "WindowSizeWidth"));
                 Assert.Equal("500", Registry("CALLAVIA", "WindowSizeHeight"));
             }
