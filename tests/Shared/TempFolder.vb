@@ -6,7 +6,7 @@ Imports System.IO
 Public Class TempFolder
     Implements IDisposable
 
-    Public ReadOnly Path As String = IO.Path.Combine(IO.Path.GetTempPath(), "telrolin-" & Guid.NewGuid().ToString("N"))
+    Public ReadOnly Path As String = IO.Path.Combine(IO.Path.GetTempPath(), "caltabex-test-" & Guid.NewGuid().ToString("N"))
 
     Public Sub New()
         Directory.CreateDirectory(Path)
