@@ -519,7 +519,7 @@ errExit:
                     fpList_Sheet1.SetValue(lngRow, 3, .ColNum)
                     fpList_Sheet1.SetValue(lngRow, 4, .ColHeader)
                     ' Only a SumData of 1 shows as checked; any other value shows as unchecked.
-                    fpList_Sheet1.SetValue(lngRow, 5, IIf(.SumData = 1, True, False))
+                    fpList_Sheet1.SetValue(lngRow, 5, IIf(.SumData = 1, 1, 0))
                     fpList_Sheet1.SetValue(lngRow, 6, .Comments)
                     fpList_Sheet1.SetValue(lngRow, 7, .ExcelRange)
                     fpList_Sheet1.SetValue(lngRow, 8, .PrintComment)

@@ -14,7 +14,7 @@ Partial Public Class frmDntManager
 
 #Region " フォームイベント "
     '***************************************************************************'
-    Private Sub frmDntManager_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub frmDntManager_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Any failing init step is skipped and the form still opens, so a missing list or combo
         ' setup shows up only as empty controls.
         On Error Resume Next

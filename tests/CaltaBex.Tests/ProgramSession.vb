@@ -28,6 +28,7 @@ Public NotInheritable Class ProgramSession
     Private ReadOnly mUnexpected As New List(Of String)
     Private WithEvents mTimer As New Timer With {.Interval = 50}
     Private mAnswered As Form
+    Private ReadOnly mAnswering As New List(Of Form)
 
     Public Sub New()
         For Each p As String In {Path.GetDirectoryName(AppPath), AppPath, Path.Combine(AppPath, "LORRALOR_Axis"), Path.Combine(AppPath, "LORRALOR_Form")}
@@ -70,7 +71,7 @@ Public NotInheritable Class ProgramSession
         Next
         action()
         Pump()
-        Assert.Empty(mUnexpected)
+        Assert.True(mUnexpected.Count = 0, String.Join(vbLf, mUnexpected)) 'DEBUG
         Assert.True(mAnswers.Count = 0, mAnswers.Count & " dialog(s) did not open")
     End Sub
 
@@ -141,12 +142,24 @@ Public NotInheritable Class ProgramSession
     Private Sub Answer(ByVal sender As Object, ByVal e As EventArgs) Handles mTimer.Tick
         ' A dialog's form may be shown again for the next question: it is new once it was hidden.
         If mAnswered IsNot Nothing AndAlso Not mAnswered.Visible Then mAnswered = Nothing
-        Dim dialog As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Modal AndAlso f.Visible AndAlso f IsNot mAnswered)
+        ' A dialog whose answer still runs (and opens dialogs of its own) is not asked again.
+        Dim dialog As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Modal AndAlso f.Visible AndAlso f IsNot mAnswered AndAlso Not mAnswering.Contains(f))
         If dialog Is Nothing Then Return
         mAnswered = dialog
         If mAnswers.Count > 0 Then
-            ' Later, so that a dialog opened by the answer gets its own.
-            dialog.BeginInvoke(mAnswers.Dequeue(), dialog)
+            ' Later, so that a dialog opened by the answer gets its own; a failing answer cancels its dialog.
+            Dim answer As Action(Of Form) = mAnswers.Dequeue()
+            dialog.BeginInvoke(New Action(Sub()
+                                              mAnswering.Add(dialog)
+                                              Try
+                                                  answer(dialog)
+                                              Catch ex As Exception
+                                                  mUnexpected.Add(ex.ToString())
+                                                  If dialog.Visible Then dialog.DialogResult = DialogResult.Cancel
+                                              Finally
+                                                  mAnswering.Remove(dialog)
+                                              End Try
+                                          End Sub))
         Else
             mUnexpected.Add(TextOf(dialog))
             dialog.DialogResult = DialogResult.Cancel
