@@ -473,7 +473,7 @@ errExit:
                         txtCsvFileName.Text = .CsvFileName
                         ' Always shows the fixed application folder, not the stored
                         ' CsvOutputFolder.
-                        lblBaseFolder.Text = gobjInfo.AppDefaultPath & "\LORRALOR_Form\Csv_form"
+                        lblBaseFolder.Text = gobjInfo.AppDefaultPath & "\LORRALOR_Form\Csv_Form"
                         txtLinkCode.Text = .LinkCode
                         txtExcelFile.Text = .ExcelPrintFormatFile
                     End With

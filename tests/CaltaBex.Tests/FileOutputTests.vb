@@ -71,6 +71,34 @@ Public Class FileOutputTests
         Return csvAtID
     End Function
 
+    ''' <summary>A converted record of a template, imported from CallaVia's CSV (header and one row) with a pen file.</summary>
+    Private Shared Sub NewRecord(ByVal session As ProgramSession, ByVal repAtID As Long, ByVal code As String, ByVal header As String, ByVal values As String)
+        Dim db As DalvaTec.clsZalviNixDB = modCommonRef.gobjRMData
+        Dim table As String = "tbl_RepData_" & repAtID
+        Dim csv As String = session.Tmp.File(Format(Today, "yyyyMMdd") & "_1_sato_" & code & "_1.csv")
+        File.WriteAllText(csv, header & vbCrLf & values & vbCrLf, SJis)
+        Assert.Equal(12, db.RepFields.Find("", CStr(repAtID)))
+        Dim atNo As Long
+        Assert.Equal(1, db.RepDatas.GetFileInport(db.RepFields, table, repAtID, code, csv, db.SysLogs, 1, PenFiles.Dnt(session.Tmp.File(code & values & ".dnt"), {100.0F, 100.0F}), atNo))
+    End Sub
+
+    ''' <summary>Maps a template field to an output column (the part order 1).</summary>
+    Private Shared Sub Map(ByVal repAtID As Long, ByVal field As String, ByVal csvAtID As Long, ByVal column As Integer)
+        Dim db As DalvaTec.clsZalviNixDB = modCommonRef.gobjRMData
+        db.RepToCsvDatas.DeleteAllCollection()
+        Dim map As DalvaTec.clsRepToCsvData = db.RepToCsvDatas.Add("1")
+        map.RepAtID = repAtID : map.FIndexNo = CInt(field.Substring(2)) + 10 : map.FieldName = field : map.LinkTableID = csvAtID : map.LinkFieldNo = column : map.LinkOrderNo = 1
+        Assert.Equal(1, db.RepToCsvDatas.Update(""))
+    End Sub
+
+    ''' <summary>A click (or double click) on the focused row of a list, as the mouse gives it.</summary>
+    Private Shared Sub ClickRow(ByVal list As ListView, ByVal row As Integer, Optional ByVal twice As Boolean = False)
+        list.Items(row).Focused = True
+        list.Items(row).Selected = True
+        Dim onClick As String = If(twice, "OnMouseDoubleClick", "OnMouseClick")
+        GetType(Control).GetMethod(onClick, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(list, {New MouseEventArgs(MouseButtons.Left, If(twice, 2, 1), 5, 5, 0)})
+    End Sub
+
     ''' <summary>Selects rows of a grid as a mouse drag over them does.</summary>
     Private Shared Sub SelectRows(ByVal spread As FarPoint.Win.Spread.FpSpread, ByVal first As Integer, ByVal last As Integer)
         Dim grid As DataGridView = CType(spread.Controls(0), DataGridView)
@@ -110,6 +138,7 @@ Public Class FileOutputTests
                         Sub(f As Form)
                             Dim a As frmCsvAttend = CType(f, frmCsvAttend)
                             Assert.Equal("C01", a.txtCsvCode.Text)
+                            Assert.True(Directory.Exists(a.lblBaseFolder.Text), a.lblBaseFolder.Text)
                             Assert.Equal(3, a.fpList_Sheet1.RowCount)
                             Assert.Equal("Qty", a.fpList_Sheet1.GetValue(1, 4))
                             session.Click(a.cmdSelectChange)
@@ -210,6 +239,60 @@ Public Class FileOutputTests
             Dim maps As DalvaTec.clsRepToCsvDatas = modCommonRef.gobjRMData.RepToCsvDatas
             Assert.Equal(3, maps.Find("", "", "", "", CStr(csvAtID), False))
             Assert.Equal({daily & ":F_1:1:1", daily & ":F_2:3:2", weekly & ":F_1:2:1"}, maps.Cast(Of DalvaTec.clsRepToCsvData)().Select(Function(x) x.RepAtID & ":" & x.FieldName & ":" & x.LinkFieldNo & ":" & x.LinkOrderNo).OrderBy(Function(x) x))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RecordsOfTwoTemplatesAreMergedAndExportedFromTheMainWindow()
+        Using session As New ProgramSession
+            session.Start()
+            Dim daily As Long = NewTemplate("101", "Daily", "F_1:4:Name", "F_2:1:Group")
+            Dim weekly As Long = NewTemplate("102", "Weekly", "F_1:1:Qty", "F_2:1:Group")
+            NewRecord(session, daily, "101", "Name,Group", "Apple,7")
+            NewRecord(session, daily, "101", "Name,Group", "Pear,8")
+            NewRecord(session, weekly, "102", "Qty,Group", "12,7")
+            Dim csvAtID As Long = NewDefinition("C01", "Name", "Qty", "Group")
+            Map(daily, "F_1", csvAtID, 1)
+            Map(weekly, "F_1", csvAtID, 2)
+            Map(daily, "F_2", csvAtID, 3)
+            Dim exported As String = session.Tmp.File("merged.csv")
+            session.Click(session.Main.mnuViewMix,
+                Sub(f As Form)
+                    Dim d As frmDataAttendToCsv = CType(f, frmDataAttendToCsv)
+                    Try
+                        d.cboCsvTitle.SelectedIndex = 1
+                        session.Click(d.cmdSetRepField)
+                        Assert.Equal({"101:Daily", "102:Weekly"}, d.TabControl1.TabPages.Cast(Of TabPage)().Select(Function(p) p.Text))
+                        Assert.Equal({"Name", "Qty", "Group"}, Enumerable.Range(0, 3).Select(Function(c) d.fpData_Sheet1.Columns(c).Label))
+                        Dim pear As ListView = CType(d.TabControl1.TabPages(0).Controls(0), ListView)
+                        Assert.Equal({"1", "2"}, pear.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text))
+                        ' One by one: Daily's second record.
+                        ClickRow(pear, 1)
+                        session.Click(d.cmdSelectData)
+                        Assert.Equal("1,101,Daily,2,sato", String.Join(",", d.lstMix.Items(0).SubItems.Cast(Of ListViewItem.ListViewSubItem)().Take(5).Select(Function(i) i.Text)))
+                        session.Click(d.cmdClear)
+                        Assert.Equal(0, d.lstMix.Items.Count)
+                        ' By page group 7: Daily 1 and Weekly 1 replace the choice.
+                        Assert.Equal({"7,1,1", "8,2,"}, d.lstRecordNos.Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(1).Text & "," & i.SubItems(2).Text & "," & If(i.SubItems.Count > 3, i.SubItems(3).Text, "")))
+                        ClickRow(d.lstRecordNos, 0)
+                        session.Click(d.cmdSelectDataRecNo, ProgramSession.Press(DialogResult.Yes))
+                        Assert.Equal({"101:1", "102:1"}, d.lstMix.Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(1).Text & ":" & i.SubItems(3).Text))
+                        session.Click(d.cmdMix)
+                        Assert.Equal({"Apple", "12", "7"}, Enumerable.Range(0, 3).Select(Function(r) CStr(d.FpCsvData_Sheet1.GetValue(r, 0))))
+                        session.Click(d.tlsCsvExport, ProgramSession.Choose(exported), ProgramSession.Press(DialogResult.OK))
+                        ' A double click opens the record in the record editor.
+                        Dim weeklyList As ListView = CType(d.TabControl1.TabPages(1).Controls(0), ListView)
+                        session.Perform(Sub() ClickRow(weeklyList, 0, True),
+                            Sub(c As Form)
+                                Assert.Equal({"1", "12"}, {CStr(CType(c, frmConvData).FpSpread1_Sheet1.GetValue(0, 0)), CStr(CType(c, frmConvData).FpSpread1_Sheet1.GetValue(10, 0))})
+                                c.Close()
+                            End Sub)
+                        Assert.True(d.Visible)
+                    Finally
+                        d.Close()
+                    End Try
+                End Sub)
+            Assert.Equal("Name,Qty,Group" & vbCr & "Apple,12,7" & vbCr, File.ReadAllText(exported, SJis))
         End Using
     End Sub
 

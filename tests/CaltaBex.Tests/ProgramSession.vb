@@ -71,7 +71,7 @@ Public NotInheritable Class ProgramSession
         Next
         action()
         Pump()
-        Assert.True(mUnexpected.Count = 0, String.Join(vbLf, mUnexpected)) 'DEBUG
+        Assert.Empty(mUnexpected)
         Assert.True(mAnswers.Count = 0, mAnswers.Count & " dialog(s) did not open")
     End Sub
 
