@@ -264,10 +264,10 @@ Public Class FileOutputTests
                         session.Click(d.cmdSetRepField)
                         Assert.Equal({"101:Daily", "102:Weekly"}, d.TabControl1.TabPages.Cast(Of TabPage)().Select(Function(p) p.Text))
                         Assert.Equal({"Name", "Qty", "Group"}, Enumerable.Range(0, 3).Select(Function(c) d.fpData_Sheet1.Columns(c).Label))
-                        Dim pear As ListView = CType(d.TabControl1.TabPages(0).Controls(0), ListView)
-                        Assert.Equal({"1", "2"}, pear.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text))
+                        Dim dailyList As ListView = CType(d.TabControl1.TabPages(0).Controls(0), ListView)
+                        Assert.Equal({"1", "2"}, dailyList.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text))
                         ' One by one: Daily's second record.
-                        ClickRow(pear, 1)
+                        ClickRow(dailyList, 1)
                         session.Click(d.cmdSelectData)
                         Assert.Equal("1,101,Daily,2,sato", String.Join(",", d.lstMix.Items(0).SubItems.Cast(Of ListViewItem.ListViewSubItem)().Take(5).Select(Function(i) i.Text)))
                         session.Click(d.cmdClear)
