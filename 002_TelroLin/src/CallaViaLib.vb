@@ -29,7 +29,10 @@ Public Class CallaViaLib
     Public Sub New()
         ' このライブラリは CaltaBex.exe と同じフォルダに置かれる。
         mstrCallaViaExeFile = Path.Combine(Path.GetDirectoryName(New Uri(GetType(CallaViaLib).Assembly.CodeBase).LocalPath), "CallaVia.exe")
-        mobjRepDatas.LoadXml(mstrAppDefaultPath & "\RepCnf.xml")
+        ' まだ保存されていなければ、インストールされた既定の基準設定（LORRALOR_Axis\RepCnf.xml）を読む。
+        If mobjRepDatas.LoadXml(mstrAppDefaultPath & "\RepCnf.xml") < 0 Then
+            mobjRepDatas.LoadXml(Path.Combine(Path.GetDirectoryName(mstrCallaViaExeFile), "LORRALOR_Axis", "RepCnf.xml"))
+        End If
     End Sub
 
     ''' <summary>CallaVia.exe のパス（既定はこのプログラムと同じフォルダ）</summary>

@@ -383,6 +383,9 @@ Public Class frmDntViewer
     Private Sub mnuFileSave_Click(sender As System.Object, e As System.EventArgs) Handles mnuFileSave.Click
         sbSaveImage()
     End Sub
+    Private Sub mnuFileExit_Click(sender As System.Object, e As System.EventArgs) Handles mnuFileExit.Click
+        Me.Close()
+    End Sub
     Private Sub tlsXAxisDef_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles tlsXAxisDef.KeyDown
         If e.KeyCode = Keys.Enter Then
             ' Text that is not numeric reverts to the last accepted offset before redrawing.

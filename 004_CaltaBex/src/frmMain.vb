@@ -84,7 +84,8 @@ Public Class frmMain
 
         mstrDrivePath = strFilePath
 
-        If lstFile.Items.Count > 0 And intCnt > 0 Then
+        ' Recognition moves the recognised rows to lstTargetFile, so rows in either list count.
+        If lstFile.Items.Count + lstTargetFile.Items.Count > 0 And intCnt > 0 Then
             Me.Visible = True
             Me.WindowState = FormWindowState.Normal
             Me.Activate()
@@ -94,7 +95,8 @@ Public Class frmMain
                 Dim strCheckMessage As String = ""
                 ' Errors inside the loop are skipped so one bad row does not stop the queueing.
                 On Error Resume Next
-                For Each objList In lstFile.Items
+                ' A copy of the rows: Mono's enumerator skips the row after one that moves out.
+                For Each objList In New ArrayList(lstFile.Items)
                     strRepID = objList.SubItems(4).Text
                     strCheckMessage = objList.SubItems(5).Text
                     If strRepID.Length > 0 Then
@@ -271,9 +273,9 @@ Public Class frmMain
             strWriteFile = strRenameFileName
 
             If IO.File.Exists(strFile) Then
-                ' Only errors show a dialog. A cancel there is ignored, and the copy then counts
-                ' as failed if the target is missing.
-                My.Computer.FileSystem.CopyFile(strFile, strWriteFile, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.UICancelOption.DoNothing)
+                ' The copy counts as failed if the target is missing. (The overload with the shell's
+                ' copy dialog finds no directory under Mono.)
+                My.Computer.FileSystem.CopyFile(strFile, strWriteFile)
                 If My.Computer.FileSystem.FileExists(strWriteFile) Then
                     blnError = False
                 End If
@@ -474,7 +476,9 @@ Public Class frmMain
         objLists.View = View.Details
         objLists.FullRowSelect = True
         objLists.GridLines = True
-        objLists.HotTracking = True
+        ' Not under Mono: its ListView keeps the hot row's index after that row leaves the list, and
+        ' the next mouse move then throws.
+        objLists.HotTracking = Environment.OSVersion.Platform <> PlatformID.Unix
         objLists.HideSelection = False
         objLists.CheckBoxes = False
 
@@ -535,7 +539,7 @@ Public Class frmMain
         Next
 
         If objFrm.ShowDialog = Windows.Forms.DialogResult.OK Then
-            For Each objList In lstFile.Items
+            For Each objList In New ArrayList(lstFile.Items)
                 If objList.Checked Then
                     objList.SubItems(4).Text = objFrm.RepID
                     objList.SubItems(5).Text = objFrm.RepName
@@ -930,7 +934,8 @@ Public Class frmMain
             Call Refresh()
             lngCnt = 0
 
-            For Each objList In lstTargetFile.Items
+            ' A copy of the rows: each converted row leaves the list, and Mono's enumerator would skip the next.
+            For Each objList In New ArrayList(lstTargetFile.Items)
                 lngResultID = -1
                 strReportFile = ""
                 strTargetImgFile = ""
@@ -1002,8 +1007,10 @@ Public Class frmMain
                             blnResult = False
                             blnTrance = False
 
-                            ' The CSV takes the temp copy's base name and goes to the temp folder.
-                            strCsvFile = strTempFolder & "\" & System.IO.Path.GetFileNameWithoutExtension(strDntFileName) & ".CSV"
+                            ' The CSV takes the temp copy's base name and goes to the temp folder. Its
+                            ' extension is spelled as fnCopyCsvAndImageFileToServer moves it, so that the
+                            ' moved file is found again below.
+                            strCsvFile = strTempFolder & "\" & System.IO.Path.GetFileNameWithoutExtension(strDntFileName) & ".csv"
 
 
                             strLorralorFile = gobjInfo.AppDefaultPath & "\LORRALOR_Form" & strLorralorFormFileName
@@ -1070,7 +1077,7 @@ Public Class frmMain
                                 objImage.fnDrawImage(dntFileLib1, 100, False, False)
                                 ' The JPEG takes the temp copy's base name and goes to the run
                                 ' folder.
-                                strJpgFile = strOutputPath & "\" & Path.GetFileNameWithoutExtension(strDntFileName) & ".JPG"
+                                strJpgFile = strOutputPath & "\" & Path.GetFileNameWithoutExtension(strDntFileName) & ".jpg"
                                 lngLogID = objImage.fnSaveImage(strJpgFile, 60, DntFileLib.modDntFileLib.enmImgFileType.enmJpg)
                                 dntFileLib1.ClearBuffer()
                                 dntFileLib1 = Nothing
@@ -1957,6 +1964,11 @@ Public Class frmMain
             With psi
                 ' 起動するファイルのパスを指定する 
                 .FileName = strHelpFile
+                ' Mono starts only programs this way; on Linux the PDF opens through the desktop's xdg-open.
+                If Environment.OSVersion.Platform = PlatformID.Unix Then
+                    .Arguments = """" & strHelpFile.Replace("\"c, IO.Path.DirectorySeparatorChar) & """"
+                    .FileName = "xdg-open"
+                End If
 
                 .CreateNoWindow = False
 
@@ -1966,11 +1978,11 @@ Public Class frmMain
 
             ps.StartInfo = psi
             ' The PDF opens through its file association. Start returns False when no new process
-            ' was started.
+            ' was started, and throws when there is no viewer to start.
             If Not ps.Start() Then
                 MessageBox.Show("起動に失敗しました。", "エラー", MessageBoxButtons.OK)
             End If
-        Catch ex As InvalidOperationException
+        Catch ex As Exception
             MessageBox.Show(ex.Message, "エラー", MessageBoxButtons.OK)
         End Try
 
@@ -2143,6 +2155,7 @@ Public Class frmMain
         If strRepID.Length = 0 Then Exit Sub
 
         sbListMove(lstFile.FocusedItem, lstTargetFile)
+        Call sbChangeButtonEnable()
     End Sub
 
 

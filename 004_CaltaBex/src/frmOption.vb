@@ -21,6 +21,7 @@ Public Class frmOption
         ' returned by gobjInfo.InfoStd and InfoWD.
         gobjInfo.SaveIni()
         Call sbSaveXmlAxis()
+        gobjCallaVia.CallaViaExeFile = txtCallaVia.Text
 
         ' NumericUpDown1 is hidden. It is still saved, so the value loaded from MaxFindCount goes
         ' back unchanged.

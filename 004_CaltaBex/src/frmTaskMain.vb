@@ -58,6 +58,11 @@ Public Class frmTaskMain
         NotifyIcon1.Visible = False
         gobjRMData.CloseDB()
         My.Settings.Save()
+        ' The windows are disposed while the display is still open: under Mono, Environment.Exit
+        ' finalizes their controls afterwards, and that fails without the display.
+        For Each objForm As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+            objForm.Dispose()
+        Next
     End Sub
 
     ''' <summary>

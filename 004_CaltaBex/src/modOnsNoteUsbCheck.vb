@@ -395,7 +395,9 @@ Public Module modOnsNoteUsbCheck
         objLists.View = View.Details
         objLists.FullRowSelect = True
         objLists.GridLines = True
-        objLists.HotTracking = True
+        ' Not under Mono: its ListView keeps the hot row's index after that row leaves the list, and
+        ' the next mouse move then throws.
+        objLists.HotTracking = Environment.OSVersion.Platform <> PlatformID.Unix
         objLists.HideSelection = False
         objLists.CheckBoxes = blnCheck
         Dim lngWidth As Long
@@ -857,7 +859,8 @@ Public Module modOnsNoteUsbCheck
 
         End If
 
-        For Each objItem In objLists.Items
+        ' A copy of the rows: Mono's enumerator skips the row after one that moves out.
+        For Each objItem In New ArrayList(objLists.Items)
             ' Lets the UI run between items so that an abort can set gblnGetFileProcessAbort.
             Application.DoEvents()
 
