@@ -6,11 +6,11 @@ Imports Xunit
 
 ''' <summary>
 ''' The program started as My.Application starts it (the default instance of frmTaskMain shown), on
-''' a settings section and folders of its own: the per-user VB settings of the assembly are put
-''' aside, the database and work folders point at a temp folder, and everything is put back on
-''' Dispose. The modal windows that an action opens get the answers given to Perform, in order; any
-''' other modal window is cancelled and fails the test, and so does an exception that the message
-''' loop would only print.
+''' a settings section and folders of its own: the per-user VB settings of the assembly and the
+''' axis settings file are put aside, the database and work folders point at a temp folder, and
+''' everything is put back on Dispose. The modal windows that an action opens get the answers
+''' given to Perform, in order; any other modal window is cancelled and fails the test, and so does
+''' an exception that the message loop would only print.
 ''' </summary>
 Public NotInheritable Class ProgramSession
     Implements IDisposable
@@ -20,19 +20,34 @@ Public NotInheritable Class ProgramSession
     Public ReadOnly Tmp As New TempFolder
     Public ReadOnly AppName As String = CaltaBex.My.MyProject.Application.Info.AssemblyName
     Public ReadOnly AppPath As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "Tegakitous", "DB")
+    Public ReadOnly AxisSettings As String = Path.Combine(AppPath, "RepCnf.xml")
     Public Main As frmMain
 
     Private ReadOnly mSaved As New Dictionary(Of String, String(,))
     Private ReadOnly mMadeFolders As New List(Of String)
+    Private mSavedAxisSettings As Byte()
     Private ReadOnly mAnswers As New Queue(Of Action(Of Form))
     Private ReadOnly mUnexpected As New List(Of String)
     Private WithEvents mTimer As New Timer With {.Interval = 50}
     Private mAnswered As Form
 
     Public Sub New()
-        For Each p As String In {Path.GetDirectoryName(AppPath), AppPath, Path.Combine(AppPath, "LORRALOR_Axis"), Path.Combine(AppPath, "LORRALOR_Form")}
+        For Each p As String In {Path.GetDirectoryName(AppPath), AppPath, Path.Combine(AppPath, "LORRALOR_Axis"), Path.Combine(AppPath, "LORRALOR_Form"), Path.Combine(AppPath, "BeforeTemp")}
             If Not Directory.Exists(p) Then mMadeFolders.Insert(0, p)
         Next
+        ' A first start copies the axis and memo forms installed beside the program; under the test
+        ' runner the program's folder is the runner's, so the session installs them the same way.
+        Dim installed As String = Path.Combine(Path.GetDirectoryName(New Uri(GetType(frmMain).Assembly.CodeBase).LocalPath), "LORRALOR_Axis")
+        For Each folder As String() In {({"LORRALOR_Axis", "A"}), ({"LORRALOR_Form", "Memo"})}
+            If Not Directory.Exists(Path.Combine(AppPath, folder(0))) Then
+                Directory.CreateDirectory(Path.Combine(AppPath, folder(0)))
+                For Each f As String In Directory.GetFiles(installed, folder(1) & "*")
+                    File.Copy(f, Path.Combine(AppPath, folder(0), Path.GetFileName(f)))
+                Next
+            End If
+        Next
+        ' The axis settings are put aside too: without them the installed ones are read.
+        If File.Exists(AxisSettings) Then mSavedAxisSettings = File.ReadAllBytes(AxisSettings) : File.Delete(AxisSettings)
         For Each sec As String In Sections
             mSaved(sec) = CType(GetAllSettings(AppName, sec), String(,))
         Next
@@ -168,6 +183,8 @@ Public NotInheritable Class ProgramSession
         For Each p As String In mMadeFolders
             If Directory.Exists(p) Then Directory.Delete(p, True)
         Next
+        If File.Exists(AxisSettings) Then File.Delete(AxisSettings)
+        If mSavedAxisSettings IsNot Nothing Then File.WriteAllBytes(AxisSettings, mSavedAxisSettings)
         Tmp.Dispose()
     End Sub
 
