@@ -36,7 +36,7 @@ Public NotInheritable Class ProgramSession
             If Not Directory.Exists(p) Then mMadeFolders.Insert(0, p)
         Next
         ' A first start copies the axis and memo forms installed beside the program; under the test
-        ' runner the program's folder is the runner's, so the session installs them the same way.
+        ' runner My.Application's folder is not CaltaBex's, so the session installs them the same way.
         Dim installed As String = Path.Combine(Path.GetDirectoryName(New Uri(GetType(frmMain).Assembly.CodeBase).LocalPath), "LORRALOR_Axis")
         For Each folder As String() In {({"LORRALOR_Axis", "A"}), ({"LORRALOR_Form", "Memo"})}
             If Not Directory.Exists(Path.Combine(AppPath, folder(0))) Then
