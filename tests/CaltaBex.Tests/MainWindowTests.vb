@@ -247,9 +247,16 @@ Public Class MainWindowTests
                                               v.mnuFileExit.PerformClick()
                                           End Sub
             main.lstTargetFile.FocusedItem = main.lstTargetFile.Items(0)
-
-            session.Perform(Sub() Raise(main.lstTargetFile, "OnMouseDoubleClick", New MouseEventArgs(MouseButtons.Left, 2, 5, 5, 0)),
-                            view, SaveAs(jpg), ProgramSession.Press(DialogResult.OK))
+            ' The save dialog starts in the Desktop folder, which Mono's dialog refuses while it is missing.
+            Dim desktop As String = Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory)
+            Dim madeDesktop As Boolean = Not Directory.Exists(desktop)
+            Directory.CreateDirectory(desktop)
+            Try
+                session.Perform(Sub() Raise(main.lstTargetFile, "OnMouseDoubleClick", New MouseEventArgs(MouseButtons.Left, 2, 5, 5, 0)),
+                                view, SaveAs(jpg), ProgramSession.Press(DialogResult.OK))
+            Finally
+                If madeDesktop Then Directory.Delete(desktop, True)
+            End Try
 
             Assert.Equal("4.0", main.lstTargetFile.Items(0).SubItems(6).Text)
             Using img As Drawing.Image = Drawing.Image.FromFile(jpg)
