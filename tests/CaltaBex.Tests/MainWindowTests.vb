@@ -322,6 +322,34 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Public Sub APackRegistersItsTemplatesOnceTheEditionAllowsIt()
+        Using session As New ProgramSession
+            ' The edition a key would store (form DB); the test sets it itself, no key is made.
+            SaveSetting(session.AppName, "STD_SEC", "ProgramMode", "1")
+            Dim main As frmMain = session.Start()
+            Dim pack As String = session.Tmp.File("TemplatePack.PAK")
+            File.WriteAllLines(pack, {"Pack", "205,1,\table.csv,\fields.csv"})
+            File.WriteAllLines(session.Tmp.File("table.csv"), {"RepID,Code,Name", "205,205,Visit,tbl_Old,\visit.Lorralor,,,,4,0,0,0,,,,,,7,0,"})
+            File.WriteAllLines(session.Tmp.File("fields.csv"), {"Rep,No,Name,Type,Col,Header"}.Concat(
+                FixedFields.Select(Function(f, i) "7," & (i + 1) & "," & f.Replace(":", ",") & ",0," & f.Split(":"c)(0))).Concat({"7,11,F_1_1_T_20,4,20,Visitor"}))
+            Dim message As String = ""
+            Dim about As Action(Of Form) = Sub(f) session.Perform(Sub() CType(f, frmSplashScreen).cmdAddPack.PerformClick(),
+                                                   ProgramSession.Press(DialogResult.Yes), ProgramSession.Choose(pack),
+                                                   Sub(m)
+                                                       message = ProgramSession.TextOf(m)
+                                                       ProgramSession.Press(DialogResult.OK)(m)
+                                                       CType(f, frmSplashScreen).cmdOK.PerformClick()
+                                                   End Sub)
+
+            session.Click(main.mnuVer, about)
+
+            Assert.Contains("追加パックを導入しました", message)
+            Assert.Equal(1, modCommonRef.gobjRMData.RepLists.Find("", "205"))
+            Assert.Equal(11, modCommonRef.gobjRMData.RepFields.Find("", CStr(modCommonRef.gobjRMData.RepLists(1).RepAtID)))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub HelpHandsTheManualToTheDesktopViewer()
         Using session As New ProgramSession
             Dim main As frmMain = session.Start()
