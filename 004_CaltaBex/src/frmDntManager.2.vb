@@ -14,7 +14,7 @@ Partial Public Class frmDntManager
 
 #Region " フォームイベント "
     '***************************************************************************'
-    Private Sub frmDntManager_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub frmDntManager_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Any failing init step is skipped and the form still opens, so a missing list or combo
         ' setup shows up only as empty controls.
         On Error Resume Next
@@ -326,7 +326,7 @@ Partial Public Class frmDntManager
                 If lstLog.FocusedItem Is Nothing Then
                     Exit Sub
                 End If
-                lngDntId = Val(lstLog.FocusedItem.Text)
+                lngDntId = Val(lstLog.FocusedItem.Tag)
 
                 lret = fnShowDntView(lngDntId)
 
@@ -528,6 +528,7 @@ Partial Public Class frmDntManager
 
                 lstData1 = lstLog.Items.Add(CStr(lstLog.Items.Count + 1))
                 lstData1.Text = Format(objInfo.UpLoadDate, "yyyy/MM/dd HH:mm:ss")
+                lstData1.Tag = objInfo.AtNo
                 lstData1.SubItems.Add(objInfo.userid)
                 lstData1.SubItems.Add(objInfo.username)
                 lstData1.SubItems.Add(objInfo.RepID)

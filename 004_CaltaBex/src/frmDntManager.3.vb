@@ -37,8 +37,8 @@ Partial Public Class frmDntManager
         Try
             lngRC = gobjRMData.RepUpLoads.Find(lngUpID, "", "", "", "", "", "", "", "")
             For Each objUpLog In gobjRMData.RepUpLoads
-                ' Only the first record whose LogAtNo equals lngUpID is used.
-                If CDbl(objUpLog.LogAtNo) = lngUpID Then
+                ' Only the first record whose AtNo equals lngUpID is used.
+                If CDbl(objUpLog.AtNo) = lngUpID Then
                     strI = objUpLog.ImgFileName
                     strD = objUpLog.DntFileName
                     blnFoundDnt = True
@@ -70,6 +70,13 @@ Partial Public Class frmDntManager
             frmView.CsvFileName = ""
             frmView.DntFileName = strDntFile
             frmView.ImgFileName = strImgFile
+            ' The record shown is the one imported with this upload, in its template's table.
+            lngRC = gobjRMData.RepLists.Find("", objUpLog.RepID, "", "", "", "")
+            For Each objRep As DalvaTec.clsRepList In gobjRMData.RepLists
+                lngRC = gobjRMData.RepFields.Find("", CStr(objRep.RepAtID), "", "", "", False)
+                lngRC = gobjRMData.RepDatas.FindFromUpLog(gobjRMData.RepFields, objRep.RepTableName, lngUpID, frmView.DataAtNo)
+            Next
+            frmView.RepID = objUpLog.RepID
 
             frmView.ShowDialog()
 
@@ -91,7 +98,7 @@ Partial Public Class frmDntManager
                 If lngTiffRatio = 0 Then
                     lngTiffRatio = 100
                 End If
-                mimgTiff = Image.FromFile(strTiffFile)
+                mimgTiff = Image.FromFile(strTiffFile.Replace("\"c, System.IO.Path.DirectorySeparatorChar))
                 Dim objFI As New System.IO.FileInfo(strTiffFile)
                 Dim lngLen As Long = objFI.Length
                 ' Size in KB, rounded to even on the Long assignment. 1536 bytes gives 1.5, stored

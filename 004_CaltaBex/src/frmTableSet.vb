@@ -1059,7 +1059,7 @@ sbLoadReportList_Exit:
 
         For intRow = 10 To Me.FpSpread1.ActiveSheet.RowCount - 1
             intBuf = Me.FpSpread1.ActiveSheet.Cells(intRow, 6).Value
-            Me.FpSpread1.ActiveSheet.Cells(intRow, 6).Value = IIf(intBuf = 1, 0, 1)
+            Me.FpSpread1.ActiveSheet.Cells(intRow, 6).Value = IIf(intBuf <> 0, 0, 1)
         Next
 
     End Sub
@@ -1526,7 +1526,7 @@ fnUploadLorralorFile_Exit:
 
         For intRow = 10 To Me.FpSpread1.ActiveSheet.RowCount - 1
             intBuf = Me.FpSpread1.ActiveSheet.Cells(intRow, 7).Value
-            Me.FpSpread1.ActiveSheet.Cells(intRow, 7).Value = IIf(intBuf = 1, 0, 1)
+            Me.FpSpread1.ActiveSheet.Cells(intRow, 7).Value = IIf(intBuf <> 0, 0, 1)
         Next
 
     End Sub
@@ -1575,7 +1575,7 @@ fnUploadLorralorFile_Exit:
 
         For intRow = 10 To Me.FpSpread1.ActiveSheet.RowCount - 1
             intBuf = Me.FpSpread1.ActiveSheet.Cells(intRow, 5).Value
-            Me.FpSpread1.ActiveSheet.Cells(intRow, 5).Value = IIf(intBuf = 1, 0, 1)
+            Me.FpSpread1.ActiveSheet.Cells(intRow, 5).Value = IIf(intBuf <> 0, 0, 1)
         Next
     End Sub
 

@@ -10,7 +10,7 @@ Imports Xunit
 ''' aside, the database and work folders point at a temp folder, and everything is put back on
 ''' Dispose. The modal windows that an action opens get the answers given to Perform, in order; any
 ''' other modal window is cancelled and fails the test, and so does an exception that the message
-''' loop would only print.
+''' loop would only print or that an answer throws.
 ''' </summary>
 Public NotInheritable Class ProgramSession
     Implements IDisposable
@@ -28,6 +28,7 @@ Public NotInheritable Class ProgramSession
     Private ReadOnly mUnexpected As New List(Of String)
     Private WithEvents mTimer As New Timer With {.Interval = 50}
     Private mAnswered As Form
+    Private ReadOnly mAnswering As New List(Of Form)
 
     Public Sub New()
         For Each p As String In {Path.GetDirectoryName(AppPath), AppPath, Path.Combine(AppPath, "LORRALOR_Axis"), Path.Combine(AppPath, "LORRALOR_Form")}
@@ -92,7 +93,8 @@ Public NotInheritable Class ProgramSession
                End Sub
     End Function
 
-    ''' <summary>In Mono's file or folder dialog: goes to the folder of the path, types the name (if any) and presses OK/Open/Save.</summary>
+    ''' <summary>In Mono's file or folder dialog: goes to the folder of the path, types the whole path (a save dialog
+    ''' would put a bare name in its own last folder) and presses OK/Open/Save.</summary>
     Public Shared Function Choose(ByVal fullPath As String, Optional ByVal isFolder As Boolean = False) As Action(Of Form)
         Return Sub(f As Form)
                    Dim name As ComboBox = All(Of ComboBox)(f).FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
@@ -106,7 +108,7 @@ Public NotInheritable Class ProgramSession
                    name.Text = If(isFolder, fullPath, Path.GetDirectoryName(fullPath))
                    CType(f.AcceptButton, Button).PerformClick()
                    If Not isFolder Then
-                       name.Text = Path.GetFileName(fullPath)
+                       name.Text = fullPath
                        CType(f.AcceptButton, Button).PerformClick()
                    End If
                End Sub
@@ -139,14 +141,25 @@ Public NotInheritable Class ProgramSession
     End Sub
 
     Private Sub Answer(ByVal sender As Object, ByVal e As EventArgs) Handles mTimer.Tick
-        ' A dialog's form may be shown again for the next question: it is new once it was hidden.
+        ' A dialog's form may be shown again for the next question: it is new once it was hidden,
+        ' unless its answer is still running (a window that hides itself while its own dialog is open).
         If mAnswered IsNot Nothing AndAlso Not mAnswered.Visible Then mAnswered = Nothing
-        Dim dialog As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Modal AndAlso f.Visible AndAlso f IsNot mAnswered)
+        Dim dialog As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Modal AndAlso f.Visible AndAlso f IsNot mAnswered AndAlso Not mAnswering.Contains(f))
         If dialog Is Nothing Then Return
         mAnswered = dialog
         If mAnswers.Count > 0 Then
             ' Later, so that a dialog opened by the answer gets its own.
-            dialog.BeginInvoke(mAnswers.Dequeue(), dialog)
+            Dim answer As Action(Of Form) = mAnswers.Dequeue()
+            dialog.BeginInvoke(Sub()
+                                   mAnswering.Add(dialog)
+                                   Try
+                                       answer(dialog)
+                                   Catch ex As Exception
+                                       mUnexpected.Add(ex.ToString())
+                                   Finally
+                                       mAnswering.Remove(dialog)
+                                   End Try
+                               End Sub)
         Else
             mUnexpected.Add(TextOf(dialog))
             dialog.DialogResult = DialogResult.Cancel
