@@ -55,7 +55,7 @@ Public Class ManagerTests
             ManagerData.AddTemplate(session, "2,10", "3,9")
             ManagerData.InManager(session, Sub(m)
                 m.cboDataTemplate.SelectedIndex = 1
-                session.Click(m.tlsExportCsv, ProgramSession.Choose(session.Tmp.File("list.csv")), ProgramSession.Press(DialogResult.OK))
+                session.Click(m.tlsExportCsv, ProgramSession.Choose(session.Tmp.File("list.csv")), ManagerData.Says("出力しました"))
                 Dim lines As String() = File.ReadAllLines(session.Tmp.File("list.csv"), System.Text.Encoding.GetEncoding("Shift_JIS"))
                 Assert.Equal(3, lines.Length)
                 Assert.StartsWith("AtNo,EventTime,AddTime,UserID,", lines(0))
@@ -66,7 +66,7 @@ Public Class ManagerTests
                 m.lstData.Items(0).Focused = True
                 session.Click(m.cmnuFileBackupFolder)
 
-                session.Click(m.tlsDataDelete, ProgramSession.Press(DialogResult.Yes), ProgramSession.Press(DialogResult.OK))
+                session.Click(m.tlsDataDelete, ProgramSession.Press(DialogResult.Yes), ManagerData.Says("削除しました"))
                 Assert.Equal({"2"}, Column(m.lstData, 0))
             End Sub)
             Dim db As clsZalviNixDB = modCommonRef.gobjRMData
@@ -132,7 +132,7 @@ Public Class ManagerTests
                     ' Search on, shown and output off for the user rows.
                     t.cmdAllFind.PerformClick() : t.cmdAllCheck.PerformClick() : t.cmdAllOutput.PerformClick()
                     t.txtRepCode.Text = "201" : t.cboSize.SelectedIndex = 1 : t.optType1.Checked = True
-                    session.Click(t.cmdApply, ProgramSession.Press(DialogResult.OK))
+                    session.Click(t.cmdApply, ManagerData.Says("登録しました"))
                     Assert.Equal(DialogResult.OK, t.DialogResult)
                 End Sub))
                 Assert.Equal({"201"}, Column(m.lstTemplate, 0))
@@ -152,7 +152,7 @@ Public Class ManagerTests
                     t.cmdAllCheck.PerformClick()
                     session.Perform(Sub() ManagerData.Raise(t.lblLockReset, "OnMouseDoubleClick", New MouseEventArgs(MouseButtons.Left, 2, 1, 1, 0)), ProgramSession.Press(DialogResult.Yes))
                     t.FpSpread1_Sheet1.SetValue(11, 1, "C_20")
-                    session.Click(t.cmdApply, ProgramSession.Press(DialogResult.OK))
+                    session.Click(t.cmdApply, ManagerData.Says("登録しました"))
                 End Sub))
                 Assert.Equal(1, db.RepLists.Find("", "201", "", "", "", ""))
                 Assert.Equal("Goods", db.RepLists(1).ReportName)
@@ -186,7 +186,13 @@ Public Class ManagerTests
                     u._txtUser_0.Text = "0002"
                     session.Click(u.cmdCheckUserID, ManagerData.Says("新規に登録できます"))
                     u._txtUser_1.Text = "Ito" : u._txtUser_2.Text = "Sales" : u._txtUser_14.Text = "イトウ"
-                    session.Click(u.cmdAdd, ProgramSession.Press(DialogResult.OK))
+                    session.Click(u.cmdAdd, ManagerData.Says("登録しました"))
+                End Sub))
+                ' The same ID cannot be added twice.
+                session.Click(m.tlsMasterUserAdd, ManagerData.Within(Of frmUserInfo)(Sub(u)
+                    u._txtUser_0.Text = "0002"
+                    session.Click(u.cmdCheckUserID, ManagerData.Says("既にデータベースに登録されています"))
+                    session.Click(u.cmdAdd, ManagerData.Says("すでに存在するユーザID"), ManagerData.Says("登録ができませんでした"))
                 End Sub))
                 Assert.Equal({"", "Sales"}, m.cboUserDepartment.Items.Cast(Of String))
                 m.cmdUserFind.PerformClick()
@@ -198,7 +204,7 @@ Public Class ManagerTests
                     Assert.Equal({"0002", "Ito"}, {u._txtUser_0.Text, u._txtUser_1.Text})
                     Assert.True(u._txtUser_0.ReadOnly)
                     u._txtUser_1.Text = "Itoh"
-                    session.Click(u.cmdAdd, ProgramSession.Press(DialogResult.OK))
+                    session.Click(u.cmdAdd, ManagerData.Says("登録しました"))
                 End Sub))
                 Assert.Equal({"Itoh"}, Column(m.lstUser, 2))
                 m.txtMasterUserName.Text = "Sato"
@@ -208,7 +214,7 @@ Public Class ManagerTests
                 m.cmdUserFind.PerformClick()
 
                 m.lstUser.Items(0).Focused = True
-                session.Click(m.tlsMasterUserDelete, ProgramSession.Press(DialogResult.Yes), ProgramSession.Press(DialogResult.OK))
+                session.Click(m.tlsMasterUserDelete, ProgramSession.Press(DialogResult.Yes), ManagerData.Says("削除しました"))
                 Assert.Equal(0, m.lstUser.Items.Count)
             End Sub)
         End Using
@@ -231,10 +237,7 @@ Public Class ManagerTests
                 ' A double-click opens the upload's record in the record editor.
                 second.Focused = True
                 session.Perform(Sub() ManagerData.Raise(m.lstLog, "OnMouseDoubleClick", New MouseEventArgs(MouseButtons.Left, 2, 1, 1, 0)),
-                                Sub(f As Form)
-                                    Assert.Equal("3", CStr(CType(f, frmConvData).FpSpread1_Sheet1.GetValue(10, 0)))
-                                    f.Close()
-                                End Sub)
+                                ManagerData.Within(Of frmConvData)(Sub(c) Assert.Equal("3", CStr(c.FpSpread1_Sheet1.GetValue(10, 0)))))
 
                 ' The system log, by type.
                 m.TabControl2.SelectedIndex = 1
@@ -255,15 +258,10 @@ Public Class ManagerTests
             SaveSetting(session.AppName, "STD_SEC", "ProgramMode", "1")
             session.Start()
             ManagerData.InManager(session, Sub(m)
+                ' The pack import asks first; the screens of its import, of Options and of About are the main window's jobs.
                 session.Click(m.tlsToolsRepInport, ProgramSession.Press(DialogResult.No))
-                session.Click(m.mnuToolOption, Sub(f As Form)
-                                                   Assert.IsType(Of frmOption)(f)
-                                                   f.Close()
-                                               End Sub)
-                session.Click(m.mnuHelpVer, Sub(f As Form)
-                                                Assert.IsType(Of frmSplashScreen)(f)
-                                                f.Close()
-                                            End Sub)
+                session.Click(m.mnuToolOption, ManagerData.Within(Of frmOption)(Sub(o) Assert.True(o.Modal)))
+                session.Click(m.mnuHelpVer, ManagerData.Within(Of frmSplashScreen)(Sub(a) Assert.True(a.Modal)))
                 m.mnuFileExit.PerformClick()
                 Assert.False(m.Visible)
             End Sub)

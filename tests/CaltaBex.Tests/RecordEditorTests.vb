@@ -10,12 +10,12 @@ Imports Xunit
 ''' </summary>
 Public Class RecordEditorTests
 
-    ''' <summary>Opens the first record of template 101 in the editor and runs the body in it.</summary>
+    ''' <summary>Opens the first record of template 101 in the editor (a double-click in the manager's list) and runs the body in it.</summary>
     Private Shared Sub InEditor(ByVal session As ProgramSession, ByVal body As Action(Of frmConvData))
         ManagerData.InManager(session, Sub(m)
                                            m.cboDataTemplate.SelectedIndex = 1
                                            m.lstData.Items(0).Focused = True
-                                           session.Click(m.tlsDataUpDate, ManagerData.Within(body))
+                                           session.Perform(Sub() ManagerData.Raise(m.lstData, "OnMouseDoubleClick", New MouseEventArgs(MouseButtons.Left, 2, 1, 1, 0)), ManagerData.Within(body))
                                        End Sub)
     End Sub
 
@@ -48,7 +48,7 @@ Public Class RecordEditorTests
                                   c.tlsRedraw.PerformClick()
 
                                   ' The values to CSV, the page to an image file.
-                                  session.Click(c.tlsCsvExport, ProgramSession.Choose(session.Tmp.File("values.csv")), ProgramSession.Press(DialogResult.OK))
+                                  session.Click(c.tlsCsvExport, ProgramSession.Choose(session.Tmp.File("values.csv")), ManagerData.Says("出力しました"))
                                   Dim lines As String() = File.ReadAllLines(session.Tmp.File("values.csv"), Encoding.GetEncoding("Shift_JIS"))
                                   Assert.StartsWith("AtNo,EventTime,", lines(0))
                                   Assert.Contains(",Name,Qty,Sign,", lines(0))
@@ -74,12 +74,14 @@ Public Class RecordEditorTests
             session.Start()
             ManagerData.AddTemplate(session, "2,1")
             InEditor(session, Sub(c)
+                                  ' CallaVia converts the page again: Name's two strokes read "2" over the edited "7".
                                   c.FpSpread1_Sheet1.SetValue(10, 0, "7")
                                   session.Click(c.tlsExchange, ProgramSession.Press(DialogResult.Yes))
                                   Assert.Equal("2", Value(c, 10))
+                                  ' An edited value and offset are saved, and the editor closes with OK.
                                   c.FpSpread1_Sheet1.SetValue(11, 0, "5")
                                   c.tlsXAxisDef.Text = "4"
-                                  session.Click(c.tlsSaveImage, ProgramSession.Press(DialogResult.OK))
+                                  session.Click(c.tlsSaveImage, ManagerData.Says("更新しました"))
                                   Assert.Equal(DialogResult.OK, c.DialogResult)
                               End Sub)
             Dim db As DalvaTec.clsZalviNixDB = modCommonRef.gobjRMData
