@@ -326,7 +326,7 @@ Partial Public Class frmDntManager
                 If lstLog.FocusedItem Is Nothing Then
                     Exit Sub
                 End If
-                lngDntId = Val(lstLog.FocusedItem.Text)
+                lngDntId = Val(lstLog.FocusedItem.Tag)
 
                 lret = fnShowDntView(lngDntId)
 
@@ -528,6 +528,7 @@ Partial Public Class frmDntManager
 
                 lstData1 = lstLog.Items.Add(CStr(lstLog.Items.Count + 1))
                 lstData1.Text = Format(objInfo.UpLoadDate, "yyyy/MM/dd HH:mm:ss")
+                lstData1.Tag = objInfo.AtNo
                 lstData1.SubItems.Add(objInfo.userid)
                 lstData1.SubItems.Add(objInfo.username)
                 lstData1.SubItems.Add(objInfo.RepID)
