@@ -461,7 +461,7 @@ Partial Public Class frmDntManager
             ' If the folder does not exist, nothing is opened and no message is shown.
             strFolder = gobjInfo.InfoWD.TargetFolder
             If IO.Directory.Exists(strFolder) = True Then
-                Process.Start(strFolder)
+                Process.Start(fnShellOpenInfo(strFolder))
             End If
 
         Catch ex As Exception
@@ -488,7 +488,7 @@ Partial Public Class frmDntManager
             End If
 
             If IO.Directory.Exists(strFolder) = True Then
-                Process.Start(strFolder)
+                Process.Start(fnShellOpenInfo(strFolder))
             Else
                 MsgBox("手書きデータファイルが所定のフォルダに存在しません。" + vbCrLf + _
                        "手書きファイルが手動で移動もしくは削除されています。", MsgBoxStyle.Critical, "ファイルが見つかりません。")

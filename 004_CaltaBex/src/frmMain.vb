@@ -1957,19 +1957,12 @@ Public Class frmMain
         If Not System.IO.File.Exists(strHelpFile) Then
             Exit Sub
         End If
-        Dim psi As New System.Diagnostics.ProcessStartInfo() ' プロセス実行のための情報 
+        ' 起動するファイルのパスを指定する 
+        Dim psi As System.Diagnostics.ProcessStartInfo = fnShellOpenInfo(strHelpFile) ' プロセス実行のための情報 
         Dim ps As New System.Diagnostics.Process() ' プロセス実行 
         Dim al As New ArrayList
         Try
             With psi
-                ' 起動するファイルのパスを指定する 
-                .FileName = strHelpFile
-                ' Mono starts only programs this way; on Linux the PDF opens through the desktop's xdg-open.
-                If Environment.OSVersion.Platform = PlatformID.Unix Then
-                    .Arguments = """" & strHelpFile.Replace("\"c, IO.Path.DirectorySeparatorChar) & """"
-                    .FileName = "xdg-open"
-                End If
-
                 .CreateNoWindow = False
 
                 ' ウィンドウを表示する 

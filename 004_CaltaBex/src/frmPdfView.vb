@@ -27,7 +27,7 @@ Public Class frmPdfView
 
     Private Sub frmPdfView_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         Try
-            Process.Start(mstrPdfFileName)
+            Process.Start(fnShellOpenInfo(mstrPdfFileName))
         Catch ex As Exception
             MessageBox.Show("起動に失敗しました。" & vbCrLf & ex.Message, "PDFプレビュー", MessageBoxButtons.OK)
         End Try

@@ -1542,13 +1542,12 @@ fnUploadLorralorFile_Exit:
         If strFile.Length = 0 Then Exit Sub
 
         If IO.File.Exists(strFile) = False Then Exit Sub
-        Dim prcInfo As New ProcessStartInfo()       'プロセス情報
+        Dim prcInfo As ProcessStartInfo = fnShellOpenInfo(strFile) 'プロセス情報
         Dim prcAcro As New Process()                'プロセス
         Dim listArg As New ArrayList()              '起動引数リスト
 
         Try
             With prcInfo
-                .FileName = strFile
                 .CreateNoWindow = False
                 .WindowStyle = ProcessWindowStyle.Normal
             End With

@@ -151,4 +151,15 @@ FuncRet:
 		fnGetFileNameWithoutBasePath = strFile
 		
 	End Function
+
+	''' <summary>
+	''' Start information that opens a document or folder with the desktop's program: by its file
+	''' association on Windows, through xdg-open on Linux, where Mono starts only programs by name.
+	''' </summary>
+	Public Function fnShellOpenInfo(ByVal strFile As String) As ProcessStartInfo
+		If Environment.OSVersion.Platform = PlatformID.Unix Then
+			Return New ProcessStartInfo("xdg-open", """" & strFile.Replace("\"c, IO.Path.DirectorySeparatorChar) & """")
+		End If
+		Return New ProcessStartInfo(strFile)
+	End Function
 End Module
