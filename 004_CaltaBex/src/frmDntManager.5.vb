@@ -138,9 +138,6 @@ Partial Public Class frmDntManager
         ' directly, without reloading.
         If lngRet = 1 Then
             MsgBox(strCode + ":" + strTitle + "ファイル出力定義を削除しました。", MsgBoxStyle.Information, Me.Text)
-            ' Mono's ListView keeps the index of a hot-tracked row that is removed and fails on the next mouse move
-            ' over the list; without hot tracking it drops that index instead.
-            Me.lstCsv.HotTracking = False
             Me.lstCsv.FocusedItem.Remove()
 
         Else

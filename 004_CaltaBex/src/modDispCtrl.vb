@@ -535,7 +535,9 @@ Module modDispCtrl
         objList.View = System.Windows.Forms.View.Details
         objList.FullRowSelect = True
         objList.GridLines = True
-        objList.HotTracking = True
+        ' Not under Mono: its ListView keeps the hot row's index after that row leaves the list, and
+        ' the next mouse move then throws.
+        objList.HotTracking = Environment.OSVersion.Platform <> PlatformID.Unix
         ' Keeps the selected row highlighted when the list loses focus.
         objList.HideSelection = False
         objList.Columns.Clear()
