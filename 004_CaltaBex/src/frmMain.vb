@@ -885,7 +885,7 @@ Public Class frmMain
             ' Every .DNT at the top level of the temp folder is deleted before this run copies
             ' files there. A temp copy left by an earlier run does not survive into this one.
             If My.Computer.FileSystem.DirectoryExists(strTempFolder) Then
-                For Each strSearchDntFile In My.Computer.FileSystem.GetFiles(strTempFolder, FileIO.SearchOption.SearchTopLevelOnly, "*.DNT")
+                For Each strSearchDntFile In My.Computer.FileSystem.GetFiles(strTempFolder, FileIO.SearchOption.SearchTopLevelOnly, "*").Where(Function(f) UCase(Path.GetExtension(f)) = ".DNT")
                     My.Computer.FileSystem.DeleteFile(strSearchDntFile)
                 Next
             End If

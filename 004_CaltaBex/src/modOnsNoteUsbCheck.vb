@@ -526,7 +526,7 @@ Public Module modOnsNoteUsbCheck
             strdir = strPath
             objLists.Items.Clear()
 
-            For Each strBeforeFileName In My.Computer.FileSystem.GetFiles(strdir, objSearchOp, "*.DNT")
+            For Each strBeforeFileName In My.Computer.FileSystem.GetFiles(strdir, objSearchOp, "*").Where(Function(f) UCase(Path.GetExtension(f)) = ".DNT")
                 lngCount = lngCount + 1
                 objItem = objLists.Items.Add(objLists.Items.Count + 1)
 
@@ -654,7 +654,7 @@ Public Module modOnsNoteUsbCheck
 
             lngCount = 0
             '戻り値は処理数
-            For Each strBeforeFileName In My.Computer.FileSystem.GetFiles(strdir, objSearchOp, "*.DNT")
+            For Each strBeforeFileName In My.Computer.FileSystem.GetFiles(strdir, objSearchOp, "*").Where(Function(f) UCase(Path.GetExtension(f)) = ".DNT")
 
                 lngCount = lngCount + 1
 
@@ -676,7 +676,7 @@ Public Module modOnsNoteUsbCheck
             ' The whole BeforeTemp tree is listed, not just the folder filled above, so files left
             ' there by earlier runs appear again. The returned count is this listing, not the
             ' number of files copied or moved.
-            For Each strBeforeFileName In My.Computer.FileSystem.GetFiles(strWork, FileIO.SearchOption.SearchAllSubDirectories, "*.DNT")
+            For Each strBeforeFileName In My.Computer.FileSystem.GetFiles(strWork, FileIO.SearchOption.SearchAllSubDirectories, "*").Where(Function(f) UCase(Path.GetExtension(f)) = ".DNT")
 
                 lngCount = lngCount + 1
                 objItem = objLists.Items.Add(objLists.Items.Count + 1)

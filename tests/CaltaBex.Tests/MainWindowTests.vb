@@ -81,11 +81,11 @@ Public Class MainWindowTests
         Using session As New ProgramSession
             Dim main As frmMain = session.Start()
             RegisterTemplates(session)
-            Dim folder As String = Pens(session, "id1.DNT", "id2.DNT", "memo.DNT")
+            Dim folder As String = Pens(session, "id1.DNT", "id2.dnt", "memo.DNT")
 
             Reload(session, folder, True)
 
-            Assert.Equal({"id1.DNT|123|Order", "id2.DNT|123|Order"}, Rows(main.lstTargetFile).OrderBy(Function(r) r))
+            Assert.Equal({"id1.DNT|123|Order", "id2.dnt|123|Order"}, Rows(main.lstTargetFile).OrderBy(Function(r) r))
             Assert.Equal("A4横[10]", main.lstTargetFile.Items(0).SubItems(3).Text)
             Assert.Equal({"memo.DNT|001|Memo[テンプレートIDの認識ができません。メモを適用します。]"}, Rows(main.lstFile))
             Assert.StartsWith(Path.Combine(session.AppPath, "BeforeTemp"), main.lstFile.Items(0).SubItems(8).Text)
@@ -132,7 +132,7 @@ Public Class MainWindowTests
         Using session As New ProgramSession
             Dim main As frmMain = session.Start()
             Dim tables As String() = RegisterTemplates(session)
-            Reload(session, Pens(session, "id123.DNT", "memo.DNT"), True)
+            Reload(session, Pens(session, "id123.DNT", "memo.dnt"), True)
             main.lstFile.FocusedItem = main.lstFile.Items(0)
             session.Click(main.cmnSelectData)
             Assert.True(main.cmdExchange.Enabled)
@@ -141,7 +141,7 @@ Public Class MainWindowTests
             session.Click(main.cmdExchange, ProgramSession.Press(DialogResult.Yes), ProgramSession.Press(DialogResult.OK))
 
             Assert.Empty(main.lstTargetFile.Items)
-            Assert.Equal({"○○id123.DNT123", "○○memo.DNT001"}, main.lstTranceResult.Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(1).Text & i.SubItems(2).Text & i.SubItems(3).Text & i.SubItems(5).Text).OrderBy(Function(s) s))
+            Assert.Equal({"○○id123.DNT123", "○○memo.dnt001"}, main.lstTranceResult.Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(1).Text & i.SubItems(2).Text & i.SubItems(3).Text & i.SubItems(5).Text).OrderBy(Function(s) s))
             Dim run As String = Directory.GetDirectories(session.Tmp.File("target")).Single()
             Assert.Equal({".DNT", ".DNT", ".csv", ".csv", ".jpg", ".jpg"}, Directory.GetFiles(run).Select(Function(f) Path.GetExtension(f)).OrderBy(Function(x) x, StringComparer.Ordinal))
             Dim db As DalvaTec.clsZalviNixDB = modCommonRef.gobjRMData
