@@ -202,7 +202,9 @@ Public Class ListViewItemComparer
                     Result = CompareString(str1.Substring(now1st), str2.Substring(now2nd))
                 Else
                     '残りの文字列が単なる文字列だけの為、現在の文字列が短い時
-                    Result = -1
+                    ' The shorter text comes first, and equal texts are equal: a sort under Mono runs off
+                    ' the list when an item compares below itself.
+                    Result = str1.Length.CompareTo(str2.Length)
                 End If
             Else
                 '数字の前にある文字列の比較を行う

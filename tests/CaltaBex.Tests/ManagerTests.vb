@@ -225,11 +225,15 @@ Public Class ManagerTests
         Using session As New ProgramSession
             session.Start()
             ManagerData.AddTemplate(session, "2,1", "3,9")
-            modCommonRef.gobjRMData.SysLogs.AddLog(modVeldeBexEnum.enmSysLogType.acs_Delete, 0, "", "deleted")
+            ' More rows than Mono sorts by insertion alone: a list's sort then needs a consistent comparer.
+            For i As Integer = 1 To 17
+                modCommonRef.gobjRMData.SysLogs.AddLog(modVeldeBexEnum.enmSysLogType.acs_Delete, 0, "", "deleted")
+            Next
             ManagerData.InManager(session, Sub(m)
                 m.TabControl1.SelectedIndex = 2
                 Assert.True(m.tlsLog.Visible)
                 m.cmdUpLogFind.PerformClick()
+                ProgramSession.Pump()
                 Assert.Equal(2, m.lstLog.Items.Count)
                 Dim second As ListViewItem = m.lstLog.Items.Cast(Of ListViewItem).Single(Function(i) i.SubItems(5).Text = "20240115_2_0001.dnt")
                 Assert.Equal({"0001", "Sato", "101", "Daily", "20240115_2_0001.dnt", "A4横[10]", "1.0"}, Enumerable.Range(1, 7).Select(Function(c) second.SubItems(c).Text))
@@ -243,8 +247,9 @@ Public Class ManagerTests
                 m.TabControl2.SelectedIndex = 1
                 m.cboSysLogType.SelectedItem = "130:DB"
                 m.cmdSysLogFind.PerformClick()
-                Assert.Equal({"130:DB"}, Column(m.lstLog, 2))
-                Assert.Equal({"deleted"}, Column(m.lstLog, 3))
+                ProgramSession.Pump()
+                Assert.Equal(Enumerable.Repeat("130:DB", 17), Column(m.lstLog, 2))
+                Assert.Equal(Enumerable.Repeat("deleted", 17), Column(m.lstLog, 3))
                 m.cboSysLogType.SelectedItem = "200:ユーザ"
                 m.cmdSysLogFind.PerformClick()
                 Assert.Equal(0, m.lstLog.Items.Count)
