@@ -1194,6 +1194,8 @@ Public Class frmDataAttendToCsv
         ' record number in the same column. intRow runs from 3, so RowCount starts at index 2.
         For intRow = 3 To lstRecordNos.Columns.Count()
             RowCount = intRow - 1
+            ' A page group without a record of this report has no cell, or an empty one, in its column.
+            If RowCount >= lstRecordNos.FocusedItem.SubItems.Count OrElse lstRecordNos.FocusedItem.SubItems(RowCount).Text = "" Then Continue For
             lngRecNo = CLng(Val(lstRecordNos.FocusedItem.SubItems(RowCount).Text))
             strHeader = ""
             strRepCode = ""

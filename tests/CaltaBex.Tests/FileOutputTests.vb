@@ -280,6 +280,12 @@ Public Class FileOutputTests
                         session.Click(d.cmdMix)
                         Assert.Equal({"Apple", "12", "7"}, Enumerable.Range(0, 3).Select(Function(r) CStr(d.FpCsvData_Sheet1.GetValue(r, 0))))
                         session.Click(d.tlsCsvExport, ProgramSession.Choose(exported), ProgramSession.Press(DialogResult.OK))
+                        ' Page group 8 has no Weekly record: its Daily record alone is picked, merged and exported.
+                        ClickRow(d.lstRecordNos, 1)
+                        session.Click(d.cmdSelectDataRecNo, ProgramSession.Press(DialogResult.Yes))
+                        Assert.Equal({"101:2"}, d.lstMix.Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(1).Text & ":" & i.SubItems(3).Text))
+                        session.Click(d.cmdMix)
+                        session.Click(d.tlsCsvExport, ProgramSession.Choose(exported & "8"), ProgramSession.Press(DialogResult.OK))
                         ' A double click opens the record in the record editor.
                         Dim weeklyList As ListView = CType(d.TabControl1.TabPages(1).Controls(0), ListView)
                         session.Perform(Sub() ClickRow(weeklyList, 0, True),
@@ -293,6 +299,7 @@ Public Class FileOutputTests
                     End Try
                 End Sub)
             Assert.Equal("Name,Qty,Group" & vbCr & "Apple,12,7" & vbCr, File.ReadAllText(exported, SJis))
+            Assert.Equal("Name,Qty,Group" & vbCr & "Pear,,8" & vbCr, File.ReadAllText(exported & "8", SJis))
         End Using
     End Sub
 
