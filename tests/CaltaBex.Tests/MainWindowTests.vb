@@ -359,7 +359,8 @@ Public Class MainWindowTests
             Process.Start("chmod", "+x " & session.Tmp.File("xdg-open")).WaitForExit()
             Dim path0 As String = Environment.GetEnvironmentVariable("PATH")
             Try
-                File.WriteAllText(manual, "%PDF-1.4")
+                ' The placeholder manual that the build puts beside CaltaBex.
+                File.Copy(Path.Combine(Path.GetDirectoryName(New Uri(GetType(frmMain).Assembly.CodeBase).LocalPath), "Tegakitous_DB.pdf"), manual, True)
                 Environment.SetEnvironmentVariable("PATH", session.Tmp.Path & ":" & path0)
                 session.Click(main.mnuHelpDoc)
                 For i As Integer = 1 To 50
