@@ -242,6 +242,11 @@ Public Class frmMain
         If Me.WindowState = FormWindowState.Minimized Then
             Me.Visible = False
             frmTaskMain.sbFormDeath()
+        ElseIf Me.IsHandleCreated AndAlso Not Me.Visible Then
+            ' Under Mono, showing the hidden minimized form minimizes it again, and the restore that
+            ' follows (frmTaskMain.sbShowMain, sbLoadDntFileFromUSB) brings the window back while the
+            ' form stays hidden, its menu and toolbar dead: the restored form is shown again.
+            Me.Visible = True
         End If
     End Sub
 
