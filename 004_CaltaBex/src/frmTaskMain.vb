@@ -18,6 +18,9 @@ Public Class frmTaskMain
         ' Creates the database file on the first start.
         If gobjRMData.OpenDB(gobjInfo.InfoStd.DBPath, gobjInfo.InfoStd.DBFile) < 0 Then
             gobjLogging.ErrLog(-1, "DB", "frmTaskMain.Load OpenDB " & gobjInfo.InfoStd.DBPath & "\" & gobjInfo.InfoStd.DBFile, Nothing)
+        ElseIf Not gobjInfo.DbFileOK Then
+            ' A new database: the memo templates, which recognition falls back to, are registered.
+            sbInportMemoPack()
         End If
         gobjCallaVia = New TelroLin.CallaViaLib
 
@@ -29,6 +32,23 @@ Public Class frmTaskMain
 
     Private Sub frmTaskMain_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         Me.Hide()
+    End Sub
+
+    ''' <summary>
+    ''' Imports the memo template pack installed beside the program (LORRALOR_Axis\MemoTemplate.PAK) as
+    ''' fnAddPack does, without its dialog: after the title line, each row is "ID,…,\table file,\field file".
+    ''' </summary>
+    Private Sub sbInportMemoPack()
+        Dim strPath As String = My.Application.Info.DirectoryPath & "\LORRALOR_Axis"
+        Dim strRow() As String
+        If Not IO.File.Exists(strPath & "\MemoTemplate.PAK") Then Exit Sub
+        For Each strLine As String In IO.File.ReadAllLines(strPath & "\MemoTemplate.PAK").Skip(1)
+            strRow = Split(strLine, ",")
+            If strRow.Length >= 4 AndAlso IO.File.Exists(strPath & strRow(2)) AndAlso IO.File.Exists(strPath & strRow(3)) Then
+                gobjRMData.InportTableFile(strPath & strRow(2), strPath & strRow(3), gobjInfo.InfoStd.DBPath, gobjRMData, gobjInfo.AppDefaultPath & "\LORRALOR_Form")
+                gobjRMData.SysLogs.AddLog(DalvaTec.modVeldeBexEnum.enmSysLogType.enmInportData, 0, "", "メモテンプレートデータベース生成")
+            End If
+        Next
     End Sub
 
     ''' <summary>Shows frmMain, creating it again when it was closed.</summary>

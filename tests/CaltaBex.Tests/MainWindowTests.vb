@@ -95,6 +95,43 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Public Sub AFirstStartRegistersTheMemoTemplatesAndAPageWithoutAnIDIsConvertedIntoItsPapersMemo()
+        ' The pack is read from beside the program, which under the test runner is the runner's folder.
+        Dim installed As String = Path.Combine(CaltaBex.My.MyProject.Application.Info.DirectoryPath, "LORRALOR_Axis")
+        Dim shipped As String = Path.Combine(Path.GetDirectoryName(New Uri(GetType(frmMain).Assembly.CodeBase).LocalPath), "LORRALOR_Axis")
+        Dim made As Boolean = Not Directory.Exists(installed)
+        Dim pack As String() = Directory.GetFiles(shipped, "Memo*").Where(Function(f) Not f.EndsWith(".Lorralor")).Select(Function(f) Path.GetFileName(f)).ToArray()
+        Directory.CreateDirectory(installed)
+        For Each f As String In pack
+            File.Copy(Path.Combine(shipped, f), Path.Combine(installed, f), True)
+        Next
+        Try
+            Using session As New ProgramSession
+                Dim main As frmMain = session.Start()
+                Dim db As DalvaTec.clsZalviNixDB = modCommonRef.gobjRMData
+                Assert.Equal(4, db.RepLists.Find())
+                Assert.Equal({"001|1|1|0|\MemoA4H.Lorralor", "002|2|1|1|\MemoA4V.Lorralor", "003|3|0|0|\MemoA5H.Lorralor", "004|4|0|1|\MemoA5V.Lorralor"},
+                             db.RepLists.Cast(Of DalvaTec.clsRepList)().Select(Function(r) String.Join("|", r.RepID, r.RepCode, r.PaperSize, r.PaperType, r.LORRALORFormatFileName)).OrderBy(Function(r) r))
+
+                Reload(session, Pens(session, "memo.DNT"), True)
+                main.lstFile.FocusedItem = main.lstFile.Items(0)
+                session.Click(main.cmnSelectData)
+                main.cboUserID.Text = "0007" : main.txtUserName.Text = "Ito"
+                session.Click(main.cmdExchange, ProgramSession.Press(DialogResult.Yes), ProgramSession.Press(DialogResult.OK))
+
+                Assert.Equal("○○memo.DNT001", String.Concat(main.lstTranceResult.Items(0).SubItems(1).Text, main.lstTranceResult.Items(0).SubItems(2).Text, main.lstTranceResult.Items(0).SubItems(3).Text, main.lstTranceResult.Items(0).SubItems(5).Text))
+                Assert.Equal(1, db.RepDatas.FindCount("tbl_RepData_1"))
+                Assert.Equal(1, db.RepUpLoads.Find("", "", "", "", "", "", "", "", ""))
+            End Using
+        Finally
+            For Each f As String In pack
+                File.Delete(Path.Combine(installed, f))
+            Next
+            If made Then Directory.Delete(installed, True)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub CancelStopsTheRecognitionBeforeTheNextPage()
         Using session As New ProgramSession
             Dim main As frmMain = session.Start()
