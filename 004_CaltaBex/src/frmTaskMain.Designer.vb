@@ -67,7 +67,6 @@ Partial Class frmTaskMain
         Me.Name = "frmTaskMain"
         Me.ShowInTaskbar = False
         Me.Text = "Tegakitous.DB"
-        Me.WindowState = System.Windows.Forms.FormWindowState.Minimized
         Me.ContextMenuStrip1.ResumeLayout(False)
         Me.ResumeLayout(False)
 
