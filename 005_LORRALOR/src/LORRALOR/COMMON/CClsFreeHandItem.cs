@@ -284,13 +284,13 @@ namespace LORRALOR.COMMON
       }
 
       // Any exception while drawing or saving is swallowed and the method returns false.
+      Bitmap b = null;
       try
       {
         // Array.Resize made new arrays, so pd gets the final one here rather than the empty array
         // given to its constructor.
         pd.Strokes = strokes;
         Rectangle r = pd.GetRange();
-        Bitmap b;
         if (m_ImageType.WithBackground && m_Background != null)
         {
           // With a background the image matches the background size; otherwise it is sized from
@@ -393,6 +393,13 @@ namespace LORRALOR.COMMON
       }
       catch (Exception)
       {
+      }
+      finally
+      {
+        if (b != null)
+        {
+          b.Dispose();
+        }
       }
       return false;
     }
