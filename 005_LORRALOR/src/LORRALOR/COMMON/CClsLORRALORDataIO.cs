@@ -148,6 +148,7 @@ namespace LORRALOR.COMMON
                 }
                 catch (System.Exception)
                 {
+                    throw;
                 }
                 wt.Close();
             }
@@ -166,9 +167,9 @@ namespace LORRALOR.COMMON
             LORRALORItemData itemdata;
             foreach (DataGridViewRow row in grid.Rows)
             {
-                // A new item is made for every row, so every row is added, including empty ones
-                // such as the new-row line.
-                itemdata = new LORRALORItemData();
+                // An item is made only when a cell has a value, so empty rows such as the new-row
+                // line are skipped.
+                itemdata = null;
                 if (row.Cells["XColItemName"].Value != null)
                 {
                     if (itemdata == null)
