@@ -200,6 +200,8 @@ namespace LORRALOR.COMMON
 			{
 				// マネージ リソースを解放
 				component.Dispose();
+				if (m_MultiRecog != null)
+					m_MultiRecog.Dispose();
 
 			}
 
