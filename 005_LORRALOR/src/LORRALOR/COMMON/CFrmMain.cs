@@ -218,10 +218,11 @@ namespace LORRALOR.COMMON
 		public virtual void XMnuPreview_Click(object sender, EventArgs e)
 		{
 			try {
-				// Only the position and size of the preview dialog are matched to the main form
-				// here.
+				// The position and size of the preview dialog are matched to the main form before
+				// it is shown.
 				XDlgPreview.Location = Location;
 				XDlgPreview.Size = Size;
+				XDlgPreview.ShowDialog(this);
 			} catch (Exception) {
 				//NOP
 			}
