@@ -205,6 +205,7 @@ namespace LORRALOR.COMMON
 
 			// 初期値
 			this.m_ConvertType = MRCConvertType.All;
+			this.XChkAll.Checked = true;
 		}
 
 		private void CPnlMultiRecogOption_FontChanged(object sender, System.EventArgs e)
