@@ -421,7 +421,7 @@ namespace LORRALOR.COMMON
             // The filter characters are converted to Shift_JIS bytes before they are handed to the
             // native call.
             Encoding encSJIS = Encoding.GetEncoding("Shift_JIS");
-            byte[] bytCode = encSJIS.GetBytes(code);
+            byte[] bytCode = encSJIS.GetBytes(code + "\0");
 
             HandsInkSetCustomFilterCode(bytCode);
 
