@@ -3,6 +3,7 @@ using System;
 using System.Collections.Generic;
 using System.IO;
 using System.Text;
+using System.Globalization;
 using System.Reflection;
 using System.Windows.Forms;
 using System.Drawing;
@@ -149,10 +150,10 @@ namespace LORRALOR.COMMON
                     string strLine;
                     foreach (KeyValuePair<string, System.Drawing.SizeF> pair in CalibrationList)
                     {
-                        // Each line is "path=width,height". Width and height use the current
-                        // culture, so a culture with a comma as decimal separator writes "1,5" and
-                        // the line no longer splits into two parts on reading.
-                        strLine = CClsSystem.GetRelativePath(pair.Key) + "=" + pair.Value.Width.ToString() + "," + pair.Value.Height.ToString();
+                        // Each line is "path=width,height". Width and height use the invariant
+                        // culture, so the decimal separator is always '.' and the line splits into
+                        // two parts on reading.
+                        strLine = CClsSystem.GetRelativePath(pair.Key) + "=" + pair.Value.Width.ToString(CultureInfo.InvariantCulture) + "," + pair.Value.Height.ToString(CultureInfo.InvariantCulture);
                         sw.WriteLine(strLine);
                     }
                 }
@@ -191,8 +192,8 @@ namespace LORRALOR.COMMON
                                 {
                                     // A value that does not parse throws here and skips only this
                                     // line; the rest of the file is still read.
-                                    float X = float.Parse(lValue[0]);
-                                    float Y = float.Parse(lValue[1]);
+                                    float X = float.Parse(lValue[0], CultureInfo.InvariantCulture);
+                                    float Y = float.Parse(lValue[1], CultureInfo.InvariantCulture);
                                     SizeF value = new SizeF(X, Y);
                                     // A later line for the same path replaces an earlier one, so
                                     // the last entry in the file wins.
