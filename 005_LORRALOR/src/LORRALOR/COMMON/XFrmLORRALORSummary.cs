@@ -128,12 +128,12 @@ namespace LORRALOR.COMMON
                 // The clone is the baseline for the change handlers. Edits are compared with it,
                 // so typing a value back to its original raises no event.
                 m_OldLORRALORData = m_LORRALORData.Clone();
-                XTxtLORRALORName.Text = m_LORRALORData.LORRALORName;
-                XTxtLORRALORSummary.Text = m_LORRALORData.LORRALORSummary.Replace("\n", "\r");
-                XTxtLORRALORSummary.Text = m_LORRALORData.LORRALORSummary.Replace("\r", Environment.NewLine);
                 // Suppresses the handlers below while the stored values are loaded, so loading
                 // does not write back or notify the owner.
                 m_bDontEventRaise = true;
+                XTxtLORRALORName.Text = m_LORRALORData.LORRALORName;
+                XTxtLORRALORSummary.Text = m_LORRALORData.LORRALORSummary.Replace("\n", "\r");
+                XTxtLORRALORSummary.Text = XTxtLORRALORSummary.Text.Replace("\r", Environment.NewLine);
                 XChkPutTimestampToCSV.Checked = m_LORRALORData.PutTimestampToCSV;
                 XTxtTimestampCaption.Text = m_LORRALORData.TimestampCaption;
 
