@@ -821,9 +821,15 @@ namespace LORRALOR.COMMON
             {
                 List<LORRALORItemData> listData = new List<LORRALORItemData>();
                 LORRALORItemData itemData;
-                foreach (System.Windows.Forms.DataGridViewRow row in XLstItemData.SelectedRows)
+                List<System.Windows.Forms.DataGridViewRow> listRow = new List<System.Windows.Forms.DataGridViewRow>();
+                foreach (System.Windows.Forms.DataGridViewRow selRow in XLstItemData.SelectedRows)
                 {
-                    // Items are built in SelectedRows order. A row with an empty cell throws on
+                    listRow.Add(selRow);
+                }
+                listRow.Sort(delegate(System.Windows.Forms.DataGridViewRow a, System.Windows.Forms.DataGridViewRow b) { return a.Index.CompareTo(b.Index); });
+                foreach (System.Windows.Forms.DataGridViewRow row in listRow)
+                {
+                    // Items are built in row index order. A row with an empty cell throws on
                     // ToString and is left out of the copy.
                     itemData = new LORRALORItemData();
                     try
@@ -863,7 +869,7 @@ namespace LORRALOR.COMMON
                     return;
                 }
                 object irm = Clipboard.GetData(DataFormats.Serializable);
-                if (irm.GetType() != typeof(List<LORRALORItemData>))
+                if (irm == null || irm.GetType() != typeof(List<LORRALORItemData>))
                 {
                     return;
                 }
