@@ -318,12 +318,12 @@ namespace PDFViewer
 		}
 
 		/// <summary>
-		/// The explicit IDisposable implementation does nothing. A using block or a cast to
-		/// IDisposable will not free the handle; only a direct call to the public Dispose releases
-		/// it.
+		/// The explicit IDisposable implementation forwards to the public Dispose, so a using block
+		/// or a cast to IDisposable frees the handle as well.
 		/// </summary>
 		void IDisposable.Dispose()
 		{
+			Dispose();
 		}
 
 		/// <summary>
@@ -1049,9 +1049,10 @@ namespace PDFViewer
 			catch (Exception)
 			{
 			}
-			// Here the name buffer is freed, but unlike StartPrint the hdc from GetHdc is not
-			// released in this method.
+			// Here the name buffer is freed and, as in StartPrint, the hdc from GetHdc is
+			// released.
 			Marshal.FreeHGlobal(docInfo.pDocName);
+			g.ReleaseHdc(hdc);
 			return ret;			
 		}
 
@@ -1185,9 +1186,8 @@ namespace PDFViewer
 			// the dpi stays as given. At 1 or more, the zoom stays "100%" and the scale is folded
 			// into the dpi instead, e.g. dpi 96 with scale 1.5 gives 144, cast down to an int.
 			if(scale < 1f) {
-				// The text follows the current culture's decimal separator, so 0.5 can become
-				// "0,5" on some systems.
-				zoom = scale.ToString();
+				// The text uses the invariant culture, so 0.5 is always written as "0.5".
+				zoom = scale.ToString(System.Globalization.CultureInfo.InvariantCulture);
 			}
 			else {
 				// Scales above 1 multiply the dpi, so large scales with a high dpi give large
