@@ -186,6 +186,7 @@ namespace LORRALOR.COMMON
     #region IDisposable Members
     void IDisposable.Dispose()
     {
+      Dispose();
     }
     public void Dispose()
     {

@@ -181,7 +181,7 @@ namespace LORRALOR.COMMON
 
 		void IDisposable.Dispose()
 		{
-			// 何もしない
+			Dispose();
 		}
 
 		public void Dispose()

@@ -112,6 +112,7 @@ namespace LORRALOR.COMMON
     #region IDisposable Members
     void IDisposable.Dispose()
     {
+      Dispose();
     }
     public void Dispose()
     {
