@@ -1,9 +1,11 @@
 using System;
 using System.Collections.Generic;
 using System.Drawing;
+using System.Globalization;
 using System.IO;
 using System.Linq;
 using System.Text;
+using System.Threading;
 using System.Windows.Forms;
 using CALLAVIA;
 using LORRALOR.COMMON;
@@ -162,6 +164,12 @@ namespace CallaVia.Tests
                 LORRALORData data = w.Child<XFrmList>().LORRALORData;
                 Assert.Equal("1.5,-2|0,0", string.Join("|", data.PageData.Select(p => p.MarginX + "," + p.MarginY)));
                 Assert.Contains("page1.DNT=1.5,-2", File.ReadAllLines(w.Files.File("CalibrationList.hcl")));
+                // A culture with a decimal comma saves the list so that it reads back.
+                CultureInfo culture = Thread.CurrentThread.CurrentCulture;
+                Thread.CurrentThread.CurrentCulture = new CultureInfo("de-DE");
+                try { XClsAppInfo.PutAppInfo(); XClsAppInfo.GetAppInfo(); }
+                finally { Thread.CurrentThread.CurrentCulture = culture; }
+                Assert.Equal(new SizeF(1.5f, -2f), XClsAppInfo.CalibrationList[data.PageData[0].DNTFileName]);
                 Assert.Equal("-2", Registry("", "A4MarginLeft"));
                 Assert.Equal("1.5", Registry("", "A4MarginTop"));
 
