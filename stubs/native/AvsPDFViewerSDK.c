@@ -1,6 +1,6 @@
 /*
  * Stand-in for the AvsPDFViewerSDK PDF renderer that CallaVia's image window calls through
- * 005_LORRALOR/src/PDFViewer/Wrapper.cs. No renderer is rebuilt: opening a PDF file takes the
+ * LORRALOR/src/PDFViewer/Wrapper.cs. No renderer is rebuilt: opening a PDF file takes the
  * page count and page sizes (points, from each page object's /MediaBox, else the /Pages
  * object's, else A4) from the file's uncompressed page objects, in file order; drawing leaves the
  * page white. Page numbers start at 1. Only the entry points the code calls.

@@ -1,6 +1,6 @@
 /*
  * Stand-in for HandsInkRecognizer.DLL, the handwriting recognition engine that CallaVia calls
- * through 005_LORRALOR/src/LORRALOR/COMMON/MultiRecog.cs. No recognition engine is rebuilt: it
+ * through LORRALOR/src/LORRALOR/COMMON/MultiRecog.cs. No recognition engine is rebuilt: it
  * keeps the character classes, custom filter, resolution, points and strokes it is given, and
  * HandsInkRecognize returns the number of strokes received since the last HandsInkClear, in
  * decimal digits. Only the entry points the code calls.

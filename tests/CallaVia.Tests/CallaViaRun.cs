@@ -76,7 +76,7 @@ namespace CallaVia.Tests
         {
             string testDir = Path.GetDirectoryName(new Uri(Assembly.GetExecutingAssembly().CodeBase).LocalPath);
             string configuration = Path.GetFileName(Path.GetDirectoryName(testDir));
-            string exe = Path.GetFullPath(Path.Combine(testDir, "..", "..", "..", "..", "..", "005_LORRALOR", "src", "bin", configuration, "net48", "CallaVia.exe"));
+            string exe = Path.GetFullPath(Path.Combine(testDir, "..", "..", "..", "..", "..", "LORRALOR", "src", "bin", configuration, "net48", "CallaVia.exe"));
             ProcessStartInfo start = new ProcessStartInfo("mono", "\"" + exe + "\" \"" + string.Join("\" \"", args) + "\"");
             start.UseShellExecute = false;
             start.EnvironmentVariables["MONO_IOMAP"] = "all";
