@@ -722,16 +722,15 @@ namespace CALLAVIA
 
 			m_ConvertDateTime = DateTime.Now;
 			
-			// This local shadows the NowPage field; it only restores the list window's page after
-			// conversion.
-			int NowPage = 1;
+			// The list window's page, restored there after conversion.
+			int ListPage = 1;
 			if (FrmList != null)
 			{
-				NowPage = FrmList.NowPage;
+				ListPage = FrmList.NowPage;
 			}
 			else if (FrmImage != null)
 			{
-				NowPage = FrmImage.NowPage;
+				ListPage = FrmImage.NowPage;
 			}
 
 			XStaProgressBar.Minimum = 0;
@@ -772,7 +771,7 @@ namespace CALLAVIA
 			}
 			else
 			{
-				FrmList.NowPage = NowPage;
+				FrmList.NowPage = ListPage;
 				FrmList.Refresh();
 			}
 
@@ -808,19 +807,19 @@ namespace CALLAVIA
 
 		private void XMnuStart_Click(System.Object sender, System.EventArgs e)
 		{
-			int NowPage = 1;
+			int ListPage = 1;
 			if (FrmList != null)
 			{
-				NowPage = FrmList.NowPage;
+				ListPage = FrmList.NowPage;
 			}
 			else if (FrmImage != null)
 			{
-				NowPage = FrmImage.NowPage;
+				ListPage = FrmImage.NowPage;
 			}
 
 			// This is checked before any prompt, so a page with no stroke file cannot be
 			// converted.
-			if (string.IsNullOrEmpty(LORRALORData.PageData[NowPage - 1].DNTFileName))
+			if (string.IsNullOrEmpty(LORRALORData.PageData[ListPage - 1].DNTFileName))
             {
 				MessageBox.Show(this, CClsCaption.GetCaption("CALLAVIA_DNTFileNotRead"),
 					this.Text, MessageBoxButtons.OK, MessageBoxIcon.Error);
@@ -855,10 +854,10 @@ namespace CALLAVIA
 
 			XStaProgressBar.Minimum = 0;
 			XStaProgressBar.Maximum = 0;
-			XStaProgressBar.Maximum += LORRALORData.PageData[NowPage - 1].ItemCount;
+			XStaProgressBar.Maximum += LORRALORData.PageData[ListPage - 1].ItemCount;
 			XStaProgressBar.Visible = true;
 
-			RenameCopy(NowPage - 1);
+			RenameCopy(ListPage - 1);
 
 			m_ConvertDateTime = DateTime.Now;
 
@@ -867,14 +866,14 @@ namespace CALLAVIA
 				FrmList.NowOutputValueEditing = false;
             }
 
-			int i = NowPage - 1;
+			int i = ListPage - 1;
 			Application.DoEvents();
 			// This indexes DNTPageData by page, which assumes one entry exists for this page.
 			DoConvert(LORRALORData.PageData[i], DNTPageData[i]);
 
 			if (FrmList != null)
             {
-				FrmList.NowPage = NowPage;
+				FrmList.NowPage = ListPage;
             }
 
 			try
@@ -1696,13 +1695,13 @@ namespace CALLAVIA
 							// drawing control. For example, a 50 mm width at 96 dpi is 50 / 25.4 *
 							// 96, about 189 pixels.
 							Graphics g = FrmImage.PDFControl.CreateGraphics();
-							float XScale = g.DpiX;
+							float Dpi = g.DpiX;
 							g.Dispose();
 
-							float nNewTop = CClsSystem.Milli2Inch(FreeHandItem.ItemData.Top) * XScale;
-							float nNewLeft = CClsSystem.Milli2Inch(FreeHandItem.ItemData.Left) * XScale;
-							float nNewWidth = CClsSystem.Milli2Inch(FreeHandItem.ItemData.Width) * XScale;
-							float nNewHeight = CClsSystem.Milli2Inch(FreeHandItem.ItemData.Height) * XScale;
+							float nNewTop = CClsSystem.Milli2Inch(FreeHandItem.ItemData.Top) * Dpi;
+							float nNewLeft = CClsSystem.Milli2Inch(FreeHandItem.ItemData.Left) * Dpi;
+							float nNewWidth = CClsSystem.Milli2Inch(FreeHandItem.ItemData.Width) * Dpi;
+							float nNewHeight = CClsSystem.Milli2Inch(FreeHandItem.ItemData.Height) * Dpi;
 							Rectangle SourceRect = new Rectangle((int)nNewLeft, (int)nNewTop, (int)nNewWidth, (int)nNewHeight);
 							FreeHandItem.BackgroundImage = new Bitmap(
 								(int)nNewWidth, (int)nNewHeight,
@@ -1941,21 +1940,21 @@ namespace CALLAVIA
 					string Destination = Source;
 					try
 					{
-						string FileNameWithoutExt = Path.GetFileNameWithoutExtension(LORRALORInputFile);
+						string CopyFileName = Path.GetFileNameWithoutExtension(LORRALORInputFile);
 						if (XClsAppInfo.DNTFileAddDate == true)
 						{
 							// The copy name is template name, optional date, optional time, then
 							// the source name. For example, Form_20240101_0930_scan1 with the
 							// source extension.
-							FileNameWithoutExt += ("_" + DateTime.Now.ToString("yyyyMMdd"));
+							CopyFileName += ("_" + DateTime.Now.ToString("yyyyMMdd"));
 						}
 						if (XClsAppInfo.DNTFileAddTime == true)
 						{
-							FileNameWithoutExt += ("_" + DateTime.Now.ToString("HHmm"));
+							CopyFileName += ("_" + DateTime.Now.ToString("HHmm"));
 						}
-						FileNameWithoutExt += ("_" + Path.GetFileNameWithoutExtension(Source));
-						FileNameWithoutExt += Path.GetExtension(Source);
-						Destination = Path.Combine(m_DNTSavedFolder, FileNameWithoutExt);
+						CopyFileName += ("_" + Path.GetFileNameWithoutExtension(Source));
+						CopyFileName += Path.GetExtension(Source);
+						Destination = Path.Combine(m_DNTSavedFolder, CopyFileName);
 						// An existing copy is overwritten.
 						File.Copy(Source, Destination, true);
 						LORRALORData.PageData[i].DNTFileName = Destination;

@@ -226,17 +226,14 @@ namespace LORRALOR.COMMON
         return false;
       }
 
-      float marginX = (float) CClsSystem.Milli2Inch(m_MarginX);
-      float marginY = (float) CClsSystem.Milli2Inch(m_MarginY);
-
       // r0 is the field in item units; r1 is the same field in pen dots, e.g. with DotPerInch 600
       // a field 1 inch wide is 600 dots wide.
       RectangleF r0 = new RectangleF(this.m_ItemData.Location, this.m_ItemData.Size);
       RectangleF r1 = new RectangleF(
-        (float) (this.m_DNTPageData.DotPerInch * CClsSystem.Milli2Inch(r0.X)),
-        (float) (this.m_DNTPageData.DotPerInch * CClsSystem.Milli2Inch(r0.Y)),
-        (float) (this.m_DNTPageData.DotPerInch * CClsSystem.Milli2Inch(r0.Width)),
-        (float) (this.m_DNTPageData.DotPerInch * CClsSystem.Milli2Inch(r0.Height)));
+        this.m_DNTPageData.DotPerInch * CClsSystem.Milli2Inch(r0.X),
+        this.m_DNTPageData.DotPerInch * CClsSystem.Milli2Inch(r0.Y),
+        this.m_DNTPageData.DotPerInch * CClsSystem.Milli2Inch(r0.Width),
+        this.m_DNTPageData.DotPerInch * CClsSystem.Milli2Inch(r0.Height));
       CClsDNTStrokes[] strokes = new CClsDNTStrokes[0];
       var pd = new CClsDNTPageData(this.m_DNTPageData.DotPerInch, strokes);
       foreach (var itemStroke in m_DNTPageData.Strokes)
@@ -371,13 +368,12 @@ namespace LORRALOR.COMMON
         // replaces the file just written.
         if (m_ImageType.Format == ImageFormat.Png)
         {
-          GraphicsUnit u = GraphicsUnit.Pixel;
           Bitmap b2 = new Bitmap(
             (int) ((float) b.Width * 72.0f / b.HorizontalResolution),
             (int) ((float) b.Height * 72.0f / b.VerticalResolution), PixelFormat.Format24bppRgb);
           b2.SetResolution(72, 72);
           g = Graphics.FromImage(b2);
-          g.DrawImage(b, new Rectangle(Point.Empty, b2.Size), 0, 0, b.Width, b.Height, u);
+          g.DrawImage(b, new Rectangle(Point.Empty, b2.Size), 0, 0, b.Width, b.Height, GraphicsUnit.Pixel);
           g.Dispose();
           b2.Save(outfile, m_ImageType.Format);
           b2.Dispose();
@@ -415,7 +411,6 @@ namespace LORRALOR.COMMON
       m_ImageTypeValue.TryGetValue(m_ImageType.Type, out t);
       string option1 = string.Format("{0}={1}", c_FreeHandItemTypeCaption, t);
 
-      t = "";
       string option2 = string.Format("{0}={1}", c_FreeHandItemWithBackgroundCaption, m_ImageType.WithBackground.ToString());
 
       return option1 + ";" + option2;

@@ -639,7 +639,7 @@ namespace LORRALOR.COMMON
                             float Val = 0.0F;
                             if (s1Up.Length > 1 && float.TryParse(s1Up.Substring(1), out Val))
                             {
-                                if (Val < (float)-297 || (float)297 < Val)
+                                if (Val < -297f || 297f < Val)
                                 {
                                     Val = 0.0F;
                                 }
@@ -652,7 +652,7 @@ namespace LORRALOR.COMMON
                             float Val = 0.0F;
                             if (s1Up.Length > 1 && float.TryParse(s1Up.Substring(1), out Val))
                             {
-                                if (Val < (float)-297 || (float)297 < Val)
+                                if (Val < -297f || 297f < Val)
                                 {
                                     Val = 0.0F;
                                 }

@@ -3,7 +3,6 @@ using System.Collections.Generic;
 using System.Linq;
 using System.Text;
 using System.Runtime.InteropServices;
-using System.Runtime.InteropServices;
 
 namespace LORRALOR.COMMON
 {

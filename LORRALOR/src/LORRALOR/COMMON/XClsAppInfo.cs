@@ -181,11 +181,11 @@ namespace LORRALOR.COMMON
                     {
                         // A path that contains '=' splits into more than two parts and the line is
                         // skipped.
-                        string[] args = stline.Split(new char[] { '=' });
-                        if (args.Length == 2)
+                        string[] parts = stline.Split(new char[] { '=' });
+                        if (parts.Length == 2)
                         {
-                            string key = CClsSystem.GetRealPath(args[0]);
-                            string[] lValue = args[1].Split(new char[] { ',' });
+                            string key = CClsSystem.GetRealPath(parts[0]);
+                            string[] lValue = parts[1].Split(new char[] { ',' });
                             if (lValue.Length == 2)
                             {
                                 try

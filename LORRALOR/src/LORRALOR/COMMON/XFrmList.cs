@@ -868,12 +868,12 @@ namespace LORRALOR.COMMON
                 {
                     return;
                 }
-                object irm = Clipboard.GetData(DataFormats.Serializable);
-                if (irm == null || irm.GetType() != typeof(List<LORRALORItemData>))
+                object clipData = Clipboard.GetData(DataFormats.Serializable);
+                if (clipData == null || clipData.GetType() != typeof(List<LORRALORItemData>))
                 {
                     return;
                 }
-                List<LORRALORItemData> listData = (List<LORRALORItemData>)irm;
+                List<LORRALORItemData> listData = (List<LORRALORItemData>)clipData;
                 if (listData.Count > 0)
                 {
                     try
@@ -1504,17 +1504,17 @@ namespace LORRALOR.COMMON
                 }
             }
 
-            bool bSelectChanged = true;
+            bool bSelectUnchanged = true;
             // A stored single index of -1 accepts any focus row.
             if (m_SelectedIndex != -1 && m_SelectedIndex != nFocusSelectedIndex)
             {
-                bSelectChanged = false;
+                bSelectUnchanged = false;
             }
-            if (bSelectChanged)
+            if (bSelectUnchanged)
             {
                 if (m_MultiSelectedIndex.Count != nFocusMultiSelectedIndex.Count)
                 {
-                    bSelectChanged = false;
+                    bSelectUnchanged = false;
                 }
                 else
                 {
@@ -1522,13 +1522,13 @@ namespace LORRALOR.COMMON
                     {
                         if (nFocusMultiSelectedIndex[i] != m_MultiSelectedIndex[i])
                         {
-                            bSelectChanged = false;
+                            bSelectUnchanged = false;
                             break;
                         }
                     }
                 }
             }
-            if (!bSelectChanged)
+            if (!bSelectUnchanged)
             {
                 m_SelectedIndex = nFocusSelectedIndex;
                 m_MultiSelectedIndex = new List<int>(nFocusMultiSelectedIndex);
