@@ -29,7 +29,7 @@ Public Class clsImgDatas
     Private mintJpegDrawHight As Integer
 
     Private mvarLorralorDataSelects As clsDataValues
-    Private mlngSelColor As System.Drawing.Color = Drawing.Color.Yellow
+    Private mclrSelColor As System.Drawing.Color = Drawing.Color.Yellow
 
 #Region "プロパティ"
 
@@ -45,11 +45,11 @@ Public Class clsImgDatas
 
     Public Property SelectColor() As System.Drawing.Color
         Get
-            SelectColor = mlngSelColor
+            SelectColor = mclrSelColor
         End Get
         Set(ByVal Value As System.Drawing.Color)
             On Error Resume Next
-            mlngSelColor = Value
+            mclrSelColor = Value
         End Set
     End Property
 
@@ -565,12 +565,12 @@ Public Class clsImgDatas
 
             ' Without stroke dimensions the selection areas and strokes are skipped, but the jump
             ' still reaches the Dispose below.
-            If (objDnt.DntH = 0 Or objDnt.DntW = 0) Then GoTo save
+            If (objDnt.DntH = 0 Or objDnt.DntW = 0) Then GoTo DisposeGraphics
             pPn = System.Drawing.Pens.Black
             lngRtn = fnDrawDntBmp(objDnt, g, intCardWidth, intCardHight, intCurX, intCurY, intPenWidth, False, pPn, 0, blnPrt)
             intImgBaseLeft = mintDefX * 10
             intImgBaseTop = mintDefY * 10
-save:
+DisposeGraphics:
             g.Dispose()
 
 
@@ -587,7 +587,7 @@ save:
     ''' Draws the selection areas and then the pen strokes onto grp. sngDX and SngDY are multiplied
     ''' by 10 and added to every stroke point.
     ''' </summary>
-    Private Function fnDrawDntBmp(ByRef objDnt As DntData, ByRef grp As System.Drawing.Graphics, ByVal intBmpWidth As Integer, ByVal intBmpHeight As Integer, ByVal sngDX As Single, ByVal SngDY As Single, Optional ByVal intPenWidth As Integer = 5, Optional ByVal blnPen As Boolean = False, Optional ByRef pPen As System.Drawing.Pen = Nothing, Optional ByRef intSleep As Integer = 0, Optional ByVal blnPrt As Boolean = False) As Long
+    Private Function fnDrawDntBmp(ByRef objDnt As DntData, ByRef grp As System.Drawing.Graphics, ByVal intBmpWidth As Integer, ByVal intBmpHeight As Integer, ByVal sngDX As Single, ByVal SngDY As Single, Optional ByVal intPenWidth As Integer = 5, Optional ByVal blnPen As Boolean = False, Optional ByRef pPen As System.Drawing.Pen = Nothing, Optional ByRef intMaxItems As Integer = 0, Optional ByVal blnPrt As Boolean = False) As Long
         Const OUT_FRAM_WIDTH As Single = 277.5 ' 表示フレームの幅
         Const OUT_FRAM_HIGHTH As Single = 377.4 ' 表示フレームの高さ　最大
         Const PIXEL_1MM_10 As Single = 0.127 '1ミリ == 12.7ドット = 0.127 * 100
@@ -645,12 +645,12 @@ save:
             ' layers below stay visible, then outlined in orange-red.
             For Each objDtv In mvarLorralorDataSelects
                 If objDtv.DataFlag = 1 Then
-                    pSelPn = sbSetPenColor(4, intPenWidth)
+                    pSelPn = fnNewPen(4, intPenWidth)
                     lngY = objDtv.DTop * 10
                     lngX = objDtv.DLeft * 10
                     lngW = objDtv.DWidth * 10
                     lngH = objDtv.DHight * 10
-                    objBrush = New SolidBrush(Color.FromArgb(128, mlngSelColor))
+                    objBrush = New SolidBrush(Color.FromArgb(128, mclrSelColor))
 
                     If blnPrt = False Then
                         grp.FillRectangle(objBrush, lngX, lngY, lngW, lngH)
@@ -663,9 +663,9 @@ save:
             '電子署名の描画
             For Each objDntItem In objDnt.DntDataItems
                 lngDataCnt = lngDataCnt + 1
-                ' A non-zero intSleep draws only the first intSleep items, e.g. 5 stops after the
+                ' A non-zero intMaxItems draws only the first intMaxItems items, e.g. 5 stops after the
                 ' fifth; 0 draws all of them.
-                If (lngDataCnt > intSleep) And intSleep <> 0 Then GoTo Label ' For Next End
+                If (lngDataCnt > intMaxItems) And intMaxItems <> 0 Then GoTo EndDraw ' For Next End
                 ' A PenColor of 0 ends the current stroke, so the next point starts a new line
                 ' instead of joining the previous one.
                 If objDntItem.PenColor = 0 Then
@@ -682,7 +682,7 @@ save:
                             pPn = pPen
                         End If
                     Else
-                        pPn = sbSetPenColor(objDntItem.PenColor, intPenWidth)
+                        pPn = fnNewPen(objDntItem.PenColor, intPenWidth)
                     End If
                     ' The first point of a stroke only sets the start; each later point draws a
                     ' segment from the previous one, so a single-point stroke draws nothing.
@@ -702,7 +702,7 @@ save:
                     End If
                 End If
             Next objDntItem
-Label:
+EndDraw:
         Catch ex As Exception
             gobjLogging.ErrLog(-1, "ERR", " clsImgDatas.fnDrawDntBmp[" & ex.Message & "]", Nothing)
         End Try
@@ -710,7 +710,7 @@ Label:
     End Function
 
     ' カスタムペン 
-    Private Function sbSetPenColor(ByVal PenColor As Long, Optional ByVal intPenWidth As Integer = 5) As Pen
+    Private Function fnNewPen(ByVal PenColor As Long, Optional ByVal intPenWidth As Integer = 5) As Pen
         ' Returns a new pen on every call: 1 black, 2 blue, 3 red, 4 orange, any other value
         ' white.
         On Error Resume Next
@@ -720,20 +720,20 @@ Label:
                 Select Case PenColor
                     Case 1
                         Dim k As New Pen(Color.Black, intPenWidth)
-                        sbSetPenColor = k
+                        fnNewPen = k
                     Case 2
                         Dim b As New Pen(Color.Blue, intPenWidth)
-                        sbSetPenColor = b
+                        fnNewPen = b
                     Case 3
                         Dim r As New Pen(Color.Red, intPenWidth)
-                        sbSetPenColor = r
+                        fnNewPen = r
                     Case 4
                         Dim o As New Pen(Color.Orange, intPenWidth)
-                        sbSetPenColor = o
+                        fnNewPen = o
                 End Select
             Case Else
-                Dim Krs As New Pen(Color.White, intPenWidth)
-                sbSetPenColor = Krs
+                Dim w As New Pen(Color.White, intPenWidth)
+                fnNewPen = w
         End Select
     End Function
 

@@ -144,7 +144,7 @@ Public Class clsLorralorDatas
         ' Items are appended to objHccs, not to this instance, and their numbering continues from
         ' its current Count. Load throws on a missing file or malformed XML, and nothing here
         ' catches it.
-        DisplayTree(rt, objHccs)
+        ReadTree(rt, objHccs)
 
     End Function
 
@@ -154,7 +154,7 @@ Public Class clsLorralorDatas
     ''' <param name="node"></param>
     ''' <param name="objHccs"></param>
     ''' <remarks></remarks>
-    Public Sub DisplayTree(ByVal node As XmlNode, _
+    Public Sub ReadTree(ByVal node As XmlNode, _
                                 ByRef objHccs As clsLorralorDatas)
         If Not IsNothing(node) Then
             ' ノードの内容を取り込む
@@ -169,7 +169,7 @@ Public Class clsLorralorDatas
             ' ByVal, so reusing it as the loop variable leaves the caller's reference alone.
             node = node.FirstChild
             While Not IsNothing(node)
-                DisplayTree(node, objHccs)
+                ReadTree(node, objHccs)
                 node = node.NextSibling
             End While
         End If

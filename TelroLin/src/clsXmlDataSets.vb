@@ -138,7 +138,7 @@ Public Class clsXmlDataSets
         Return lngRowCount
     End Function
 
-    Public Sub C()
+    Public Sub WriteSampleSchema()
 
         Dim dtSet As DataSet = New DataSet("ADDRESS_BOOK")
         ' テーブル ADDRESS_LIST を作成
@@ -165,23 +165,23 @@ Public Class clsXmlDataSets
         Next i
 
 
-        ' Writes the schema only, with no rows, to a fixed path, and D reads it back from there.
+        ' Writes the schema only, with no rows, to a fixed path, and ReadSampleSchema reads it back from there.
         dtSet.WriteXmlSchema("C:\Work\Schema.xsd")
 
     End Sub
 
-    Public Sub D()
+    Public Sub ReadSampleSchema()
 
         ' スキーマファイルからデータセットへ構造情報を読込
         ' スキーマのみ読み込む
         Dim dtSet As DataSet = New DataSet()
-        ' Throws if C has not written the file yet.
+        ' Throws if WriteSampleSchema has not written the file yet.
         dtSet.ReadXmlSchema("C:\Work\Schema.xsd")
         Console.WriteLine(dtSet.GetXmlSchema())
 
     End Sub
 
-    Public Sub E()
+    Public Sub WriteSampleXml()
 
         ' XMLファイルを作成
         Dim dtSet As DataSet = New DataSet(

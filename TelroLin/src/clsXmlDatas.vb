@@ -238,7 +238,7 @@ Public Class clsXmlDatas
         Dim lngCnt As Integer
         Dim varRepXml() As clsXmlData
         Dim varXmlData As clsXmlData
-        Dim mPath As String = ""
+        Dim strDir As String = ""
 
         SaveXml = True
         Dim objFS As FileStream
@@ -246,8 +246,8 @@ Public Class clsXmlDatas
 
         On Error Resume Next
 
-        mPath = Path.GetDirectoryName(strFileName)
-        If Not System.IO.Directory.Exists(mPath) Then
+        strDir = Path.GetDirectoryName(strFileName)
+        If Not System.IO.Directory.Exists(strDir) Then
             Return False
         End If
         If mCol.Count > 0 Then

@@ -1,7 +1,7 @@
 /*
  * Stand-in for DNA500_IF.DLL, the notepad's pen-file reader that CallaVia calls
- * (LORRALOR/src/LORRALOR/COMMON/DNT/CClsFileParser.cs). It reads the .dnt layout of
- * shared/dnt-format.md for real: the 44-byte header, the 8-byte point records from
+ * (LORRALOR/src/LORRALOR/COMMON/DNT/CClsFileParser.cs). It reads the .dnt layout
+ * for real: the 44-byte header, the 8-byte point records from
  * ulStartPoint for ulFirmver bytes, the rotation by lRotation quarter turns, and the strokes
  * (pen down .. pen up). Only the entry points CClsFileParser calls. Sizes are record counts.
  */

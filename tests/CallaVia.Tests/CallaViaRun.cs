@@ -44,7 +44,7 @@ namespace CallaVia.Tests
         }
 
         /// <summary>
-        /// Writes a .dnt file (shared/dnt-format.md, 2000 dpi, A4 landscape, no rotation) with one
+        /// Writes a .dnt file (2000 dpi, A4 landscape, no rotation) with one
         /// horizontal 3 mm stroke of five points starting at each (x, y) in mm.
         /// </summary>
         public string Dnt(string name, params float[][] strokeStarts)

@@ -5,7 +5,7 @@ Imports CaltaBex
 Imports Xunit
 
 ''' <summary>
-''' The main window's jobs as a user runs them, on pen files written by dnt-format.md, templates
+''' The main window's jobs as a user runs them, on pen files written by PenFiles.Dnt, templates
 ''' registered in the database as the template screen does, and the axis forms and settings that a
 ''' first start installs. The recogniser stand-in reads N strokes in a box as "N": a page with 1, 2
 ''' and 3 strokes in the three ID boxes carries the template ID "123".
@@ -394,11 +394,11 @@ Public Class MainWindowTests
             Dim opened As String = session.Tmp.File("opened")
             File.WriteAllText(session.Tmp.File("xdg-open"), "#!/bin/sh" & vbLf & "echo ""$1"" > " & opened & vbLf)
             Process.Start("chmod", "+x " & session.Tmp.File("xdg-open")).WaitForExit()
-            Dim path0 As String = Environment.GetEnvironmentVariable("PATH")
+            Dim savedPath As String = Environment.GetEnvironmentVariable("PATH")
             Try
                 ' The placeholder manual that the build puts beside CaltaBex.
                 File.Copy(Path.Combine(Path.GetDirectoryName(New Uri(GetType(frmMain).Assembly.CodeBase).LocalPath), "Tegakitous_DB.pdf"), manual, True)
-                Environment.SetEnvironmentVariable("PATH", session.Tmp.Path & ":" & path0)
+                Environment.SetEnvironmentVariable("PATH", session.Tmp.Path & ":" & savedPath)
                 session.Click(main.mnuHelpDoc)
                 For i As Integer = 1 To 50
                     If File.Exists(opened) Then Exit For
@@ -406,7 +406,7 @@ Public Class MainWindowTests
                 Next
                 Assert.Equal(manual, File.ReadAllText(opened).Trim())
             Finally
-                Environment.SetEnvironmentVariable("PATH", path0)
+                Environment.SetEnvironmentVariable("PATH", savedPath)
                 File.Delete(manual)
             End Try
         End Using

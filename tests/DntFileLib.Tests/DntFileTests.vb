@@ -11,7 +11,7 @@ Public Class DntFileTests
     Private Const A4W As Integer = 23386, A4H As Integer = 16535, A5W As Integer = 11654
 
     ''' <summary>
-    ''' Writes a .dnt file by dnt-format.md. Each stroke is its colour followed by x, y pairs; it
+    ''' Writes a .dnt file as DntData reads it. Each stroke is its colour followed by x, y pairs; it
     ''' becomes one down record, the move records and one up record.
     ''' </summary>
     Private Shared Function WriteDnt(ByVal file As String, ByVal pageW As Integer, ByVal pageH As Integer, ByVal rotation As Integer, ByVal ParamArray strokes As Integer()()) As String

@@ -2,8 +2,8 @@ Imports System.IO
 Imports System.Text
 
 ''' <summary>
-''' Pen files and templates that the tests write: a .Lorralor template as CallaVia reads it and a .dnt file by
-''' dnt-format.md.
+''' Pen files and templates that the tests write: a .Lorralor template as CallaVia reads it and a .dnt file as
+''' DntData reads it.
 ''' </summary>
 Public Module PenFiles
 

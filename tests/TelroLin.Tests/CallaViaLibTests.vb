@@ -27,18 +27,18 @@ Public Class CallaViaLibTests
                 New String() {"Number", "MultiRecog", "文字数=1,1;変換タイプ=半角数字", "", "10,10,60,40"},
                 New String() {"Mark", "Selection", "選択タイプ=チェック", "1", "100,10,120,30"})
             Dim page As String = Dnt(tmp.File("page.DNT"), {15.0F, 15}, {20.0F, 20}, {105.0F, 15})
-            Dim lib1 As New CallaViaLib
-            Assert.True(lib1.CallaViaInst)
+            Dim callaVia As New CallaViaLib
+            Assert.True(callaVia.CallaViaInst)
 
-            Dim csv As String = lib1.ExchangeDnt(page, tmp.Path & "\page.CSV", form, 0, 0)
+            Dim csv As String = callaVia.ExchangeDnt(page, tmp.Path & "\page.CSV", form, 0, 0)
 
             Assert.Equal(tmp.Path & "\page.CSV", csv)
             Dim headers As clsCsvDatas = Nothing, rows As clsCsvDatas = Nothing
-            Assert.Equal(2, lib1.fnGetCsvFileData(tmp.File("page.CSV"), headers, rows))
+            Assert.Equal(2, callaVia.fnGetCsvFileData(tmp.File("page.CSV"), headers, rows))
             Assert.Equal({"File", "Number", "Mark"}, headers(1).DataValues.Cast(Of clsDataValue).Select(Function(v) v.DataValue))
             Assert.Equal({page, "2", "1"}, rows(1).DataValues.Cast(Of clsDataValue).Select(Function(v) v.DataValue))
 
-            Assert.Equal(-1, Val(lib1.ExchangeDnt(page, tmp.File("other.CSV"), tmp.File("none.Lorralor"), 0, 0)))
+            Assert.Equal(-1, Val(callaVia.ExchangeDnt(page, tmp.File("other.CSV"), tmp.File("none.Lorralor"), 0, 0)))
             Assert.False(File.Exists(tmp.File("other.CSV")))
         End Using
     End Sub
@@ -47,40 +47,40 @@ Public Class CallaViaLibTests
     Public Sub CheckAxisRefMeasuresTheShiftAndChecIDRefReadsTheIdWithIt()
         Using tmp As New TempFolder
             Dim axis As String = Template(tmp.File("A4H.Lorralor"), IdBoxes)
-            Dim lib1 As New CallaViaLib
+            Dim callaVia As New CallaViaLib
             Dim x As Single, y As Single
 
-            Assert.Equal(1, lib1.CheckAxisRef(IdPage(tmp.File("straight.DNT"), 0, 0), axis, 0, 0, x, y))
+            Assert.Equal(1, callaVia.CheckAxisRef(IdPage(tmp.File("straight.DNT"), 0, 0), axis, 0, 0, x, y))
             Assert.Equal(0.0F, x, 1)
             Assert.Equal(0.0F, y, 1)
-            Assert.Equal("1" & vbCrLf & "2" & vbCrLf & "3", lib1.ChecIDRef(tmp.File("straight.DNT"), axis, 0, 0))
+            Assert.Equal("1" & vbCrLf & "2" & vbCrLf & "3", callaVia.ChecIDRef(tmp.File("straight.DNT"), axis, 0, 0))
 
             ' Moved 5 mm right and 3 mm up, the strokes leave their boxes: the offset, scaled as the caller does, brings them back.
             Dim moved As String = IdPage(tmp.File("moved.DNT"), 5, -3)
-            Assert.Equal("", lib1.ChecIDRef(moved, axis, 0, 0))
-            Assert.Equal(1, lib1.CheckAxisRef(moved, axis, 0, 0, x, y))
+            Assert.Equal("", callaVia.ChecIDRef(moved, axis, 0, 0))
+            Assert.Equal(1, callaVia.CheckAxisRef(moved, axis, 0, 0, x, y))
             Assert.Equal({-5.0F, 3.0F}, {CSng(Math.Round(x * 2.5)), CSng(Math.Round(y * 2.5))})
-            Assert.Equal("1" & vbCrLf & "2" & vbCrLf & "3", lib1.ChecIDRef(moved, axis, -5, 3))
+            Assert.Equal("1" & vbCrLf & "2" & vbCrLf & "3", callaVia.ChecIDRef(moved, axis, -5, 3))
             ' The default offset is applied before measuring, so only the rest is returned.
-            Assert.Equal(1, lib1.CheckAxisRef(moved, axis, -4, 2, x, y))
+            Assert.Equal(1, callaVia.CheckAxisRef(moved, axis, -4, 2, x, y))
             Assert.Equal({-1.0F, 1.0F}, {CSng(Math.Round(x * 2.5)), CSng(Math.Round(y * 2.5))})
 
-            Assert.Equal(-1, lib1.CheckAxisRef(moved, tmp.File("none.Lorralor"), 0, 0, x, y))
+            Assert.Equal(-1, callaVia.CheckAxisRef(moved, tmp.File("none.Lorralor"), 0, 0, x, y))
         End Using
     End Sub
 
     <Fact>
     Public Sub NewPaperSettingRoundTripsThroughSaveXml()
         Using tmp As New TempFolder
-            Dim lib1 As New CallaViaLib With {.RepDatas = New clsXmlDatas}
-            lib1.sbNewSetPaperSetting(1, 0)
-            lib1.sbNewSetPaperSetting(1, 0)
-            lib1.sbNewSetPaperSetting(0, 1)
-            lib1.RepDatas(1).RepAXisLorralorFileName = "\A4H.Lorralor"
-            lib1.RepDatas(1).DefX = 1.5F
+            Dim callaVia As New CallaViaLib With {.RepDatas = New clsXmlDatas}
+            callaVia.sbNewSetPaperSetting(1, 0)
+            callaVia.sbNewSetPaperSetting(1, 0)
+            callaVia.sbNewSetPaperSetting(0, 1)
+            callaVia.RepDatas(1).RepAXisLorralorFileName = "\A4H.Lorralor"
+            callaVia.RepDatas(1).DefX = 1.5F
 
-            Assert.True(lib1.SaveXml(tmp.File("RepCnf.xml")))
-            Assert.False(lib1.SaveXml(Path.Combine(tmp.File("none"), "RepCnf.xml")))
+            Assert.True(callaVia.SaveXml(tmp.File("RepCnf.xml")))
+            Assert.False(callaVia.SaveXml(Path.Combine(tmp.File("none"), "RepCnf.xml")))
 
             Dim loaded As New clsXmlDatas
             Assert.Equal(2, loaded.LoadXml(tmp.File("RepCnf.xml")))
