@@ -131,7 +131,6 @@ Public Class clsCsvDatas
     '  Out:objCsvDatas  ... 取り込んだデータ
     '******************************************************************************
     Public Function GetCsvFileData(ByVal strFileName As String, ByRef objCsvHeaders As clsCsvDatas, ByRef objCsvDatas As clsCsvDatas) As Long
-        Dim iRtn As Long
         Dim intRow As Integer
         Dim intCol As Integer
 
@@ -145,8 +144,7 @@ Public Class clsCsvDatas
         Try
             'ファイルが存在しない場合
             If My.Computer.FileSystem.FileExists(strFileName) = False Then
-                iRtn = -1
-                Return iRtn
+                Return -1
             End If
 
             ' The arguments are ByRef, so collections created here reach the caller. Existing

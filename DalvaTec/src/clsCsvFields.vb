@@ -180,7 +180,7 @@ ErrorHandler:
             objDst = fnCreateDynaset(strSql, objDad, mstrTABLE_NAME)
         Else
             'ERROR EXIT
-            lngRet = 1201
+            lngRet = glngERR_MAKE_SQL
             GoTo ErrorConditionHandler
         End If
 
@@ -189,7 +189,7 @@ ErrorHandler:
         ' A nonzero result means the collection could not be cleared. Control then falls through
         ' to ErrorConditionHandler and Find returns -1101. A failed SELECT build returns -1201.
         If lngRet Then
-            lngRet = 1101
+            lngRet = glngERR_DELT_COL
         Else
             ' The collection is already cleared at this point, so a load that fails partway leaves
             ' it partly filled.

@@ -160,14 +160,14 @@ DeleteDataError:
         If strSql <> "" Then
             obj = fnCreateDynaset(strSql, objDtp, mstrTABLE_NAME)
         Else
-            lngRtnErr = 1201 'create dynaset error
+            lngRtnErr = glngERR_MAKE_SQL 'create dynaset error
             GoTo ConstructExit
         End If
 
         '２．コレクションをリフレッシュ
         lngRtn = fnRemoveMember(mCol)
         If lngRtn <> 0 Then
-            lngRtnErr = 1101 'remove member error
+            lngRtnErr = glngERR_DELT_COL 'remove member error
             GoTo ConstructExit
         End If
 
@@ -643,8 +643,8 @@ UpdateError:
         Dim objDtp As New OleDb.OleDbDataAdapter
         Dim intCsvCode As Short
         Dim lngCsvAtID As Long
-        Dim strIdxCode As String
-        strIdxCode = ""
+        Dim strWhereSql As String
+        strWhereSql = ""
         'エラー時の処理
         On Error GoTo GetFileinputError
         strWork = Nothing
@@ -697,7 +697,7 @@ UpdateError:
                     'コレクションに追加
                     mCol.Add(objCsv, VB6.Format(objCsv.CsvCode, ""))
                     'DB更新
-                    strSql = Me.fnGetSelectSQL("", strCsvCode, "", True, strIdxCode)
+                    strSql = Me.fnGetSelectSQL("", strCsvCode, "", True, strWhereSql)
                     If strSql <> "" Then
                         VarRtn = fnCreateDynaset(strSql, objDtp, mstrTABLE_NAME)
                     Else
@@ -706,7 +706,7 @@ UpdateError:
                     If Not VarRtn.Tables((mstrTABLE_NAME)) Is Nothing Then
                         If VarRtn.Tables((mstrTABLE_NAME)).Rows.Count > 0 Then
                             ' Update
-                            lngRtn = fnUpdateDB(objCsv, mstrTABLE_NAME, strIdxCode)
+                            lngRtn = fnUpdateDB(objCsv, mstrTABLE_NAME, strWhereSql)
                             If lngRtn >= 0 Then
                             Else
                                 GetFileInport = -lngRtn
@@ -757,8 +757,8 @@ GetFileinputError:
         Dim objDtp As New OleDb.OleDbDataAdapter
         Dim intCsvCode As Short
         Dim lngCsvAtID As Long
-        Dim strIdxCode As String
-        strIdxCode = ""
+        Dim strWhereSql As String
+        strWhereSql = ""
         'エラー時の処理
         On Error GoTo GetCsvFileinputError
 
@@ -815,7 +815,7 @@ GetFileinputError:
                     'コレクションに追加
                     mCol.Add(objField, VB6.Format(objField.CsvCode, ""))
                     'DB更新
-                    strSql = Me.fnGetSelectSQL("", strCsvCode, "", True, strIdxCode)
+                    strSql = Me.fnGetSelectSQL("", strCsvCode, "", True, strWhereSql)
                     If strSql <> "" Then
                         varRtn = fnCreateDynaset(strSql, objDtp, mstrTABLE_NAME)
                     Else
@@ -824,7 +824,7 @@ GetFileinputError:
                     If Not varRtn.Tables((mstrTABLE_NAME)) Is Nothing Then
                         If varRtn.Tables((mstrTABLE_NAME)).Rows.Count > 0 Then
                             ' Update
-                            lngRtn = fnUpdateDB(objField, mstrTABLE_NAME, strIdxCode)
+                            lngRtn = fnUpdateDB(objField, mstrTABLE_NAME, strWhereSql)
                             If lngRtn >= 0 Then
                             Else
                                 GetFileInportCsv = -lngRtn
@@ -914,7 +914,7 @@ GetCsvFileinputError:
         Dim objDtp As New OleDb.OleDbDataAdapter
         Dim strSql As String
         Dim objR As DataRow
-        Dim lngServerID As Long
+        Dim lngMaxID As Long
         Dim strTable As String
         strTable = ""
         'エラー時の処理
@@ -925,17 +925,17 @@ GetCsvFileinputError:
         If strSql <> "" Then
             obj = fnCreateDynaset(strSql, objDtp, "tbl_CsvList_Tmp")
         Else
-            lngRtn = 1201 'create dynaset error
+            lngRtn = glngERR_MAKE_SQL 'create dynaset error
             GoTo ConstructExit
         End If
         strTable = Trim("tbl_CsvList_Tmp")
         For Each objR In obj.Tables((strTable)).Rows
             ' MAX over an empty table returns Null. "" & Null is "" and Val gives 0, so an empty
             ' table yields 0.
-            lngServerID = Val(("" & objR("MaxID")))
+            lngMaxID = Val(("" & objR("MaxID")))
         Next
         obj = Nothing
-        GetMaxCsvID = lngServerID
+        GetMaxCsvID = lngMaxID
 
         'for eachを抜けるとすぐに関数終了
         Exit Function
@@ -990,7 +990,7 @@ GetMaxCsvIDError:
             If strSql <> "" Then
                 obj = fnCreateDynaset(strSql, objDtp, "qry_Count")
             Else
-                intRtn = 1201 'create dynaset error
+                intRtn = glngERR_MAKE_SQL 'create dynaset error
             End If
             If Not (obj Is Nothing) Then
                 If obj.Tables(("qry_Count")).Rows.Count > 0 Then

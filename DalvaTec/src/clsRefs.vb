@@ -245,7 +245,7 @@ L1:     lngSource = Err.Number
         Else
             ' Set error code
             ' lngResult : Database file open error
-            lngResult = 1201
+            lngResult = glngERR_MAKE_SQL
             GoTo L0
         End If
 
@@ -254,7 +254,7 @@ L1:     lngSource = Err.Number
         If lngReturn <> 0 Then
             ' Set error code
             ' lngResult : Delete member error
-            lngResult = 1101
+            lngResult = glngERR_DELT_COL
 
         Else
             ' Add dat in collection
@@ -374,7 +374,7 @@ L0:     LogErrA(Err.Number, "DB", "clsRef:fnGetDeleteSQL Method" & Err.Descripti
         If Trim(strAtID) <> "" Then
 
             ' Insert " AND "
-            strWhere = IIf(CStr(Trim(strWhere)) <> "", strWhere & " AND ", strWhere)
+            strWhere = IIf(Trim(strWhere) <> "", strWhere & " AND ", strWhere)
 
             ' Passing the value through CLng(Val()) puts only a number into the SQL. Text that is
             ' not numeric becomes AtID = 0.
@@ -386,7 +386,7 @@ L0:     LogErrA(Err.Number, "DB", "clsRef:fnGetDeleteSQL Method" & Err.Descripti
         If Trim(strIndexNo) <> "" Then
 
             ' Insert " AND "
-            strWhere = IIf(CStr(Trim(strWhere)) <> "", strWhere & " AND ", strWhere)
+            strWhere = IIf(Trim(strWhere) <> "", strWhere & " AND ", strWhere)
 
             strWhere = strWhere & " IndexNo = " & CLng(Val(strIndexNo))
         End If
@@ -821,9 +821,9 @@ L4:     Update = -Err.Number
                     End If
                     If lngReturn < 0 Then
                         ' Provider error 3260 is reported as 1203.
-                        If -lngReturn = 3260 Then
+                        If -lngReturn = OERROR_TRANSLOCK Then
                             ' すでに登録があるリファレンス番号です。
-                            lngResult = 1203
+                            lngResult = glngERR_LOCK_TRN
                         Else
                             lngResult = -lngReturn
                         End If

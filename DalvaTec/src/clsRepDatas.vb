@@ -217,14 +217,14 @@ Err_Renamed:
 
                 objDst = fnCreateDynasetP(strSQL, objDa, strTableName, mobjDBConnetction)
             Else
-                intRet = 1201
+                intRet = glngERR_MAKE_SQL
                 GoTo Exit_Renamed
             End If
 
             intRet = fnRemoveMember(mCol)
 
             If intRet <> 0 Then
-                intRet = 1101
+                intRet = glngERR_DELT_COL
                 GoTo Exit_Renamed
             End If
 
@@ -289,14 +289,14 @@ Err_Renamed:
             If strSQL <> "" Then
                 objDst = fnCreateDynasetP(strSQL, objDa, strTableName, mobjDBConnetction)
             Else
-                lngErrNo = 1201
+                lngErrNo = glngERR_MAKE_SQL
                 GoTo Exit_Renamed
             End If
 
             intRet = fnRemoveMember(mCol)
 
             If intRet <> 0 Then
-                lngErrNo = 1101
+                lngErrNo = glngERR_DELT_COL
                 GoTo Exit_Renamed
             End If
 
@@ -374,7 +374,7 @@ Err_Renamed:
             If strSQL <> "" Then
                 objDst = fnCreateDynasetP(strSQL, objDa, strTableName, mobjDBConnetction)
             Else
-                intRet = 1201
+                intRet = glngERR_MAKE_SQL
                 GoTo Exit_Renamed
             End If
 
@@ -1015,31 +1015,31 @@ Err_Renamed:
 
         Dim strHead As String
         Dim strKoumoku As String
-        Dim strEntai As String
+        Dim strSetSql As String
         Dim strVal As String
         Dim strSql As String
         Dim objRepF As clsRepField
 
         strHead = ""
         strKoumoku = ""
-        strEntai = ""
+        strSetSql = ""
         strVal = ""
         objRepF = Nothing
 
-        strEntai = ""
+        strSetSql = ""
 
-        strEntai = strEntai & " Renewal = @Renewal"
+        strSetSql = strSetSql & " Renewal = @Renewal"
 
         For Each objRepF In objRepFs
 
             If StrConv(objRepF.FieldName, vbLowerCase) <> "atno" And objRepF.FIndexNo > 10 Then
-                strEntai = IIf(Trim(strEntai) <> "", strEntai & ", ", strEntai)
-                strEntai = strEntai & objRepF.FieldName & " = " & "@" & objRepF.FieldName
+                strSetSql = IIf(Trim(strSetSql) <> "", strSetSql & ", ", strSetSql)
+                strSetSql = strSetSql & objRepF.FieldName & " = " & "@" & objRepF.FieldName
             End If
 
         Next
 
-        strHead = " UPDATE " & strTableName & " SET " & strEntai
+        strHead = " UPDATE " & strTableName & " SET " & strSetSql
         strSql = strHead
 
         fnUpDateSql = strSql
@@ -1071,9 +1071,7 @@ Err_Renamed:
         Dim lngMonth As Long
         Dim lngDate As Long
         Dim intVal As Integer
-        Dim lngCsvFileTyputag As Long
         Dim strCsvFile As String
-        Dim strFhContext As String
         Dim aSc() As Byte
         Dim lngIdx As Long
         Dim strPara As String
@@ -1202,9 +1200,7 @@ Err_Renamed:
         Dim lngMonth As Long
         Dim lngDate As Long
         Dim intVal As Integer
-        Dim lngCsvFileTyputag As Long
         Dim strCsvFile As String
-        Dim strFhContext As String
         Dim aSc() As Byte
         Dim lngIdx As Long
         Dim strPara As String
@@ -1305,9 +1301,7 @@ Err_Renamed:
         Dim lngMonth As Long
         Dim lngDate As Long
         Dim intVal As Integer
-        Dim lngCsvFileTyputag As Long
         Dim strCsvFile As String
-        Dim strFhContext As String
         Dim aSc() As Byte
         Dim lngIdx As Long
         Dim strPara As String
@@ -1351,7 +1345,6 @@ Err_Renamed:
         Dim strStrConvTimeRev As String
         Dim intStrPost As Integer
         Dim strMatch As String
-        Dim Continue_find As Boolean
         Dim intMatchPost As Integer
         Dim matchTimeArray As String()
         Dim matchDateArray As String()
@@ -1363,9 +1356,6 @@ Err_Renamed:
         Dim strStrFname As String
         Dim intCntTstChar As Integer
         Dim intCntTstNum As Integer
-        Dim blnValueTst As Boolean
-        Dim strKoufukumon As String
-        Dim strKoufukumonnt As String
         Dim wordReg As System.Text.RegularExpressions.Regex
         Dim matchWordTarget As System.Text.RegularExpressions.MatchCollection
         Dim strFindReplace As String
@@ -1375,8 +1365,6 @@ Err_Renamed:
         Dim lngStrIdx As Long
         Dim intMatchIdx As Integer
         Dim lngCntText As Long
-        Dim strTextXXX As String
-        Dim strStand As String
         Dim intPos As Integer
         Dim strGetDate As String = ""
         Dim strCsvDate As String = ""
@@ -1395,15 +1383,10 @@ Err_Renamed:
         Dim strSplitV() As String = Nothing
         Dim strTokenV() As String = Nothing
 
-        Dim strTmpIno As String = ""
         Dim strTmpName As String = ""
-        Dim strFoName As String = ""
-        Dim strBaName As String = ""
         Dim objTmpTable As Object
 
         Dim strJustFileName As String = ""
-
-        Dim strSrhFno As String = ""
 
         Dim intSplit As Integer
 
@@ -1412,10 +1395,7 @@ Err_Renamed:
         Dim strDirPath As String
 
         Dim strCsvFileName As String
-        Dim strBaFileName As String
         Dim strErrRepID As String
-
-        Dim strCsvFith As String
 
         Dim strErrFileName As String
         Dim strOkCsvFileName As String
@@ -1426,13 +1406,9 @@ Err_Renamed:
 
 
         Dim stCsvFileName As String
-        Dim strJChk As String = ""
-        Dim strHd As String = ""
         Dim objNewExampleFile As System.IO.FileInfo
-        Dim intJchkPos As Integer
         Dim intCntSpc As Integer
         Dim blnOkFlg As Boolean
-        Dim intCntSed As Integer
         Dim strToday As String
 
         Try
@@ -1500,13 +1476,12 @@ Err_Renamed:
 
                     End If
                     If System.IO.File.Exists(strWork) Then
-                        Dim strDnt As String
-                        Dim strYMDIMG As String
-                        strDnt = System.IO.Path.GetDirectoryName(strDntFullFile)
-                        strDnt = strDnt & "\" & System.IO.Path.GetFileNameWithoutExtension(strDntFullFile)
-                        strDnt = strDnt & "_IMG" & Microsoft.VisualBasic.Right("0000" & objRepF.FIndexNo, 4) & ".jpg"
-                        System.IO.File.Copy(strWork, strDnt, True)
-                        strWork = strDnt
+                        Dim strImgFile As String
+                        strImgFile = System.IO.Path.GetDirectoryName(strDntFullFile)
+                        strImgFile = strImgFile & "\" & System.IO.Path.GetFileNameWithoutExtension(strDntFullFile)
+                        strImgFile = strImgFile & "_IMG" & Microsoft.VisualBasic.Right("0000" & objRepF.FIndexNo, 4) & ".jpg"
+                        System.IO.File.Copy(strWork, strImgFile, True)
+                        strWork = strImgFile
                     End If
                     objDataValue.DataValue = strWork
 
@@ -1716,8 +1691,8 @@ Err_Renamed:
             Else
                 lngRet = fnUpdateDB(objTmpData, objRepFs, strTableName, strWhereSql)
                 If lngRet < 0 Then
-                    If -lngRet = 3260 Then
-                        GetFileInport = 1203
+                    If -lngRet = OERROR_TRANSLOCK Then
+                        GetFileInport = glngERR_LOCK_TRN
                     Else
                         GetFileInport = lngRet
                     End If
@@ -1791,7 +1766,7 @@ Err_Renamed:
         If strSQL <> "" Then
             objDst = fnCreateDynasetP(strSQL, objDa, strTableName, mobjDBConnetction)
         Else
-            intRet = 1201
+            intRet = glngERR_MAKE_SQL
             GoTo Exit_Renamed
         End If
 

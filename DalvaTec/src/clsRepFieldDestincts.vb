@@ -104,12 +104,12 @@ Public Class clsRepFieldDestincts
             strSql = strSql & IIf(strWhereSql.Length > 0, " WHERE " & Trim(strWhereSql), "") & " ORDER BY " & strFindKey
             rsFind = fnCreateDynaset(strSql, adpFind, "tbl_RepField_Tmp")
         Else
-            ilngErrCode = 1201
+            ilngErrCode = glngERR_MAKE_SQL
             GoTo ErrorExit
         End If
         iCnt = fnRemoveMember(mCol)
         If iCnt <> 0 Then
-            ilngErrCode = 1101
+            ilngErrCode = glngERR_DELT_COL
         Else
             iCnt = fnAddDBData(rsFind, "tbl_RepField_Tmp", strFindKey)
             If iCnt < 0 Then GoTo ErrorHandler

@@ -240,14 +240,14 @@ ErrorHandler:
         If strSql <> "" Then
             dyn = fnCreateDynaset(strSql, odap, mstrTABLE_NAME)
         Else
-            lngErrNum = 1201
+            lngErrNum = glngERR_MAKE_SQL
             GoTo EXIT_FUNCTION
         End If
         ' The collection is emptied before loading, so after Find it holds only the matched
         ' rows. A failure to clear returns -1101, and an empty SQL string returns -1201.
         lngExitCode = fnRemoveMember(mCol)
         If lngExitCode <> 0 Then
-            lngErrNum = 1101
+            lngErrNum = glngERR_DELT_COL
         Else
             lngExitCode = fnAddDBData(dyn)
             If Not lngExitCode < 0 Then
@@ -463,7 +463,7 @@ ErrorHandler:
     Private Function fnDeleteDB(ByVal strTableName As String, ByVal strWhereSql As String) As Integer
 
         Dim lngRetValue As Integer
-        Dim lngKey As Long
+        Dim lngRet As Long
         Dim strSql As String
         Dim strCriteria As String
 
@@ -471,7 +471,7 @@ ErrorHandler:
         strCriteria = ""
 
         If gobjDBConnetction Is Nothing Then
-            lngKey = OpenDB(gstrDbPath, gstrDbFile, False)
+            lngRet = OpenDB(gstrDbPath, gstrDbFile, False)
         End If
 
         Try
@@ -584,11 +584,11 @@ ErrorHandler:
     Private Function fnSetDBPara(ByVal objTmp As clsRepField, _
                             ByRef strSql As String) As Long
 
-        Dim lngKey As Long
+        Dim lngRet As Long
         Dim cmd As OleDb.OleDbCommand
 
         If gobjDBConnetction Is Nothing Then
-            lngKey = OpenDB(gstrDbPath, gstrDbFile, False)
+            lngRet = OpenDB(gstrDbPath, gstrDbFile, False)
         End If
         Try
             ' A failure to open is only logged, and the command is still tried, so an already
@@ -790,7 +790,7 @@ ErrorHandler:
     '@ 
     '@*************************************************************************@
     Public Function GetFileInport(ByRef strFileName As String, ByRef lngRepAtID As Long, ByRef strRepID As String) As Integer
-        Dim intW_Next_No As Short
+        Dim intFileNo As Short
         Dim intCCount As Short
         Dim intRowCount As Short
         Dim intWrtLine As Short
@@ -821,20 +821,20 @@ ErrorHandler:
             strMsg = strFileName & "無し"
             GoTo ErrorHandler
         End If
-        intW_Next_No = FreeFile()
-        FileOpen(intW_Next_No, strFileName, OpenMode.Input)
+        intFileNo = FreeFile()
+        FileOpen(intFileNo, strFileName, OpenMode.Input)
         intRowCount = 0
 
-        While (Not EOF(intW_Next_No))
+        While (Not EOF(intFileNo))
             ' Lines are stored from index 1, and index 0 stays empty. The Short counter raises
             ' an overflow past 32767 lines, which returns -1.
             intRowCount = intRowCount + 1
 
             ReDim Preserve strBuf(intRowCount)
-            strBuf(intRowCount) = LineInput(intW_Next_No)
+            strBuf(intRowCount) = LineInput(intFileNo)
 
         End While
-        FileClose(intW_Next_No)
+        FileClose(intFileNo)
 
         intWrtLine = 0
 
@@ -935,7 +935,7 @@ ErrorHandler:
     Public Function GetCsvFileInport(ByRef strFileName As String, ByRef lngRepAtID As Long, ByRef strRepID As String, _
                                       ByVal lngLinkRecNo As Long) As Integer
 
-        Dim intW_Next_No As Short
+        Dim intRowCount As Short
         Dim adap As New OleDb.OleDbDataAdapter
         Dim lngReturnValue As Integer, lngErrNum As Integer
         Dim vntWork As Object
@@ -943,8 +943,8 @@ ErrorHandler:
         Dim strMsg As String
         Dim strBufSplit() As String
         Dim strBuf() As String
-        Dim ObjCsvDatas As clsCsvDatas
-        Dim strCsvDatas As clsCsvDatas
+        Dim objCsvHeaders As clsCsvDatas
+        Dim objCsvDatas As clsCsvDatas
         Dim objCsvData As clsCsvData
         Dim objDatavalue As clsDataValue
         Dim strSql As String
@@ -964,20 +964,20 @@ ErrorHandler:
             GoTo ErrorHandler
         End If
 
-        ObjCsvDatas = Nothing
-        strCsvDatas = Nothing
+        objCsvHeaders = Nothing
+        objCsvDatas = Nothing
 
-        lngReturnValue = fnGetCsvFileData(strFileName, ObjCsvDatas, strCsvDatas)
+        lngReturnValue = fnGetCsvFileData(strFileName, objCsvHeaders, objCsvDatas)
 
-        intW_Next_No = 0
-        ' Only strCsvDatas is read. If it is still Nothing after fnGetCsvFileData, For Each
+        intRowCount = 0
+        ' Only objCsvDatas is read. If it is still Nothing after fnGetCsvFileData, For Each
         ' raises an error and the import returns -1.
-        For Each objCsvData In strCsvDatas
+        For Each objCsvData In objCsvDatas
 
-            intW_Next_No = (intW_Next_No + 1)
+            intRowCount = (intRowCount + 1)
 
             objTmp = New clsRepField
-            objTmp.Key = CStr(intW_Next_No)
+            objTmp.Key = CStr(intRowCount)
 
             For Each objDatavalue In objCsvData.DataValues
                 Select Case objDatavalue.IndexNo
@@ -1069,7 +1069,7 @@ ErrorHandler:
             objTmp = Nothing
         Next
         ' This counts every CSV row read, including rows that failed the checks above.
-        GetCsvFileInport = intW_Next_No
+        GetCsvFileInport = intRowCount
         Exit Function
 
 ErrorHandler:

@@ -223,7 +223,7 @@ ErrorHandler:
         Else
             ' A non-numeric AtNo or RepID makes fnGetSelectSQL return "", so Find returns -1201
             ' without touching the collection.
-            iRet = 1201
+            iRet = glngERR_MAKE_SQL
             GoTo Exit_Handle
         End If
 
@@ -238,7 +238,7 @@ ErrorHandler:
 
         If iResult <> 0 Then
             ' A failure while clearing the collection is reported as -1101.
-            iRet = 1101
+            iRet = glngERR_DELT_COL
             GoTo Exit_Handle
         End If
 
@@ -299,14 +299,14 @@ ErrorHandler:
             If strSql <> "" Then
                 objDst = fnCreateDynaset(strSql, objAdp, "tmp_LastID")
             Else
-                iRet = 1201
+                iRet = glngERR_MAKE_SQL
             End If
 
             If Not objDst Is Nothing AndAlso objDst.Tables("tmp_LastID").Rows.Count > 0 Then
                 For Each objDSrow In objDst.Tables("tmp_LastID").Rows
                     ' "" & value turns a DBNull MAX (empty table) into "", and Val("") gives 0.
                     ' Only the first row is read.
-                    lngID = Val(CStr(Nothing) & objDSrow.Item("MAXID"))
+                    lngID = Val("" & objDSrow.Item("MAXID"))
                     Exit For
                 Next
             End If
@@ -344,9 +344,9 @@ ErrorHandler:
             iCount = iCount + 1
 
             ' "" & value turns DBNull into "", so a null AtNo or RepID becomes 0 through Val.
-            objTmp.Key = Trim(CStr(Nothing) & objDSrow.Item("AtNo"))
-            objTmp.AtNo = Val(CStr(Nothing) & objDSrow.Item("AtNo"))
-            objTmp.RepID = Val(CStr(Nothing) & objDSrow.Item("RepID"))
+            objTmp.Key = Trim("" & objDSrow.Item("AtNo"))
+            objTmp.AtNo = Val("" & objDSrow.Item("AtNo"))
+            objTmp.RepID = Val("" & objDSrow.Item("RepID"))
             If objDSrow.IsNull("LORRALORFile") Then
                 objTmp.LORRALORFile = Nothing
             Else
@@ -1097,8 +1097,8 @@ ErrorHandler:
                 ' row's stored files are replaced by what fnSetDBPara binds.
                 lngRtn = fnUpdateDB(objRepList, mstrTABLE_NAME, strWhereSql)
                 If lngRtn < 0 Then
-                    If -lngRtn = &HCBC Then
-                        lngRet = 1203 'LOCK_ERR
+                    If -lngRtn = OERROR_TRANSLOCK Then
+                        lngRet = glngERR_LOCK_TRN 'LOCK_ERR
                         GoTo ErrorHandler
                     Else
                         lngRet = -lngRtn

@@ -187,7 +187,7 @@ ErrorHandler:
             objdst = fnCreateDynaset(strSql, objDa, mstrTABLE_NAME)
         Else
             ' This is returned as -1201 when no SELECT text could be built.
-            lngEndNum = 1201
+            lngEndNum = glngERR_MAKE_SQL
             GoTo ErrorExit
         End If
 
@@ -197,7 +197,7 @@ ErrorHandler:
         If Not lngRetVal = 0 Then
             ' This is returned as -1101 when the collection could not be cleared, and the data is
             ' not reloaded.
-            lngEndNum = 1101
+            lngEndNum = glngERR_DELT_COL
         Else
 
             'Add Data in Collection
@@ -637,8 +637,7 @@ ErrorHandler:
     ''' </summary>
     Public Function Update(Optional ByVal strRepAtID As String = "") As Integer
         'update members
-        Dim lngNotRec As Boolean
-        Dim strRepHCP As String
+        Dim blnFindKey As Boolean
         Dim strMsg As String
         Dim objMembers As clsRepList
         Dim lngRetVal As Integer
@@ -646,7 +645,7 @@ ErrorHandler:
         Dim objdst As DataSet = New DataSet
 
         Dim objDa As OleDbDataAdapter = New OleDbDataAdapter
-        Dim strFindSql As String
+        Dim strKey As String
         Dim strEditSql As String
         Dim strTmpWhereSql As String = ""
         Dim strTmpTableName As String = ""
@@ -664,19 +663,19 @@ ErrorHandler:
                 If Not VB6.Format(objMembers.RepAtID, "") = Trim(strRepAtID) Then
                     GoTo NextRec
                 Else
-                    lngNotRec = True
+                    blnFindKey = True
                 End If
 
             End If
 
             'make SQL
             If Trim(strRepAtID) = "" Then
-                strFindSql = objMembers.RepAtID
+                strKey = objMembers.RepAtID
             Else
-                strFindSql = strRepAtID
+                strKey = strRepAtID
             End If
 
-            strEditSql = fnGetSelectSQL(strFindSql, "", "", "", "", "", True, strTmpWhereSql)
+            strEditSql = fnGetSelectSQL(strKey, "", "", "", "", "", True, strTmpWhereSql)
             'SQL->DataSet
             If Not strEditSql = "" Then
                 objdst = fnCreateDynaset(strEditSql, objDa, strTmpTableName)
@@ -709,7 +708,7 @@ ErrorHandler:
 NextAdd:
             Ct = Ct + 1
 NextRec:
-            If lngNotRec Then
+            If blnFindKey Then
                 Exit For
             End If
 
@@ -751,7 +750,7 @@ ErrorHandler:
 
         Dim blnMap As Boolean
         Dim strMap As String = ""
-        Dim Acc As Short
+        Dim intFileNo As Short
         Dim Ix As Short
         Dim num As Short
         Dim c As Short
@@ -766,7 +765,6 @@ ErrorHandler:
         Dim objdst As Object
         Dim objCmd As OleDbCommand
         Dim strSql As String
-        Dim strRepHCP As String = ""
         Dim strMsg As String = ""
         Dim strFilesPath As String
         Dim strTmpWhereSql As String = ""
@@ -798,19 +796,19 @@ ErrorHandler:
             strReportPath = Path.GetDirectoryName(strFileName)
 
             'Open
-            Acc = FreeFile()
+            intFileNo = FreeFile()
             ' The whole file is read before parsing, and strBuff is filled from index 1, so index
             ' 0 is never used. num is a Short, so a file of more than 32767 lines overflows and
             ' returns -1.
-            FileOpen(Acc, strFileName, OpenMode.Input)
+            FileOpen(intFileNo, strFileName, OpenMode.Input)
 
             num = Nothing
-            Do While EOF(Acc) = False
+            Do While EOF(intFileNo) = False
                 num = num + 1
                 ReDim Preserve strBuff(num)
-                strBuff(num) = LineInput(Acc)
+                strBuff(num) = LineInput(intFileNo)
             Loop
-            FileClose(Acc)
+            FileClose(intFileNo)
 
             Ix = Nothing
 
@@ -949,7 +947,7 @@ ErrorHandler:
 
         Dim blnMap As Boolean
         Dim strMap As String = ""
-        Dim Acc As Short
+        Dim intFileNo As Short
         Dim Ix As Short
         Dim num As Short
         Dim c As Short
@@ -964,7 +962,6 @@ ErrorHandler:
         Dim objdst As Object
         Dim objCmd As OleDbCommand
         Dim strSql As String
-        Dim strRepHCP As String = ""
         Dim strMsg As String = ""
         Dim strFilesPath As String
         Dim strTmpWhereSql As String = ""
@@ -1001,16 +998,16 @@ ErrorHandler:
 
 
             'Open
-            Acc = FreeFile()
-            FileOpen(Acc, strFileName, OpenMode.Input)
+            intFileNo = FreeFile()
+            FileOpen(intFileNo, strFileName, OpenMode.Input)
 
             num = Nothing
-            Do While EOF(Acc) = False
+            Do While EOF(intFileNo) = False
                 num = num + 1
                 ReDim Preserve strBuff(num)
-                strBuff(num) = LineInput(Acc)
+                strBuff(num) = LineInput(intFileNo)
             Loop
-            FileClose(Acc)
+            FileClose(intFileNo)
 
             Ix = Nothing
 
@@ -1149,7 +1146,7 @@ ErrorHandler:
         Dim blnTmp As Boolean
         Dim strTmpTableName As String = ""
         Dim strTmpDatabase As String
-        Dim blnAltex As Boolean = False
+        Dim blnFound As Boolean = False
         Dim strDatabase As String
 
         'database name
@@ -1204,10 +1201,10 @@ ErrorHandler:
 
                 If IO.File.Exists(strTmpDatabase) = False Then
                     strDatabase = strTmpDatabase
-                    blnAltex = True
+                    blnFound = True
                 End If
 
-                If intRetNo = 1000 Or blnAltex = True Then
+                If intRetNo = 1000 Or blnFound = True Then
                     Exit Do
                 End If
 
@@ -1262,7 +1259,7 @@ ErrorHandler:
             ' Find uses.
             objdst = fnCreateDynaset(strSql, objDa, mstrTABLE_NAME & "_Tmp")
         Else
-            lngEndNum = 1201
+            lngEndNum = glngERR_MAKE_SQL
             GoTo ErrorExit
         End If
 
@@ -1334,7 +1331,7 @@ ErrorHandler:
                 If Not strSql = "" Then
                     objdst = fnCreateDynaset(strSql, objDa, "qry_Count")
                 Else
-                    lngRtnVal = 1201
+                    lngRtnVal = glngERR_MAKE_SQL
                 End If
 
                 If Not objdst Is Nothing Then

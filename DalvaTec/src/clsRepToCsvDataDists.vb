@@ -99,13 +99,13 @@ Public Class clsRepToCsvDataDists
 		If strSQL <> "" Then
 			dst = fnCreateDynaset(strSQL, Dad, "tbl_RepToCsvData_Tmp")
 		Else
-			lngErrNum = 1201
+			lngErrNum = glngERR_MAKE_SQL
 			GoTo ErrorExit
 		End If
 		' The old entries are cleared only after the query has run, so a failed query leaves them
 		' in place. Clearing is needed because keys restart at "1" on every call.
 		lngRt = fnRemoveMember(mCol)
-		If lngRt <> 0 Then lngErrNum = 1101 : GoTo ErrorExit
+		If lngRt <> 0 Then lngErrNum = glngERR_DELT_COL : GoTo ErrorExit
 		lngRow = fnAddDBData(dst, "tbl_RepToCsvData_Tmp", strFindKey)
 		If lngRow < 0 Then GoTo ErrorHandler
 		Find = lngRow

@@ -194,7 +194,7 @@ ErrorHandler:
             ' fnAddDBData reads the rows back from the table named mstrTABLE_NAME in this DataSet.
             ds = fnCreateDynaset(strSql, da, mstrTABLE_NAME)
         Else
-            lngErrNo = 1201
+            lngErrNo = glngERR_MAKE_SQL
             GoTo NormalizeExit
         End If
         ' The collection is emptied before loading, so after a successful call it holds only the
@@ -202,7 +202,7 @@ ErrorHandler:
         lngErrNo = fnRemoveMember(mCol)
 
         If lngErrNo <> 0 Then
-            lngErrNo = 1101
+            lngErrNo = glngERR_DELT_COL
         Else
 
             ' A positive result is the number of rows loaded.
@@ -226,7 +226,7 @@ ErrorHandler:
         Find = -Err.Number
     End Function
     Private Function fnAddDBData(ByRef objDst As DataSet) As Integer
-        Dim strMmRow As DataRow
+        Dim objDr As DataRow
         Dim objData As clsRepToCsvData
         Dim strTable As String
         Dim cnt As Integer
@@ -234,30 +234,30 @@ ErrorHandler:
 
         On Error GoTo ErrorHandler
 
-        For Each strMmRow In objDst.Tables(strTable).Rows
+        For Each objDr In objDst.Tables(strTable).Rows
             objData = New clsRepToCsvData
             cnt = cnt + 1
             ' Prefixing vbNullString turns a DBNull column into an empty string, so Val yields 0
             ' and Trim yields "" instead of raising.
-            objData.Key = Trim(CStr(vbNullString & strMmRow("AtNo")))
-            objData.AtNo = Val(CStr(vbNullString & strMmRow("AtNo")))
-            objData.RepAtID = Val(CStr(vbNullString & strMmRow("RepAtID")))
-            objData.FIndexNo = Val(CStr(vbNullString & strMmRow("FIndexNo")))
-            objData.FieldName = Trim(CStr(vbNullString & strMmRow("FieldName")))
-            objData.DataType = Val(CStr(vbNullString & strMmRow("DataType")))
-            objData.ColNum = Val(CStr(vbNullString & strMmRow("ColNum")))
-            objData.FindKey = Val(CStr(vbNullString & strMmRow("FindKey")))
-            objData.ViewField = Val(CStr(vbNullString & strMmRow("ViewField")))
-            objData.SumData = Val(CStr(vbNullString & strMmRow("SumData")))
-            objData.LinkTableID = Val(CStr(vbNullString & strMmRow("LinkTableID")))
-            objData.LinkTable = Trim(CStr(vbNullString & strMmRow("LinkTable")))
-            objData.LinkField = Trim(CStr(vbNullString & strMmRow("LinkField")))
-            objData.LinkFieldNo = Val(CStr(vbNullString & strMmRow("LinkFieldNo")))
-            objData.LinkOrderNo = Val(CStr(vbNullString & strMmRow("LinkOrderNo")))
-            objData.ExcelRange = Trim(CStr(vbNullString & strMmRow("ExcelRange")))
-            objData.PrintComment = Trim(CStr(vbNullString & strMmRow("PrintComment")))
-            objData.LinkRecNo = Val(CStr(vbNullString & strMmRow("LinkRecNo")))
-            objData.Renewal = CDate(VB6.Format(strMmRow("Renewal"), "yyyy/MM/dd HH:mm:ss"))
+            objData.Key = Trim(CStr(vbNullString & objDr("AtNo")))
+            objData.AtNo = Val(CStr(vbNullString & objDr("AtNo")))
+            objData.RepAtID = Val(CStr(vbNullString & objDr("RepAtID")))
+            objData.FIndexNo = Val(CStr(vbNullString & objDr("FIndexNo")))
+            objData.FieldName = Trim(CStr(vbNullString & objDr("FieldName")))
+            objData.DataType = Val(CStr(vbNullString & objDr("DataType")))
+            objData.ColNum = Val(CStr(vbNullString & objDr("ColNum")))
+            objData.FindKey = Val(CStr(vbNullString & objDr("FindKey")))
+            objData.ViewField = Val(CStr(vbNullString & objDr("ViewField")))
+            objData.SumData = Val(CStr(vbNullString & objDr("SumData")))
+            objData.LinkTableID = Val(CStr(vbNullString & objDr("LinkTableID")))
+            objData.LinkTable = Trim(CStr(vbNullString & objDr("LinkTable")))
+            objData.LinkField = Trim(CStr(vbNullString & objDr("LinkField")))
+            objData.LinkFieldNo = Val(CStr(vbNullString & objDr("LinkFieldNo")))
+            objData.LinkOrderNo = Val(CStr(vbNullString & objDr("LinkOrderNo")))
+            objData.ExcelRange = Trim(CStr(vbNullString & objDr("ExcelRange")))
+            objData.PrintComment = Trim(CStr(vbNullString & objDr("PrintComment")))
+            objData.LinkRecNo = Val(CStr(vbNullString & objDr("LinkRecNo")))
+            objData.Renewal = CDate(VB6.Format(objDr("Renewal"), "yyyy/MM/dd HH:mm:ss"))
             ' Members are keyed by AtNo. A repeated AtNo raises on Add, and the method returns the
             ' negated error number.
             mCol.Add(objData, VB6.Format(objData.AtNo, ""))

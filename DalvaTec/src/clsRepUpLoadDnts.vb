@@ -420,15 +420,15 @@ CheckUseridErr:
 	Private Function fnGetSelectSQL(Optional ByVal strAtNo As String = "", Optional ByVal strUpID As String = "", Optional ByVal strRepID As String = "", Optional ByVal blnUpDate As Boolean = False, Optional ByRef strWhereSql As String = "") As String
 		Dim strEQ As String
 		Dim strWildCard As String
-		Dim strTmpSql As String
 		Dim strSql As String
+		Dim strWhere As String
 		
-		strSql = ""
+		strWhere = ""
 		
 		On Error GoTo fnGetSelectSQLErr
 		
 		'SELECT文作成
-		strTmpSql = "SELECT * FROM tbl_RepUpLoadDnt"
+		strSql = "SELECT * FROM tbl_RepUpLoadDnt"
 		
 		If blnUpDate = True Then
 			strEQ = " = "
@@ -439,24 +439,24 @@ CheckUseridErr:
 		End If
 		
 		If Trim(strAtNo) <> "" Then
-			strSql = IIf(Trim(strSql) <> "", strSql & " AND ", strSql)
-			strSql = strSql & " AtNo = " & Val(strAtNo)
+			strWhere = IIf(Trim(strWhere) <> "", strWhere & " AND ", strWhere)
+			strWhere = strWhere & " AtNo = " & Val(strAtNo)
 		End If
 		
 		If Trim(strUpID) <> "" Then
-			strSql = IIf(Trim(strSql) <> "", strSql & " AND ", strSql)
-			strSql = strSql & " UpID = " & Val(strUpID)
+			strWhere = IIf(Trim(strWhere) <> "", strWhere & " AND ", strWhere)
+			strWhere = strWhere & " UpID = " & Val(strUpID)
 		End If
 		
 		If Trim(strRepID) <> "" Then
-			strSql = IIf(Trim(strSql) <> "", strSql & " AND ", strSql)
-			strSql = strSql & " RepID = " & Val(strRepID)
+			strWhere = IIf(Trim(strWhere) <> "", strWhere & " AND ", strWhere)
+			strWhere = strWhere & " RepID = " & Val(strRepID)
 		End If
 		
 		''-----抽出条件が無し→全権のSELECT作成
-		strWhereSql = IIf(Len(strSql) > 0, " WHERE " & strSql, "")
+		strWhereSql = IIf(Len(strWhere) > 0, " WHERE " & strWhere, "")
 		
-		fnGetSelectSQL = strTmpSql & strWhereSql & " ORDER BY RepID, UpID "
+		fnGetSelectSQL = strSql & strWhereSql & " ORDER BY RepID, UpID "
 		
 		Exit Function
 		
@@ -586,9 +586,9 @@ fnGetSelectSQLErr:
             ' them. So only these three are added, in this order.
             objCmd.Parameters.AddWithValue("@RepID", objTmp.RepID)
             objCmd.Parameters.AddWithValue("@UpID", objTmp.UpID)
-            Dim lngRenewal As OleDbParameter = New OleDbParameter("@Renewal", OleDbType.Date)
-            lngRenewal.Value = Now()
-            objCmd.Parameters.Add(lngRenewal)
+            Dim prmRenewal As OleDbParameter = New OleDbParameter("@Renewal", OleDbType.Date)
+            prmRenewal.Value = Now()
+            objCmd.Parameters.Add(prmRenewal)
             Dim intCnt As Integer = objCmd.ExecuteNonQuery
             fnExecuteSql = intCnt
         Catch ex As Exception
@@ -620,8 +620,8 @@ fnGetSelectSQLErr:
         strSqlEnd = ""
         strSqlFile = ""
         
-        Dim strPara As String
-        strPara = ControlChars.Quote
+        Dim strQuote As String
+        strQuote = ControlChars.Quote
         
         Try
             ' A missing file, or an empty file name, leaves that image column out of the statement
@@ -630,7 +630,7 @@ fnGetSelectSQLErr:
             ' quote.
             If System.IO.File.Exists(objTmp.DntFileName) = True Then
                 strSqlEnd = "DntImg "
-                strSqlFile = " LOAD_FILE(" & strPara & objTmp.DntFileName & strPara & ")"
+                strSqlFile = " LOAD_FILE(" & strQuote & objTmp.DntFileName & strQuote & ")"
             End If
             
             If System.IO.File.Exists(objTmp.JpgFileName) = True Then
@@ -641,7 +641,7 @@ fnGetSelectSQLErr:
                     strSqlFile = strSqlFile & ", "
                 End If
                 strSqlEnd = strSqlEnd & "DntImgJpeg "
-                strSqlFile = strSqlFile & " LOAD_FILE(" & strPara & objTmp.JpgFileName & strPara & ")"
+                strSqlFile = strSqlFile & " LOAD_FILE(" & strQuote & objTmp.JpgFileName & strQuote & ")"
             End If
             
             strSqlStart = " INSERT INTO " & strTableName & " "
@@ -694,9 +694,9 @@ fnGetSelectSQLErr:
             ' replaces that value with the JPEG bytes.
             objCmd.Parameters.AddWithValue("@DntImgJpeg", OleDbType.LongVarBinary).Value = objTmp.DntImgJpeg
             
-            Dim lngRenewal As OleDbParameter = New OleDbParameter("@Renewal", OleDbType.Date)
-            lngRenewal.Value = Now()
-            objCmd.Parameters.Add(lngRenewal)
+            Dim prmRenewal As OleDbParameter = New OleDbParameter("@Renewal", OleDbType.Date)
+            prmRenewal.Value = Now()
+            objCmd.Parameters.Add(prmRenewal)
             Dim intCnt As Integer = objCmd.ExecuteNonQuery
             fnSetDBPara = intCnt
         Catch ex As Exception
@@ -730,21 +730,21 @@ fnGetSelectSQLErr:
         strSqlEnd = ""
         strSqlFile = ""
         
-        Dim strPara As String
-        strPara = ControlChars.Quote
+        Dim strQuote As String
+        strQuote = ControlChars.Quote
         
         Try
             'ファイル名の設定
             If System.IO.File.Exists(objTmp.DntFileName) = True Then
                 ' On update, a missing file leaves the stored image unchanged, because only files
                 ' that are found are added to the SET list.
-                strSqlFile = "DntImg = LOAD_FILE(" & strPara & objTmp.DntFileName & strPara & ")"
+                strSqlFile = "DntImg = LOAD_FILE(" & strQuote & objTmp.DntFileName & strQuote & ")"
             End If
             If System.IO.File.Exists(objTmp.JpgFileName) = True Then
                 If strSqlFile.Length > 0 Then
                     strSqlFile = strSqlFile & ", "
                 End If
-                strSqlFile = strSqlFile & "DntImgJpeg = LOAD_FILE(" & strPara & objTmp.JpgFileName & strPara & ")"
+                strSqlFile = strSqlFile & "DntImgJpeg = LOAD_FILE(" & strQuote & objTmp.JpgFileName & strQuote & ")"
             End If
 
             strSqlStart = " UPDATE " & strTableName & " "
@@ -886,8 +886,8 @@ fnUpDateExit:
 
         Const strFunctionName = "GetInputData", lngModule = 999
         
-        Dim strLological As String
-        strLological = ""
+        Dim strErrMsg As String
+        strErrMsg = ""
         
         Dim objDAdapter As New OleDbDataAdapter
         Dim objDst As Object
@@ -898,7 +898,7 @@ fnUpDateExit:
         Erase strCsvLine
         Dim strColData() As String
 
-        Dim sngFileNo As Short, shtLine As Short, shtFieldMax As Short
+        Dim intFileNo As Short, shtLine As Short, shtFieldMax As Short
         Dim lngRet As Integer
 
         Dim strSplitData() As String
@@ -923,22 +923,22 @@ fnUpDateExit:
         ' Dir returns "" when the file does not exist. This is treated as an error, not as an
         ' import with no data.
         If Len(Dir(strFileName)) <= 0 Then
-            strLological = strFileName & "無し"
+            strErrMsg = strFileName & "無し"
             GoTo GetFileInportErr
         End If
 
         'strFIleNameから それぞれのFild Nameをセットする
-        sngFileNo = FreeFile()
-        FileOpen(sngFileNo, strFileName, OpenMode.Input, OpenAccess.Default, OpenShare.Default, -1)
+        intFileNo = FreeFile()
+        FileOpen(intFileNo, strFileName, OpenMode.Input, OpenAccess.Default, OpenShare.Default, -1)
         j = 0
-        Do Until EOF(sngFileNo)
+        Do Until EOF(intFileNo)
             j = j + 1
             ' Lines are stored from index 1, and index 0 stays unused. j is Short, so a file with
             ' more than 32767 lines overflows it and ends in the error path.
             ReDim Preserve strCsvLine(j)
-            strCsvLine(j) = LineInput(sngFileNo)
+            strCsvLine(j) = LineInput(intFileNo)
         Loop
-        FileClose(sngFileNo)
+        FileClose(intFileNo)
 
         shtCntDp = 0
 
@@ -969,8 +969,8 @@ fnUpDateExit:
                 'DBのUpdate処理
                 lngRet = fnUpdateDB(objTmp, mstrTABLE_NAME, strWhere)
                 If lngRet < 0 Then
-                    If -lngRet = 3260 Then
-                        lngErrors = 1203
+                    If -lngRet = OERROR_TRANSLOCK Then
+                        lngErrors = glngERR_LOCK_TRN
                         GoTo GetFileInportErr
                     Else
                         lngErrors = -lngRet
@@ -991,7 +991,7 @@ fnUpDateExit:
 ' The return value is never set on this path. Any error, including a missing file, therefore
 ' returns 0, as the header states.
 GetFileInportErr:
-        Call LogErrA(Err.Number, "FILE", "clsRepUpLoadDnts.fnWorkClassInitialize Method" & Err.Description & "==" & strLological)
+        Call LogErrA(Err.Number, "FILE", "clsRepUpLoadDnts.fnWorkClassInitialize Method" & Err.Description & "==" & strErrMsg)
 
     End Function
 End Class

@@ -268,7 +268,7 @@ ReTry:
         If Not strSql = "" Then
             dst = fnCreateDynaset(strSql, adpt, mstrTABLE_NAME)
         Else
-            lngIReturn = 1201
+            lngIReturn = glngERR_MAKE_SQL
             GoTo Error_Exit
         End If
 
@@ -276,7 +276,7 @@ ReTry:
         ' of appending, and keys restart at "1".
         lngFind = fnRemoveMember(mCol)
         If Not lngFind = 0 Then
-            lngIReturn = 1101
+            lngIReturn = glngERR_DELT_COL
             GoTo Error_Exit
         End If
 
@@ -339,13 +339,13 @@ ReTry:
         If Not strSql = "" Then
             dst = fnCreateDynaset(strSql, adpt, mstrTABLE_NAME)
         Else
-            lngIReturn = 1201
+            lngIReturn = glngERR_MAKE_SQL
             GoTo Error_Exit
         End If
 
         lngFind = fnRemoveMember(mCol)
         If Not lngFind = 0 Then
-            lngIReturn = 1101
+            lngIReturn = glngERR_DELT_COL
             GoTo Error_Exit
         End If
 
@@ -371,19 +371,19 @@ ErrorHandler:
     Private Function fnGetLastID() As Long
         Dim lngReturn As Long
         Dim lngIReturn As Integer
-        Dim strDoumi As String
+        Dim strSql As String
         Dim dst As New DataSet
         Dim adpt As New OleDbDataAdapter
         Dim dr As DataRow
 
         lngReturn = 0
         Try
-            strDoumi = "SELECT MAX(ATNO) AS MAXID FROM tbl_RepUpload"
+            strSql = "SELECT MAX(ATNO) AS MAXID FROM tbl_RepUpload"
 
-            If Not strDoumi = "" Then
-                dst = fnCreateDynaset(strDoumi, adpt, "tmp_LastID")
+            If Not strSql = "" Then
+                dst = fnCreateDynaset(strSql, adpt, "tmp_LastID")
             Else
-                lngIReturn = 1201
+                lngIReturn = glngERR_MAKE_SQL
             End If
 
 
@@ -846,13 +846,13 @@ ErrorHandler:
             cmd.Parameters.AddWithValue("@RepName", objTmp.RepName & " ")
             Dim prm As OleDbParameter
             ' Dates not later than the cutoff are stored as 1999/12/31.
-            If objTmp.UpLoadDate > "#1999/12/31#" Then
+            If objTmp.UpLoadDate > gstrNULL_DATE Then
                 prm = New OleDbParameter("@UpLoadDate", OleDbType.Date)
                 prm.Value = objTmp.UpLoadDate
                 cmd.Parameters.Add(prm)
             Else
                 prm = New OleDbParameter("@UpLoadDate", OleDbType.Date)
-                prm.Value = CDate("#1999/12/31#")
+                prm.Value = CDate(gstrNULL_DATE)
                 cmd.Parameters.Add(prm)
             End If
 
@@ -1013,7 +1013,7 @@ ErrorHandler:
         If Not strSQL = "" Then
             dst = fnCreateDynaset(strSQL, adpt, "tbl_RepUpload_Tmp")
         Else
-            lngIReturn = 1201
+            lngIReturn = glngERR_MAKE_SQL
             GoTo Error_Exit
         End If
 
@@ -1128,8 +1128,8 @@ ErrorHandler:
                 lngIReturn = fnUpdateDB(objWork, mstrTABLE_NAME, strSqlKey)
 
                 If lngIReturn < 0 Then
-                    If -lngIReturn = 3260 Then
-                        lngReturn = 1203
+                    If -lngIReturn = OERROR_TRANSLOCK Then
+                        lngReturn = glngERR_LOCK_TRN
                         GoTo ErrorHandler
                     End If
                     lngReturn = -lngIReturn

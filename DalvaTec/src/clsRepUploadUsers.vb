@@ -230,7 +230,7 @@ ErrOnLine:
         If strSql <> "" Then
             objDst = fnCreateDynaset(strSql, objAdp, mstrTABLE_NAME)
         Else
-            lngErrNo = 1201
+            lngErrNo = glngERR_MAKE_SQL
             GoTo ErrNoData
         End If
 
@@ -238,7 +238,7 @@ ErrOnLine:
         ' leaves the old members in place.
         lngRet = fnRemoveMember(mCol)
         If lngRet <> 0 Then
-            lngErrNo = 1101
+            lngErrNo = glngERR_DELT_COL
             GoTo ErrNoData
 
         End If
@@ -307,15 +307,15 @@ ErrOnLine:
 
     Private Function fnGetDeleteSQL(ByVal lngAtID As Integer) As String
 
-        Dim strWhereSql As String
+        Dim strSql As String
 
         On Error GoTo ErrOnLine
 
-        strWhereSql = "DELETE FROM " & mstrTABLE_NAME & " WHERE"
+        strSql = "DELETE FROM " & mstrTABLE_NAME & " WHERE"
 
-        strWhereSql = strWhereSql & " AtID = " & lngAtID
+        strSql = strSql & " AtID = " & lngAtID
 
-        Return strWhereSql
+        Return strSql
 
 ErrOnLine:
         LogErrA(Err.Number, "DB", "clsRepUploadUser:fnGetDeleteSQL Method" & Err.Description, False)

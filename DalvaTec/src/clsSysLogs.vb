@@ -169,7 +169,7 @@ Public Class clsSysLogs
 
         Else
             '---	エラー用に戻されたエラーコードもセット
-            lngEventNo = 1201
+            lngEventNo = glngERR_MAKE_SQL
             GoTo ExitProc
 
         End If
@@ -179,7 +179,7 @@ Public Class clsSysLogs
         '''----
         lngResult = fnRemoveMember(mCol)
         If lngResult <> 0 Then
-            lngEventNo = 1101
+            lngEventNo = glngERR_DELT_COL
             GoTo ExitProc
         End If
 
@@ -236,7 +236,7 @@ Err_Renamed:
 
             Else
                 '---	エラー用に戻されたエラーコードもセット
-                lngEventNo = 1201
+                lngEventNo = glngERR_MAKE_SQL
 
             End If
 
@@ -284,7 +284,7 @@ Err_Renamed:
     Private Function fnAddDBData(ByRef objDst As Object) As Integer
         '----------------------------
         '''--機能説明    変数定義
-        Dim strTNA As String
+        Dim strTableName As String
         'Key
         Dim intCnt As Integer
         Dim vntTypeKey As Object        'Key 文字列
@@ -294,7 +294,7 @@ Err_Renamed:
 
         '----------------------------
         '''--機能説明    テーブル名
-        strTNA = Trim(mstrTABLE_NAME)
+        strTableName = Trim(mstrTABLE_NAME)
 
         '----------------------------
         '''--機能説明    エラーの場合、エラー処理へ
@@ -304,7 +304,7 @@ Err_Renamed:
         '----------------------------
         '''--機能説明    データ行ごとの処理
         '''----
-        For Each drgTmp In objDst.Tables(strTNA).Rows
+        For Each drgTmp In objDst.Tables(strTableName).Rows
             typObj = New clsSysLog
             ' The count rises only for rows read, so the result equals the number of rows loaded.
             intCnt += 1
@@ -984,8 +984,8 @@ Err_Renamed:
             Else
                 ' Error 3260 is reported as 1203; any other failure keeps its own number. Both
                 ' come back negated.
-                If -lngResult = 3260 Then  '-- デットロックの場合
-                    lngEventNo = 1203
+                If -lngResult = OERROR_TRANSLOCK Then  '-- デットロックの場合
+                    lngEventNo = glngERR_LOCK_TRN
                 Else
                     lngEventNo = -lngResult
 
@@ -993,7 +993,7 @@ Err_Renamed:
                 GoTo ExitProc
             End If
         Else
-            lngEventNo = 1201
+            lngEventNo = glngERR_MAKE_SQL
             GoTo ExitProc
         End If
 
@@ -1122,7 +1122,7 @@ Err_Renamed:
         Else
             '----------------------------
             '''--機能説明    失敗の場合、エラー番号をセット
-            lngResult = 1201
+            lngResult = glngERR_MAKE_SQL
             GoTo ExitProc
 
         End If

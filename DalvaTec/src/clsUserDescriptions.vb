@@ -86,16 +86,16 @@ Public Class clsUserDescriptions
     Public Function Find(ByVal strFindKey As String) As Integer
         Dim lngRtn As Integer
         Dim lngErr As Integer
-        Dim strRegName As String
+        Dim strSql As String
         Dim objRcdst As DataSet = New DataSet
         Dim sqldta As OleDbDataAdapter = New OleDbDataAdapter
         On Error GoTo ErrorHandler
 
-        strRegName = fnGetSelectSQL(strFindKey)    'select文を取得する
-        If strRegName <> "" Then
-            objRcdst = fnCreateDynaset(strRegName, sqldta, "tbl_User_Tmp")
+        strSql = fnGetSelectSQL(strFindKey)    'select文を取得する
+        If strSql <> "" Then
+            objRcdst = fnCreateDynaset(strSql, sqldta, "tbl_User_Tmp")
         Else
-            lngErr = 1201
+            lngErr = glngERR_MAKE_SQL
             GoTo ErrorExit
         End If
 
@@ -103,7 +103,7 @@ Public Class clsUserDescriptions
         ' on. A failed clear returns -1101.
         lngRtn = fnRemoveMember(mCol)                               'collectionを削除する  (at ModDatabase.bas)
         If lngRtn <> 0 Then
-            lngErr = 1101
+            lngErr = glngERR_DELT_COL
         Else
             lngRtn = fnAddDBData(objRcdst, "tbl_User_Tmp", strFindKey)                                'DBデータをcollectionに格納する (in this class)
             If lngRtn < 0 Then

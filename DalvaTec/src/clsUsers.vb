@@ -128,7 +128,7 @@ Public Class clsUsers
         If strSQL <> "" Then
             objDBDyna = fnCreateDynaset(strSQL, objAdpt, mstrTABLE_NAME)
         Else
-            intErrCode = 1201
+            intErrCode = glngERR_MAKE_SQL
             GoTo ErrCodeHandler
         End If
 
@@ -136,7 +136,7 @@ Public Class clsUsers
         '前データがあった場合クリア
         intRtn = fnRemoveMember(mCol)
         If intRtn <> 0 Then
-            intErrCode = 1101
+            intErrCode = glngERR_DELT_COL
             GoTo ErrCodeHandler
         End If
 
@@ -567,7 +567,7 @@ Update_ErrorHandler:
             If strSQL <> "" Then
                 objDBDyna = fnCreateDynaset(strSQL, objAdpt, strTmpTbl)
             Else
-                intErrCode = 1201
+                intErrCode = glngERR_MAKE_SQL
                 GoTo ErrorHandler
             End If
 
@@ -633,13 +633,13 @@ GetSelectMasteUIDSQL_ErrorHandler:
         If strSQL <> "" Then
             objDBDyna = fnCreateDynaset(strSQL, objAdpt, strTmpTbl)
         Else
-            intErrCode = 1201
+            intErrCode = glngERR_MAKE_SQL
             GoTo ErrorHandler
         End If
 
         intRtn = fnRemoveMember(mCol)
         If intRtn <> 0 Then
-            intErrCode = 1101
+            intErrCode = glngERR_DELT_COL
             GoTo ErrorHandler
 
         End If
@@ -873,12 +873,12 @@ ErrorHandler:
                             If intRtn < 0 Then
 
                                 'テーブルがロックされている場合
-                                If -intRtn = 3260 Then
-                                    intDelErr = 1203
+                                If -intRtn = OERROR_TRANSLOCK Then
+                                    intDelErr = glngERR_LOCK_TRN
                                 Else
                                     intDelErr = -intRtn
                                 End If
-                                Call LogErr(0, 200, intDelErr, , "UserInport(UpDate) //FileName=" + strFileName + _
+                                Call LogErr(0, enmSysLogType.enmInportUser, intDelErr, , "UserInport(UpDate) //FileName=" + strFileName + _
                                  "=" + CStr(intk) + " //UserID=" + strWriteData)
 
                             End If
@@ -894,15 +894,15 @@ ErrorHandler:
                         If intRtn < 0 Then
 
                             'テーブルがロックされている場合
-                            If -intRtn = 3260 Then
-                                intDelErr = 1203
+                            If -intRtn = OERROR_TRANSLOCK Then
+                                intDelErr = glngERR_LOCK_TRN
                             Else
                                 intDelErr = -intRtn
                             End If
-                            Call LogErr(0, 200, 0, , "UserInport(Delete) //FileName=" + strFileName + _
+                            Call LogErr(0, enmSysLogType.enmInportUser, 0, , "UserInport(Delete) //FileName=" + strFileName + _
                              "=" + CStr(intk) + " //UserID=" + strWriteData)
                         Else
-                            Call LogErr(0, 200, -1, , "UserInport(Delete) //FileName=" + strFileName + _
+                            Call LogErr(0, enmSysLogType.enmInportUser, -1, , "UserInport(Delete) //FileName=" + strFileName + _
                               "=" + CStr(intk) + " //UserID=" + strWriteData)
 
                         End If
@@ -999,7 +999,7 @@ ErrorHandler:
             Dim rtn As Integer
             rtn = cmd.ExecuteNonQuery()
 
-            fnDeleteDB = CInt(rtn)
+            fnDeleteDB = rtn
 
             'Close Access database.
             gobjDBConnetction.Close()

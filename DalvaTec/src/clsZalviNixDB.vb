@@ -24,19 +24,19 @@ Public Class clsZalviNixDB
     Private mvarclsRepListObjects As clsRepListObjects
     Private mvarclsRepListObjectsTxts As clsRepListObjectTxts
     Private mvarclsUserDescriptions As clsUserDescriptions
-    Private mvarclsRepFieldDescriptions As clsRepFieldDestincts
+    Private mvarclsRepFieldDestincts As clsRepFieldDestincts
     Private mvarclsRepToCsvDatas As clsRepToCsvDatas
     Private mvarclsRepToCsvDataDists As clsRepToCsvDataDists
 
     Public Property RepFieldDestincts() As clsRepFieldDestincts
         Get
-            If mvarclsRepFieldDescriptions Is Nothing Then
-                mvarclsRepFieldDescriptions = New clsRepFieldDestincts
+            If mvarclsRepFieldDestincts Is Nothing Then
+                mvarclsRepFieldDestincts = New clsRepFieldDestincts
             End If
-            RepFieldDestincts = mvarclsRepFieldDescriptions
+            RepFieldDestincts = mvarclsRepFieldDestincts
         End Get
         Set(ByVal value As clsRepFieldDestincts)
-            mvarclsRepFieldDescriptions = value
+            mvarclsRepFieldDestincts = value
         End Set
     End Property
 
@@ -418,7 +418,7 @@ Public Class clsZalviNixDB
                 For Each FixCol In .Columns
 
                     If FixCol.Type <> DataTypeEnum.adDate Then
-                        FixCol.Attributes = 2
+                        FixCol.Attributes = ADOX.ColumnAttributesEnum.adColNullable
                     End If
                 Next
 
@@ -680,7 +680,7 @@ Public Class clsZalviNixDB
 
         Dim lngFind As Long
         Dim lngRepAtId As Long
-        Dim clsRepList As clsRepList
+        Dim objRepList As clsRepList
         Dim strRepId As String
         Dim strTableName As String
         Dim lngUpRecCount As Long
@@ -703,11 +703,11 @@ Public Class clsZalviNixDB
         lngUpRecCount = lngRepAtId
 
         lngRtn = RepLists.Find("", strRepId, "", "", "", "")
-        For Each clsRepList In RepLists
-            If clsRepList.RepID = strRepId Then
-                lngRepAtId = clsRepList.RepAtID
-                lngLinkRecFIndexNo = clsRepList.LinkRecFIndexNo
-                strLinkRecNoFieldName = clsRepList.LinkRecNoFieldName
+        For Each objRepList In RepLists
+            If objRepList.RepID = strRepId Then
+                lngRepAtId = objRepList.RepAtID
+                lngLinkRecFIndexNo = objRepList.LinkRecFIndexNo
+                strLinkRecNoFieldName = objRepList.LinkRecNoFieldName
                 Exit For
             End If
         Next

@@ -149,7 +149,7 @@ DBErr:
     End Function
 
     Public Function fnCreateDynaset(ByRef strSql As String, ByRef objDataAdp As OleDbDataAdapter, ByVal strTableName As String) As Object
-        Dim objRmFuzzySql As System.Data.DataSet = New System.Data.DataSet
+        Dim objDst As System.Data.DataSet = New System.Data.DataSet
         Dim RetValADO As Object
         Dim intResult As Integer
         Dim strTable As String = ""
@@ -163,8 +163,8 @@ DBErr:
                 intResult = OpenDB(gstrDbPath, gstrDbFile)
             End If
             objDataAdp = New System.Data.OleDb.OleDbDataAdapter(strSql, gobjDBConnetction)
-            objDataAdp.Fill(objRmFuzzySql, strTable)
-            RetValADO = objRmFuzzySql
+            objDataAdp.Fill(objDst, strTable)
+            RetValADO = objDst
 
         Catch Ex As Exception
             LogErrA(-1, "DBB", "modDatabase.fnCreateDynaset Method" & Ex.GetHashCode & "//" & Ex.Message, False)
@@ -180,7 +180,7 @@ DBErr:
             ByRef objDataAdp As OleDbDataAdapter, ByVal strTableName As String, _
             ByRef objDbConnection As OleDbConnection) As Object
 
-        Dim objRmFuzzySql As New System.Data.DataSet
+        Dim objDst As New System.Data.DataSet
         Dim RetValADO As Object
         Dim intResult As Integer
         Dim strTable As String = ""
@@ -198,8 +198,8 @@ DBErr:
                 End If
             End If
             objDataAdp = New System.Data.OleDb.OleDbDataAdapter(strSql, objDbConnection)
-            objDataAdp.Fill(objRmFuzzySql, strTable)
-            RetValADO = objRmFuzzySql
+            objDataAdp.Fill(objDst, strTable)
+            RetValADO = objDst
 
         Catch Ex As Exception
             LogErrA(-1, "DBB", "modDatabase.fnCreateDynaset Method" & Ex.GetHashCode & "//" & Ex.Message, False)

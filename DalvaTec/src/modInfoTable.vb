@@ -137,7 +137,7 @@ Public Class clsInfoFields
         ' every call, and adding a key that already exists raises an error.
         intRetC = fnRemoveMember(mCol)
         If intRetC <> 0 Then
-            lngErr = 1101 'ERR1101
+            lngErr = glngERR_DELT_COL 'ERR1101
             Find = -1
             Exit Function
         End If
@@ -316,10 +316,10 @@ Public Class clsInfoTables
         Dim intRetC As Integer
         Dim lngCount As Long
         Dim lngErr As Long
-        Dim strSQL As String = ""
+        Dim strDataSource As String = ""
         Dim strConnect As String
-        Dim dcmTable As DataTable
-        Dim intClb As Integer
+        Dim dtbTables As DataTable
+        Dim intRow As Integer
 
         If gobjDBConnetction Is Nothing Then
             intRetC = OpenDB(gstrDbPath, gstrDbFile, False)
@@ -329,7 +329,7 @@ Public Class clsInfoTables
             If gobjDBConnetction.State <> ConnectionState.Open Then
                 gobjDBConnetction.Open()
             End If
-            strSQL = gobjDBConnetction.DataSource
+            strDataSource = gobjDBConnetction.DataSource
         Catch ex As System.Exception
             LogErrA(-1, "DB", "clsInfoFields:Find Method OpenDB" & ex.GetHashCode & "//" & ex.Message, True)
         End Try
@@ -339,25 +339,25 @@ Public Class clsInfoTables
         ' clsInfoFields.Find: the keys restart at "1".
         intRetC = fnRemoveMember(mCol)
         If intRetC <> 0 Then
-            lngErr = 1101 'ERR1101
+            lngErr = glngERR_DELT_COL 'ERR1101
             Find = -1
             Exit Function
         End If
 
         Try
             strConnect = "Provider=Microsoft.Jet.OLEDB.4.0;" & _
-                         "Data Source=" & strSQL & ";" & _
+                         "Data Source=" & strDataSource & ";" & _
                          "Jet OLEDB:Engine Type=5;"
             ' Every row of the Tables schema is added. Rows are not filtered by table type.
-            dcmTable = gobjDBConnetction.GetSchema("Tables")
-            For intClb = 0 To dcmTable.Rows.Count - 1
+            dtbTables = gobjDBConnetction.GetSchema("Tables")
+            For intRow = 0 To dtbTables.Rows.Count - 1
                 objInfoTable = New clsInfoTable
                 lngCount = lngCount + 1
                 objInfoTable.Key = lngCount
-                objInfoTable.TableName = dcmTable.Rows(intClb).Item("TABLE_NAME").ToString
+                objInfoTable.TableName = dtbTables.Rows(intRow).Item("TABLE_NAME").ToString
                 mCol.Add(objInfoTable, Compatibility.VB6.Format(lngCount))
                 objInfoTable = Nothing
-            Next intClb
+            Next intRow
             Find = lngCount
         Catch ex As System.Exception
 

@@ -505,7 +505,6 @@ ErrorHandle:
 
         Dim strArray() As String = Nothing
         Dim lngRet As Long
-        Dim strRet As String
 
         ' Only the first two "/" parts are used: the part before the first "/" becomes the field
         ' name with "F_" added, and the second becomes the data name. Missing parts come back as
@@ -543,9 +542,7 @@ ErrorHandle:
                 lngDataFigures = 255
         End Select
 
-        strRet = strDataName
-
-        Return strRet
+        Return strDataName
 
     End Function
 
