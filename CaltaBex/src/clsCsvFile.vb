@@ -42,8 +42,8 @@ Public Class clsCsvFile
 	''' missing. If parsing stops with an error, the rows read so far stay loaded and are counted.
 	''' </summary>
 	Public Function GetCsvFileData(ByVal strFileName As String) As Long
-		Dim iUB As Integer
-        Dim iLBy As Integer
+		Dim intRow As Integer
+        Dim intCol As Integer
         Dim CsvD As clsCsvData 'ローカルコピー
         Dim csvv As clsDataValue
 
@@ -61,24 +61,24 @@ Public Class clsCsvFile
                 MyReader.SetDelimiters(",")
                 ' データをすべて読み込む
                 Dim currentRow As String()
-                iUB = 0
+                intRow = 0
                 While Not MyReader.EndOfData
                     currentRow = MyReader.ReadFields()
 
-                    iUB = iUB + 1
-                    If iUB = 1 Then
+                    intRow = intRow + 1
+                    If intRow = 1 Then
                         ' The header row gets key "1", so data rows start at key "2". For example,
                         ' the third line of the file is key "3" at position 2.
-                        CsvD = mvarclsCsvHDatas.Add(CStr(iUB))
+                        CsvD = mvarclsCsvHDatas.Add(CStr(intRow))
                     Else
-                        CsvD = mvarclsCsvDatas.Add(CStr(iUB))
+                        CsvD = mvarclsCsvDatas.Add(CStr(intRow))
                     End If
-                    CsvD.RowIndex = iUB
-                    iLBy = 0
+                    CsvD.RowIndex = intRow
+                    intCol = 0
                     For Each currentField As String In currentRow
-                        iLBy = iLBy + 1
+                        intCol = intCol + 1
                         ' Field keys are "1", "2" and so on, so they never repeat within a row.
-                        csvv = CsvD.DataValues.Add(CStr(iLBy))
+                        csvv = CsvD.DataValues.Add(CStr(intCol))
                         If currentField.Length > 0 Then
                             ' Only one leading apostrophe is dropped, so "''a" becomes "'a".
                             If Left(currentField, 1) = "'" Then
@@ -86,7 +86,7 @@ Public Class clsCsvFile
                             End If
                         End If
                         csvv.DataValue = currentField
-                        csvv.IndexNo = iLBy
+                        csvv.IndexNo = intCol
                     Next
                 End While
             End Using
@@ -95,7 +95,7 @@ Public Class clsCsvFile
 
         End Try
 
-        Return iUB
+        Return intRow
 
     End Function
 

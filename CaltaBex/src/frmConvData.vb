@@ -131,7 +131,7 @@ Public Class frmConvData
         Dim lngCol As Integer
         Dim lngRow As Integer = 0
         Dim lngList As Long = 0
-        Dim lngDataAtNo As Long
+        Dim lngRepAtID As Long
         Dim objRepD As DalvaTec.clsRepData
         Dim objRepF As DalvaTec.clsRepField
         Dim objDataV As DalvaTec.clsDataValue
@@ -145,7 +145,7 @@ Public Class frmConvData
             ' The first form entry with a matching RepID wins. With no match the table name stays
             ' empty and the field lookup uses 0.
             If objLst.RepID = strRepID Then
-                lngDataAtNo = objLst.RepAtID
+                lngRepAtID = objLst.RepAtID
                 strTableName = objLst.RepTableName
                 mstrTableName = strTableName
                 strTif = gobjInfo.AppDefaultPath & "\LORRALOR_Form" & objLst.TiffFormatFileName
@@ -156,7 +156,7 @@ Public Class frmConvData
                 Exit For
             End If
         Next
-        lngList = gobjRMData.RepFields.Find("", lngDataAtNo, "", "", "", False)
+        lngList = gobjRMData.RepFields.Find("", lngRepAtID, "", "", "", False)
         lngList = gobjRMData.RepDatas.Find(gobjRMData.RepFields, strTableName, lngAtNo, "", "", "", False, 100, "")
         If lngList <= 0 Then
             fnLoadDB = 0
@@ -561,7 +561,7 @@ Public Class frmConvData
         Dim lngReturn As Long
         Dim objRepD As DalvaTec.clsRepData
         Dim objDataV As DalvaTec.clsDataValue = Nothing
-        Dim strR1 As String = ""
+        Dim strFieldName As String = ""
         Dim lngDntUpLog As Long
         Dim fltX As Single
         Dim fltY As Single
@@ -582,7 +582,7 @@ Public Class frmConvData
         '  ---変更部分をデータベースに書き込む-----
         For lngRow = 10 To FpSpread1_Sheet1.RowCount - 1
             lngCount = lngCount + 1
-            strR1 = FpSpread1_Sheet1.GetValue(lngRow, 1)
+            strFieldName = FpSpread1_Sheet1.GetValue(lngRow, 1)
             objVal = FpSpread1_Sheet1.GetValue(lngRow, 0)
             For Each objRepD In gobjRMData.RepDatas
                 ' AtNo 0 lets the update write the record again, and the new number is looked up
@@ -592,7 +592,7 @@ Public Class frmConvData
                 ' update.
                 lngDntUpLog = objRepD.UploadLogID
                 For Each objDataV In objRepD.DataValues
-                    If objDataV.FieldName = strR1 Then
+                    If objDataV.FieldName = strFieldName Then
                         Select Case objDataV.DataType
                             Case DalvaTec.modVeldeBexEnum.enmDBDataType.TypeDate
                                 ' An unparsable date keeps the stored value.
@@ -719,8 +719,8 @@ Public Class frmConvData
         ' rely on.
         Dim blnRet As Boolean = fnLoadDntFile(strDntFile)
         Dim lngReturn As Long
-        Dim sngY As Single
-        Dim sngHR As Single
+        Dim sngRatio As Single
+        Dim sngPanelHeight As Single
         Dim lngRet As Long
         Dim lngZoom As Long = 100
 
@@ -730,7 +730,7 @@ Public Class frmConvData
         End If
         mvarImages.PicWidth = 2
         mvarImages.PicHeight = 2
-        sngHR = Panel1.Height
+        sngPanelHeight = Panel1.Height
         mvarImages.SelectColor = gobjInfo.InfoStd.SelectColorArea
         ' The template is used only when a path is given and the file exists.
         If strTiffFile.Length > 0 Then
@@ -740,10 +740,10 @@ Public Class frmConvData
         End If
 
         ' Fit-to-height zoom: a panel 527 high and a display height of 1054 give 0.5, so 50 %.
-        sngY = sngHR / mobjDntI.DispHight
+        sngRatio = sngPanelHeight / mobjDntI.DispHight
         tlsXAxisDef.Text = intDefX
         tlsYAxisDef.Text = intDefY
-        lngZoom = CLng(sngY * 100)
+        lngZoom = CLng(sngRatio * 100)
         tlsComboRatio.Text = lngZoom
 
         sbRedraw(lngZoom)
@@ -831,8 +831,8 @@ Public Class frmConvData
         Dim lngOut As Long
         Dim blnRet As Boolean
         Dim lngRatio As Long
-        ' 13 is the Enter key. The offset is committed on Enter or when the box loses focus.
-        If e.KeyValue = 13 Then
+        ' The offset is committed on Enter or when the box loses focus.
+        If e.KeyValue = Keys.Enter Then
             ' Non-numeric text is reverted to the last accepted offset.
             If Not IsNumeric(tlsYAxisDef.Text) Then
                 tlsYAxisDef.Text = mintDefY
@@ -922,7 +922,7 @@ Public Class frmConvData
         If intRow >= FpSpread1_Sheet1.RowCount Then
             Exit Sub
         End If
-        colSelect = If(FpSpread1_Sheet1.Cells(intRow, 1).BackColor <> Color.Cyan, Color.Black, Color.Black)
+        colSelect = Color.Black
         objBorder = New FarPoint.Win.LineBorder(colSelect, 0)
         ' Resets every value cell's border before the red border marks the chosen row.
         For lngI = 0 To FpSpread1_Sheet1.RowCount - 1
@@ -1168,7 +1168,7 @@ Public Class frmConvData
         Dim lngRow As Integer
         Dim lngCol As Integer
         Dim lngReturn As Long
-        Dim lngDTCount As Long = 0
+        Dim lngRepAtID As Long = 0
         Dim lngDtail As Long
         Dim lngFindPointer As Long
         Dim lngRet As Long
@@ -1180,11 +1180,11 @@ Public Class frmConvData
         Dim blnIsExecute As Boolean = False
         Dim strDntFile As String = ""
         Dim strCsvFile As String = ""
-        Dim strDntook As String = ""
+        Dim strFormFile As String = ""
         Dim strFormat As String = ""
-        Dim strTmp As String = ""
-        Dim strAt As String
-        Dim strDnt As String = ""
+        Dim strTableName As String = ""
+        Dim strRepID As String
+        Dim strTempFolder As String = ""
         Dim strMsg As String = ""
         Dim lngLogID As Long = 0
         On Error Resume Next
@@ -1202,16 +1202,16 @@ Public Class frmConvData
             End If
         End If
         '  変換処理の実行
-        strAt = mstrRepID
+        strRepID = mstrRepID
         ' Offsets come from the text boxes, so uncommitted edits are used too.
         sngX = Val(tlsXAxisDef.Text)
         sngY = Val(tlsYAxisDef.Text)
         lngFindPointer = gobjRMData.RepLists.Find("", "", "", "", "", "")
         For Each objLst As DalvaTec.clsRepList In gobjRMData.RepLists
-            If objLst.RepID = strAt Then
+            If objLst.RepID = strRepID Then
                 strFormat = objLst.LORRALORFormatFileName
-                lngDTCount = objLst.RepAtID
-                strTmp = objLst.RepTableName
+                lngRepAtID = objLst.RepAtID
+                strTableName = objLst.RepTableName
                 blnIsExecute = True
                 Exit For
             End If
@@ -1226,9 +1226,9 @@ Public Class frmConvData
                 Exit For
             End If
         Next
-        strDnt = gobjInfo.AppDefaultPath & "\Temp"
-        If System.IO.Directory.Exists(strDnt) = False Then
-            System.IO.Directory.CreateDirectory(strDnt)
+        strTempFolder = gobjInfo.AppDefaultPath & "\Temp"
+        If System.IO.Directory.Exists(strTempFolder) = False Then
+            System.IO.Directory.CreateDirectory(strTempFolder)
         End If
 
         strDntFile = mobjDntI.DntFileName
@@ -1236,8 +1236,8 @@ Public Class frmConvData
         If System.IO.File.Exists(strDntFile) = False Then
             Exit Sub
         End If
-        strCsvFile = strDnt & "\ReExchange.CSV"
-        strDntook = gobjInfo.AppDefaultPath & "\LORRALOR_Form" & strFormat
+        strCsvFile = strTempFolder & "\ReExchange.CSV"
+        strFormFile = gobjInfo.AppDefaultPath & "\LORRALOR_Form" & strFormat
         ' The old output is deleted so a failed conversion cannot import results from an earlier
         ' run.
         If System.IO.File.Exists(strCsvFile) Then
@@ -1251,10 +1251,10 @@ Public Class frmConvData
         objF.Refresh()
         Me.Refresh()
         ' Converts into the temp CSV, which is then imported with the form's field list.
-        strMsg = gobjCallaVia.ExchangeDnt(strDntFile, strCsvFile, strDntook, sngX, sngY)
+        strMsg = gobjCallaVia.ExchangeDnt(strDntFile, strCsvFile, strFormFile, sngX, sngY)
 
-        lngReturn = gobjRMData.RepFields.Find("", lngDTCount, "", "", "", False)
-        lngReturn = gobjRMData.RepDatas.GetFileInport(gobjRMData.RepFields, strTmp, lngDTCount, strAt, strMsg, gobjRMData.SysLogs, lngRet, strDntFile, lngDtail, True)
+        lngReturn = gobjRMData.RepFields.Find("", lngRepAtID, "", "", "", False)
+        lngReturn = gobjRMData.RepDatas.GetFileInport(gobjRMData.RepFields, strTableName, lngRepAtID, strRepID, strMsg, gobjRMData.SysLogs, lngRet, strDntFile, lngDtail, True)
 
         ' Uses the same row layout as fnLoadDB, with fields past index 10 starting at row 10. Only
         ' the first record is shown.
@@ -1369,7 +1369,7 @@ Public Class frmConvData
         Dim lngOut As Long
         Dim blnRet As Boolean
         Dim lngRatio As Long
-        If e.KeyValue = 13 Then
+        If e.KeyValue = Keys.Enter Then
             If Not IsNumeric(tlsXAxisDef.Text) Then
                 tlsXAxisDef.Text = mintDefX
             End If
@@ -1426,19 +1426,17 @@ Public Class frmConvData
 
         Try
             Dim objImgFile As System.IO.Stream
-            Dim strFileName As String
-            strFileName = strFilePath
 
-            If System.IO.File.Exists(strFileName) = False Then
+            If System.IO.File.Exists(strFilePath) = False Then
                 MsgBox("イメージデータファイルが見つかりません。" & vbCrLf & _
                                 "イメージデータファイルが手動で移動もしくは削除されています。" & vbCrLf & _
-                                "File... " & strFileName, MsgBoxStyle.Critical, "ファイルが見つかりません。")
+                                "File... " & strFilePath, MsgBoxStyle.Critical, "ファイルが見つかりません。")
                 Return Nothing
             End If
-            objList.SetValue(intRow, intCol, strFileName)
+            objList.SetValue(intRow, intCol, strFilePath)
             Dim lngH As Long
             objImg.Style = FarPoint.Win.RenderStyle.Stretch
-            objImgFile = System.IO.File.Open(strFileName, IO.FileMode.Open)
+            objImgFile = System.IO.File.Open(strFilePath, IO.FileMode.Open)
             objList.Cells(intRow, intCol).CellType = objImg
             objList.Cells(intRow, intCol).Value = System.Drawing.Image.FromStream(objImgFile)
             lngH = objList.Columns(intCol).Width

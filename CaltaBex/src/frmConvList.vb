@@ -46,7 +46,7 @@ Public Class frmConvList
             objItem.SubItems.Add(stFileName)
             ' Bytes to kilobytes, rounded to even: 1536 bytes gives 2, and 2560 bytes also gives
             ' 2.
-            lngSize = CLng(Val(objFInfo.Length.ToString) / 1024)
+            lngSize = CLng(objFInfo.Length / 1024)
             objItem.SubItems.Add(CStr(lngSize))
             ' Three empty cells fill the paper, template ID and template name columns, so the CSV
             ' path stays at index 6 and the image path at 7, where sbLoadDnt reads them.
@@ -152,7 +152,6 @@ Public Class frmConvList
             ' The viewer gets an empty annotation name when TranceDnt is not 1 or the file is
             ' missing.
             If gobjInfo.InfoStd.TranceDnt = 1 Then
-                stDntFile = stDntFile
                 If System.IO.File.Exists(stDntFile) = False Then
                     stDntFile = ""
                 End If

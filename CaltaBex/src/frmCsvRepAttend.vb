@@ -214,18 +214,18 @@ ErrorHandler:
     Private Sub cmdApply_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdApply.Click
 
         Dim lngRow As Integer
-        Dim strA As String = txtCsvCode.Text
-        Dim strB As String = txtCsvTitle.Text
+        Dim strCsvCode As String = txtCsvCode.Text
+        Dim strCsvTitle As String = txtCsvTitle.Text
         Dim lngRet As Long
 
         On Error Resume Next
 
-        If strA.Length = 0 Then
+        If strCsvCode.Length = 0 Then
             MsgBox("出力コードが入力されていません。", MsgBoxStyle.Critical, "登録")
             Exit Sub
         End If
 
-        If strB.Length = 0 Then
+        If strCsvTitle.Length = 0 Then
             MsgBox("出力名が入力されていません。", MsgBoxStyle.Critical, "登録")
             Exit Sub
         End If
@@ -683,7 +683,6 @@ ErrorHandler:
         Dim objRepList As DalvaTec.clsRepList
         Dim strP As String = ""
         Dim strSplit() As String = Nothing
-        Dim strA As String = ""
         Dim lngGetRepAtID As Long = 0
         Dim lngNo As Integer
         Dim lngRecCnt As Integer
@@ -943,8 +942,8 @@ ErrorHandler:
         ' Only the first selection range is used. lngEndRow holds the range's RowCount, not its
         ' last row.
         For lngIdx = 0 To objRange.Length - 1
-            lngStRow = Val(objRange(lngIdx).Row.ToString())
-            lngEndRow = Val(objRange(lngIdx).RowCount.ToString())
+            lngStRow = objRange(lngIdx).Row
+            lngEndRow = objRange(lngIdx).RowCount
             Exit For
         Next
 
@@ -1021,8 +1020,8 @@ ErrorHandler:
         objRange = fpList.ActiveSheet.GetSelections
 
         For lngIdx = 0 To objRange.Length - 1
-            lngStRow = Val(objRange(lngIdx).Row.ToString())
-            lngEndRow = Val(objRange(lngIdx).RowCount.ToString())
+            lngStRow = objRange(lngIdx).Row
+            lngEndRow = objRange(lngIdx).RowCount
             Exit For
         Next
 

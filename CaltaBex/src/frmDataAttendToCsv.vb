@@ -75,7 +75,6 @@ Public Class frmDataAttendToCsv
             strY = dtmDT.Year
             strM = dtmDT.Month
             strD = dtmDT.Day
-            strTimeS = strTimeS
             strTimeE = ""
             dtmDT = DateSerial(dtmDT.Year, dtmDT.Month, dtmDT.Day)
             strTimeS = Format(dtmDT, "yyyy/MM/dd")
@@ -491,9 +490,9 @@ Public Class frmDataAttendToCsv
         Dim strImgPath As String = ""
         Dim lngDID As Long
         Dim objDnt As DalvaTec.clsRepUpLoad
-        Dim lngUploadLogID As Long
+        Dim lngUpLogCol As Long
         Dim lngCnt As Long = 0
-        Dim lngUploadLogNO As Long = 0
+        Dim lngUpLoadAtNo As Long = 0
         Dim strFolder As String = ""
         Dim strImg As String = ""
         Dim strImgDir As String = ""
@@ -511,24 +510,24 @@ Public Class frmDataAttendToCsv
             strFolder = gobjInfo.InfoWD.TargetFolder
             lngDID = Val(objListView.FocusedItem.Text)
 
-            lngUploadLogID = fnGetUpLogID(strRepID)
+            lngUpLogCol = fnGetUpLogColumn(strRepID)
 
             ' Exit Sub leaves the whole method, not just this Try, so without an upload log
             ' position the edit form is never opened.
-            If lngUploadLogID <= 0 Then
+            If lngUpLogCol <= 0 Then
                 Exit Sub
             End If
 
-            ' The index from fnGetUpLogID is used directly as a sub-item index. It reads the
+            ' The index from fnGetUpLogColumn is used directly as a sub-item index. It reads the
             ' upload log number only if the list's sub-items follow the visible field order
             ' counted there.
-            lngUploadLogNO = CLng(Val(objListView.FocusedItem.SubItems(CInt(lngUploadLogID)).Text))
+            lngUpLoadAtNo = CLng(Val(objListView.FocusedItem.SubItems(CInt(lngUpLogCol)).Text))
 
-            lngCnt = gobjRMData.RepUpLoads.Find(CStr(lngUploadLogNO), "", "", "", "", "", "", "", "")
+            lngCnt = gobjRMData.RepUpLoads.Find(CStr(lngUpLoadAtNo), "", "", "", "", "", "", "", "")
 
 
             For Each objDnt In gobjRMData.RepUpLoads
-                If objDnt.AtNo = lngUploadLogNO Then
+                If objDnt.AtNo = lngUpLoadAtNo Then
                     strImgDir = objDnt.ImgFileName
 
                     strImg = strImgDir
@@ -589,7 +588,7 @@ Public Class frmDataAttendToCsv
     ''' UploadLogID give 2. Returns 0 when the field is not found and also when it is the first
     ''' visible field; sbLoadDnt treats both cases as having no upload log.
     ''' </summary>
-    Private Function fnGetUpLogID(ByVal strRepID As String) As Long
+    Private Function fnGetUpLogColumn(ByVal strRepID As String) As Long
         Dim lngCnt As Long
         Dim lngCnt0 As Long
         Dim objRepField As DalvaTec.clsRepField
@@ -902,7 +901,7 @@ Public Class frmDataAttendToCsv
             If Err.Number <> 0 Then
                 gobjLogging.ErrLog(-Err.Number, "FRM", "frm_Viewer.sbListFormatReportList:" & Err.Description, Nothing)
             End If
-            Return CLng(intRow)
+            Return intRow
     End Function
     Private Function fnSetSpreadDataCSV(ByVal objReptoCsv As DalvaTec.clsRepToCsvData, ByVal strDataValue As String, ByVal intRow As Integer, ByVal intCol As Integer) As Long
 
@@ -966,9 +965,6 @@ Public Class frmDataAttendToCsv
                         ' stored without a leading slash.
                         If strValue.Length > 0 Then
                             strDataValue = strValue & "/" & strDataValue
-                        Else
-                            strDataValue = strDataValue
-
                         End If
                     Case 3
                         strDataValue = strValue & "/" & strDataValue
@@ -1008,7 +1004,7 @@ Public Class frmDataAttendToCsv
         If Err.Number <> 0 Then
             gobjLogging.ErrLog(-Err.Number, "FRM", "frm_Viewer.sbListFormatReportList:" & Err.Description, Nothing)
         End If
-        Return CLng(intRow)
+        Return intRow
 
     End Function
     Private Sub TabControl1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TabControl1.SelectedIndexChanged
@@ -1158,15 +1154,15 @@ Public Class frmDataAttendToCsv
         Dim intRow As Integer
         Dim objItem As ListViewItem
         Dim objRepList As DalvaTec.clsRepList
-        Dim strSource As String = ""
-        Dim strRepCode As String = ""
-        Dim strRepName As String = ""
+        Dim strRepAtID As String = ""
+        Dim strReportName As String = ""
+        Dim strTableName As String = ""
         Dim strRepID As String = ""
         Dim dtmDate As DateTime = #12:00:00 AM#
         Dim lngCnt0 As Long
         Dim objHeader As Windows.Forms.ColumnHeader
-        Dim RowCount As Integer
-        Dim ItemCount As Integer
+        Dim intCol As Integer
+        Dim intHeaderIndex As Integer
         Dim objRepData As DalvaTec.clsRepData
         Dim strUserID As String = ""
 
@@ -1191,40 +1187,39 @@ Public Class frmDataAttendToCsv
 
 
         ' Columns 2 to Count-1 each hold one report code, and the focused row holds that report's
-        ' record number in the same column. intRow runs from 3, so RowCount starts at index 2.
+        ' record number in the same column. intRow runs from 3, so intCol starts at index 2.
         For intRow = 3 To lstRecordNos.Columns.Count()
-            RowCount = intRow - 1
+            intCol = intRow - 1
             ' A page group without a record of this report has no cell, or an empty one, in its column.
-            If RowCount >= lstRecordNos.FocusedItem.SubItems.Count OrElse lstRecordNos.FocusedItem.SubItems(RowCount).Text = "" Then Continue For
-            lngRecNo = CLng(Val(lstRecordNos.FocusedItem.SubItems(RowCount).Text))
+            If intCol >= lstRecordNos.FocusedItem.SubItems.Count OrElse lstRecordNos.FocusedItem.SubItems(intCol).Text = "" Then Continue For
+            lngRecNo = CLng(Val(lstRecordNos.FocusedItem.SubItems(intCol).Text))
             strHeader = ""
-            strRepCode = ""
-            strRepName = ""
-            strSource = ""
+            strReportName = ""
+            strTableName = ""
+            strRepAtID = ""
             For Each objHeader In lstRecordNos.Columns
 
-                ItemCount = objHeader.Index
+                intHeaderIndex = objHeader.Index
 
-                If ItemCount = RowCount Then
+                If intHeaderIndex = intCol Then
                     strHeader = objHeader.Text
 
                     For Each objRepList In gobjRMData.RepLists
                         If objRepList.RepCode = strHeader Then
-                            ' Despite the names, strRepCode receives the report name and
-                            ' strRepName the table name. sbAddListMixRow then gets the header text
-                            ' as the code and strRepCode as the name.
-                            strRepCode = objRepList.ReportName
-                            strRepName = objRepList.RepTableName
-                            strSource = CStr(objRepList.RepAtID)
+                            ' sbAddListMixRow gets the header text as the code and
+                            ' strReportName as the name.
+                            strReportName = objRepList.ReportName
+                            strTableName = objRepList.RepTableName
+                            strRepAtID = CStr(objRepList.RepAtID)
                             Exit For
                         End If
                     Next
 
                     ' A header with no matching report leaves the table name empty, so no record
                     ' is read, but a row is still added.
-                    If strRepName.Length > 0 Then
-                        lngCnt0 = gobjRMData.RepFields.Find("", strSource, "", "", "", False)
-                        lngCnt0 = gobjRMData.RepDatas.Find(gobjRMData.RepFields, strRepName, CStr(lngRecNo), "", "", "", False, 100, "")
+                    If strTableName.Length > 0 Then
+                        lngCnt0 = gobjRMData.RepFields.Find("", strRepAtID, "", "", "", False)
+                        lngCnt0 = gobjRMData.RepDatas.Find(gobjRMData.RepFields, strTableName, CStr(lngRecNo), "", "", "", False, 100, "")
                         For Each objRepData In gobjRMData.RepDatas
                             If objRepData.AtNo = lngRecNo Then
                                 strUserID = objRepData.UserID
@@ -1236,7 +1231,7 @@ Public Class frmDataAttendToCsv
 
                     End If
 
-                    sbAddListMixRow(strHeader, strRepCode, lngRecNo, strUserID, dtmDate)
+                    sbAddListMixRow(strHeader, strReportName, lngRecNo, strUserID, dtmDate)
                     Exit For
                 End If
             Next

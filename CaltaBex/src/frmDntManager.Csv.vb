@@ -22,21 +22,21 @@ Partial Public Class frmDntManager
         lngRet = gobjRMData.CsvLists.Count
 
         Dim objListItem As System.Windows.Forms.ListViewItem
-        Dim clsCsvListItem As clsCsvList
+        Dim objCsvList As clsCsvList
 
         lstCsv.Items.Clear()
 
-        For Each clsCsvListItem In gobjRMData.CsvLists
+        For Each objCsvList In gobjRMData.CsvLists
 
             objListItem = lstCsv.Items.Add(lstCsv.Items.Count + 1)
             ' Column 0 holds CsvAtID, replacing the row number passed to Add. The update, delete
             ' and assign handlers read the ID back with Val(FocusedItem.Text), and sorter4
             ' compares column 0 as an integer, so the ID must stay in this column.
-            objListItem.Text = clsCsvListItem.CsvAtID
-            objListItem.SubItems.Add(clsCsvListItem.CsvCode)
-            objListItem.SubItems.Add(clsCsvListItem.CsvTitle)
-            objListItem.SubItems.Add(clsCsvListItem.CsvFileName)
-            objListItem.SubItems.Add(clsCsvListItem.Renewal)
+            objListItem.Text = objCsvList.CsvAtID
+            objListItem.SubItems.Add(objCsvList.CsvCode)
+            objListItem.SubItems.Add(objCsvList.CsvTitle)
+            objListItem.SubItems.Add(objCsvList.CsvFileName)
+            objListItem.SubItems.Add(objCsvList.Renewal)
 
         Next
         ' Columns are sized to their header text, not to their contents.
@@ -526,11 +526,11 @@ Partial Public Class frmDntManager
             If lstData.FocusedItem Is Nothing Then Exit Try
 
             lngWork = Val(lstData.FocusedItem.Text)
-            lngUpLogID = fnGetUpLogID(strUpLogKey)
+            lngUpLogID = fnGetUpLogColumn(strUpLogKey)
             ' A value of zero or less ends the search with an empty folder.
             If lngUpLogID <= 0 Then Exit Try
 
-            ' The value from fnGetUpLogID is used as the subitem index of the column that holds
+            ' The value from fnGetUpLogColumn is used as the subitem index of the column that holds
             ' AtNo.
             lngAtNo = Val(lstData.FocusedItem.SubItems(CInt(lngUpLogID)).Text)
 

@@ -25,7 +25,7 @@ Partial Public Class frmDntManager
         Dim strFromChar As String
         Dim strToChar As String
         Dim intIndexNo As Integer
-        Dim alngRepID As Long
+        Dim lngRepAtID As Long
         Dim lngRows As Long
         Dim strSQL1 As String
         Dim strSQL2 As String
@@ -77,7 +77,6 @@ Partial Public Class frmDntManager
                 strDataE = Month(datS)
                 strTemp = DateAndTime.Day(datS)
 
-                strFromChar = strFromChar
                 strToChar = ""
                 datS = DateSerial(Year(datS), Month(datS), DateAndTime.Day(datS))
                 strFromChar = Format(datS, "yyyy/MM/dd")
@@ -108,10 +107,10 @@ Partial Public Class frmDntManager
 
         gobjRMData.RepDatas.DeleteAllCollection()
         lngRows = gobjRMData.RepLists.Find("", "", "", "", "", "")
-        For Each clsListField As clsRepList In gobjRMData.RepLists
-            If clsListField.RepID = strRepID Then
-                strRepTableName = clsListField.RepTableName
-                alngRepID = clsListField.RepAtID
+        For Each objRepList As clsRepList In gobjRMData.RepLists
+            If objRepList.RepID = strRepID Then
+                strRepTableName = objRepList.RepTableName
+                lngRepAtID = objRepList.RepAtID
                 If lngRows > 0 Then
                     strSQL1 = gobjRMData.fnSetSql(enmDBDataType.TypeText, "RepID", strRepID, "", False, "")
                     If strSQL1 <> "" Then
@@ -145,7 +144,7 @@ Partial Public Class frmDntManager
 
                     If clstKeyColumn.CheckedItems.Count > 0 And txtDataFindKeyWord.Text.Length > 0 Then
                         strKeyWord = txtDataFindKeyWord.Text
-                        lngRows = gobjRMData.RepFields.Find("", alngRepID, "", "", "", False)
+                        lngRows = gobjRMData.RepFields.Find("", lngRepAtID, "", "", "", False)
                         For Each objItem In clstKeyColumn.CheckedItems
                             strDataTemplate = objItem
                             intIndexNo = strDataTemplate.IndexOf(":")
@@ -186,8 +185,8 @@ Partial Public Class frmDntManager
         Next
 
         If gobjRMData.RepDatas.Count > 0 Then
-            For Each clsListField As clsRepField In gobjRMData.RepFields
-                If clsListField.ViewField >= 1 Then
+            For Each objRepField As clsRepField In gobjRMData.RepFields
+                If objRepField.ViewField >= 1 Then
                     lngViewCount = lngViewCount + 1
                 End If
             Next
@@ -222,7 +221,7 @@ Partial Public Class frmDntManager
         Dim strFromChar As String
         Dim strToChar As String
         Dim intIndexNo As Integer
-        Dim alngRepID As Long
+        Dim lngRepAtID As Long
         Dim lngRows As Long
         Dim strSQL1 As String
         Dim strSQL2 As String
@@ -271,7 +270,6 @@ Partial Public Class frmDntManager
                 strDataE = Month(datS)
                 strTemp = DateAndTime.Day(datS)
 
-                strFromChar = strFromChar
                 strToChar = ""
                 datS = DateSerial(Year(datS), Month(datS), DateAndTime.Day(datS))
                 strFromChar = Format(datS, "yyyy/MM/dd")
@@ -311,8 +309,8 @@ Partial Public Class frmDntManager
         For Each objList As clsRepList In gobjRMData.RepLists
             If objList.RepID = strRepID Then
                 strRepTableName = objList.RepTableName
-                alngRepID = objList.RepAtID
-                lngRows = gobjRMData.RepFields.Find("", alngRepID, "", "", "", False)
+                lngRepAtID = objList.RepAtID
+                lngRows = gobjRMData.RepFields.Find("", lngRepAtID, "", "", "", False)
                 For Each objField As clsRepField In gobjRMData.RepFields
                     If objField.FIndexNo = intSEQ Then
                         strKeyName = objField.FieldName
@@ -374,8 +372,8 @@ Partial Public Class frmDntManager
         Next
 
         If gobjRMData.RepDatas.Count > 0 Then
-            For Each clsListField As clsRepField In gobjRMData.RepFields
-                If clsListField.ViewField >= 1 Then
+            For Each objRepField As clsRepField In gobjRMData.RepFields
+                If objRepField.ViewField >= 1 Then
                     lngViewCount = lngViewCount + 1
                 End If
             Next
@@ -398,7 +396,7 @@ Partial Public Class frmDntManager
     End Function
 
 
-    Private Function fnGetUpLogID(ByRef strRepID As String) As Long
+    Private Function fnGetUpLogColumn(ByRef strRepID As String) As Long
 
         Dim strDataTemplate As String
         Dim strColHeader As String
@@ -407,7 +405,7 @@ Partial Public Class frmDntManager
 
         strDataTemplate = ""
         strColHeader = ""
-        fnGetUpLogID = 0
+        fnGetUpLogColumn = 0
         On Error Resume Next
 
         strDataTemplate = cboDataTemplate.Text
@@ -422,13 +420,13 @@ Partial Public Class frmDntManager
         End If
 
         lngField = gobjRMData.RepLists.Find("", strRepID, "", "", "", "")
-        For Each clsListField As clsRepList In gobjRMData.RepLists
-            lngField = gobjRMData.RepFields.Find("", clsListField.RepAtID, "", "", "", False)
-            For Each clsRepField As clsRepField In gobjRMData.RepFields
-                If clsRepField.ViewField > 0 Then
-                    fnGetUpLogID = fnGetUpLogID + 1
-                    If StrConv(clsRepField.FieldName, VbStrConv.Uppercase) = StrConv("UploadLogID", VbStrConv.Uppercase) Then
-                        fnGetUpLogID = fnGetUpLogID - 1
+        For Each objRepList As clsRepList In gobjRMData.RepLists
+            lngField = gobjRMData.RepFields.Find("", objRepList.RepAtID, "", "", "", False)
+            For Each objRepField As clsRepField In gobjRMData.RepFields
+                If objRepField.ViewField > 0 Then
+                    fnGetUpLogColumn = fnGetUpLogColumn + 1
+                    If StrConv(objRepField.FieldName, VbStrConv.Uppercase) = StrConv("UploadLogID", VbStrConv.Uppercase) Then
+                        fnGetUpLogColumn = fnGetUpLogColumn - 1
                         Exit For
                     End If
                 End If
@@ -493,7 +491,7 @@ Partial Public Class frmDntManager
         Dim intIndexNo As Integer
 
         Dim strRepID As String
-        Dim strSQL As String
+        Dim strRepAtID As String
         Dim lngField As Long
         Dim lngKeyField As Long
         Dim blnNoKey As Boolean
@@ -504,7 +502,7 @@ Partial Public Class frmDntManager
         Dim intLoop As Integer
         Dim tlistSyuturyokuData As clsRepData
 
-        strSQL = ""
+        strRepAtID = ""
 
         On Error Resume Next
 
@@ -522,12 +520,12 @@ Partial Public Class frmDntManager
 
         For Each objList As clsRepList In gobjRMData.RepLists
             If objList.RepID = strRepID Then
-                strSQL = objList.RepAtID
+                strRepAtID = objList.RepAtID
                 Exit For
             End If
         Next
 
-        lngField = gobjRMData.RepFields.Find("", strSQL, "", "", "", False)
+        lngField = gobjRMData.RepFields.Find("", strRepAtID, "", "", "", False)
         For Each objField As clsRepField In gobjRMData.RepFields
             If objField.FindKey = 1 Then
                 lngKeyField = lngKeyField + 1

@@ -21,9 +21,9 @@ Partial Public Class frmDntManager
         Dim strCsvFile As String = ""
         Dim strDnt As String
         Dim strDntFile As String = ""
-        Dim strD As String = ""
+        Dim strDntName As String = ""
         Dim strImgFile As String = ""
-        Dim strI As String = ""
+        Dim strImgName As String = ""
         Dim blnFoundDnt As Boolean = False
         Dim strRepBaseBath As String
         Dim strImgBath As String
@@ -38,9 +38,9 @@ Partial Public Class frmDntManager
             lngRC = gobjRMData.RepUpLoads.Find(lngUpID, "", "", "", "", "", "", "", "")
             For Each objUpLog In gobjRMData.RepUpLoads
                 ' Only the first record whose AtNo equals lngUpID is used.
-                If CDbl(objUpLog.AtNo) = lngUpID Then
-                    strI = objUpLog.ImgFileName
-                    strD = objUpLog.DntFileName
+                If objUpLog.AtNo = lngUpID Then
+                    strImgName = objUpLog.ImgFileName
+                    strDntName = objUpLog.DntFileName
                     blnFoundDnt = True
                     Exit For
                 End If
@@ -52,8 +52,8 @@ Partial Public Class frmDntManager
                 Exit Function
             End If
 
-            strDnt = strDntBath & "\" & strD
-            strImgFile = strImgBath & "\" & strI
+            strDnt = strDntBath & "\" & strDntName
+            strImgFile = strImgBath & "\" & strImgName
 
             ' The Dnt file goes to the viewer only when TranceDnt is checked and the file exists.
             ' Otherwise an empty name is passed.
@@ -671,7 +671,6 @@ Partial Public Class frmDntManager
         Dim objRepUp As DalvaTec.clsRepUpLoad
         Dim strImgFile As String = ""
         Dim strDntFile As String = ""
-        Dim strCsvFile As String = ""
         Dim strWDROOT As String = ""
         Dim strTempID As String = ""
         Dim strRepID As String = ""
@@ -690,7 +689,7 @@ Partial Public Class frmDntManager
             lngAtNo = VB.Val(lstData.FocusedItem.Text)
 
             'ログＩＤ取得
-            lngNoIdx = fnGetUpLogID(strTempID)
+            lngNoIdx = fnGetUpLogColumn(strTempID)
             If strTempID.Length = 0 Then Exit Sub
             If strTempID = "" Then Exit Sub
 
@@ -706,8 +705,7 @@ Partial Public Class frmDntManager
                 ' Matched on AtNo here, whereas fnShowDntView matches on LogAtNo.
                 If objRepUp.AtNo = lngUpAtNo Then
                     'Dnt検索、ファイルパス決定
-                    strCsvFile = objRepUp.ImgFileName
-                    strImgFile = strCsvFile
+                    strImgFile = objRepUp.ImgFileName
                     Exit For
                 End If
             Next

@@ -360,7 +360,6 @@ Partial Public Class frmDntManager
         Dim strMonth As String = ""
         Dim strDay As String = ""
         Dim dtLogStart As Date
-        Dim lsvList As System.Windows.Forms.ListView
 
         Try
             '----------------------------------------------------------------------
@@ -395,9 +394,7 @@ Partial Public Class frmDntManager
 
             lngCount = gobjRMData.SysLogs.Count
 
-            lsvList = lstLog
-            sbInitresultListLog(lsvList, False)
-            lstLog = lsvList
+            sbInitresultListLog(lstLog, False)
             lstLog.Items.Clear()
 
             For Each objInfo In gobjRMData.SysLogs
@@ -437,8 +434,6 @@ Partial Public Class frmDntManager
         Dim strpapersizeDir As String
 
         Dim dtLogStart As Date
-        Dim lsvList As System.Windows.Forms.ListView
-        Dim bolUpLoad As Boolean
         Dim strFimeName As String = ""
         Dim strTypeName As String
         Dim strTemplateName As String
@@ -497,12 +492,7 @@ Partial Public Class frmDntManager
             ' lstLog is shared by the upload log and the system log. Each search rebuilds the
             ' columns for its own layout before filling, and the system log search does the same
             ' with sbInitresultListLog.
-            lsvList = lstLog
-            bolUpLoad = False
-            sbInitListUplog(lsvList, bolUpLoad)
-            ' lstLog is set from the local afterwards, so lstLog holds whatever ListView lsvList
-            ' refers to after the initializer returns.
-            lstLog = lsvList
+            sbInitListUplog(lstLog, False)
             lstLog.Items.Clear()
 
             For Each objInfo In gobjRMData.RepUpLoads

@@ -140,7 +140,6 @@ Public Class frmDntViewer
 
         fnLoadDntFile = False
         mobjDnt = New DntFileLib.DntData
-        System.IO.File.Exists(strFileName)
         lngRtn = mobjDnt.LoadDntDataFile(strFileName, False)
         ' A negative result means the load failed, and the paper settings are left as they were.
         If lngRtn < 0 Then Exit Function

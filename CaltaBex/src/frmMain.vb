@@ -394,7 +394,7 @@ Public Class frmMain
 
             If Not blnAuto Then
                 If lstFile.Items.Count > 0 Then
-                    If MsgBox("ファイルを取得しました。" & Chr(13) & Chr(10) & _
+                    If MsgBox("ファイルを取得しました。" & vbCrLf & _
                               "引き続きテンプレートIDの確認処理を行いますか？", MsgBoxStyle.Question + MsgBoxStyle.YesNo) = MsgBoxResult.No Then
                         Exit Function
                     End If
@@ -723,7 +723,7 @@ Public Class frmMain
             If blnFind Then
                 'UserIDが既にDBにある場合
                 If strCheckUserName <> strSelectUserName And strSelectUserName.Length > 0 Then
-                    If MsgBox("登録されているユーザ名と入力されたユーザ名が異なります。" & Chr(13) & Chr(10) & _
+                    If MsgBox("登録されているユーザ名と入力されたユーザ名が異なります。" & vbCrLf & _
                                "入力されたユーザ名をデータベースに更新しますか？", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "ユーザID") = MsgBoxResult.Yes Then
                         blnFind = False
                         For Each objUser In gobjRMData.Users
@@ -743,7 +743,7 @@ Public Class frmMain
             Else
                 'UserIDが既にDBにない場合
 
-                If MsgBox("入力されたユーザID、ユーザ名がデータベースに存在しません。" & Chr(13) & Chr(10) & _
+                If MsgBox("入力されたユーザID、ユーザ名がデータベースに存在しません。" & vbCrLf & _
                           "入力されたユーザ名をデータベースに追加しますか？", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "ユーザID") = MsgBoxResult.Yes Then
 
 
@@ -807,7 +807,7 @@ Public Class frmMain
         Dim strMoveFile As String = ""
 
         Dim strCsvFile As String = ""
-        Dim strReportFile As String = ""
+        Dim strTableName As String = ""
 
         Dim strResFile As String = ""
         Dim strResCsvFile As String = ""
@@ -831,9 +831,6 @@ Public Class frmMain
 
         Dim strFileName As String = ""
 
-        Dim xMake As TelroLin.clsCsvDatas = Nothing
-        Dim xats As TelroLin.clsCsvDatas = Nothing
-
         Dim lngDataCnt As Long = 0
         Dim blnCsvDataUpLoadResult As Boolean
 
@@ -852,15 +849,15 @@ Public Class frmMain
         Dim objRepFile As clsRepField
 
         Dim lngDataID As Long
-        Dim lngLogID As Long
+        Dim lngRet As Long
 
         Dim lngExecCount As Long
         Dim objResult As Windows.Forms.ListViewItem
 
-        Dim strExt As String = ""
+        Dim strCheckFile As String = ""
         Dim strTempFolder As String = ""
 
-        Dim strModeFilter As String = ""
+        Dim strFormFolder As String = ""
         Dim strSearchDntFile As String
 
 
@@ -895,12 +892,12 @@ Public Class frmMain
                 Next
             End If
 
-            strModeFilter = gobjInfo.AppDefaultPath & "\LORRALOR_Form"
+            strFormFolder = gobjInfo.AppDefaultPath & "\LORRALOR_Form"
 
 
             ' Every .jpg at the top level of LORRALOR_Form is deleted on each run, so that folder must
             ' not hold JPEGs meant to stay.
-            For Each strSearchDntFile In My.Computer.FileSystem.GetFiles(strModeFilter, FileIO.SearchOption.SearchTopLevelOnly, "*.jpg")
+            For Each strSearchDntFile In My.Computer.FileSystem.GetFiles(strFormFolder, FileIO.SearchOption.SearchTopLevelOnly, "*.jpg")
                 My.Computer.FileSystem.DeleteFile(strSearchDntFile)
             Next
 
@@ -942,7 +939,7 @@ Public Class frmMain
             ' A copy of the rows: each converted row leaves the list, and Mono's enumerator would skip the next.
             For Each objList In New ArrayList(lstTargetFile.Items)
                 lngResultID = -1
-                strReportFile = ""
+                strTableName = ""
                 strTargetImgFile = ""
 
                 ' DoEvents lets the progress form and the abort flag update. The flag is checked
@@ -992,7 +989,7 @@ Public Class frmMain
                         Me.Update()
 
                         blnFind = False
-                        lngLogID = gobjRMData.RepLists.Find("", "", "", "", "", "")
+                        lngRet = gobjRMData.RepLists.Find("", "", "", "", "", "")
                         For Each objRep In gobjRMData.RepLists
                             If objRep.RepID = strRepID Then
                                 strLorralorFormFileName = objRep.LORRALORFormatFileName
@@ -1000,7 +997,7 @@ Public Class frmMain
                                 sngDy = objRep.YAxis
                                 lngRepAtid = objRep.RepAtID
 
-                                strReportFile = objRep.RepTableName
+                                strTableName = objRep.RepTableName
 
                                 strTargetImgFile = gobjInfo.AppDefaultPath & "\LORRALOR_Form" & objRep.TiffFormatFileName
                                 blnFind = True
@@ -1073,7 +1070,7 @@ Public Class frmMain
 
                                 Dim dntFileLib1 As New DntFileLib.DntData
 
-                                lngLogID = dntFileLib1.LoadDntDataFile(strOldFileBackup, False)
+                                lngRet = dntFileLib1.LoadDntDataFile(strOldFileBackup, False)
 
                                 Dim objImage As New DntFileLib.clsImgDatas
                                 objImage.BackGroundTifFile = strTargetImgFile
@@ -1083,7 +1080,7 @@ Public Class frmMain
                                 ' The JPEG takes the temp copy's base name and goes to the run
                                 ' folder.
                                 strJpgFile = strOutputPath & "\" & Path.GetFileNameWithoutExtension(strDntFileName) & ".jpg"
-                                lngLogID = objImage.fnSaveImage(strJpgFile, 60, DntFileLib.modDntFileLib.enmImgFileType.enmJpg)
+                                lngRet = objImage.fnSaveImage(strJpgFile, 60, DntFileLib.modDntFileLib.enmImgFileType.enmJpg)
                                 dntFileLib1.ClearBuffer()
                                 dntFileLib1 = Nothing
                                 objImage = Nothing
@@ -1097,13 +1094,13 @@ Public Class frmMain
 
                                     ' Moves the CSV next to the JPEG; a return of 0 marks the row
                                     ' as transferred.
-                                    lngLogID = fnCopyCsvAndImageFileToServer(gobjInfo, _
+                                    lngRet = fnCopyCsvAndImageFileToServer(gobjInfo, _
                                                                              strResCsvFile, _
                                                                              strJpgFile, _
                                                                              strFolder, _
                                                                              0, _
                                                                              "")
-                                    If lngLogID = 0 Then
+                                    If lngRet = 0 Then
                                         blnTrance = True
                                     End If
 
@@ -1113,21 +1110,21 @@ Public Class frmMain
 
                             ' Each path recorded for the result row is the file as it exists now,
                             ' or empty when it is not found.
-                            strExt = Path.GetDirectoryName(strOldFileBackup) & "\" & Path.GetFileName(strResCsvFile)
-                            If System.IO.File.Exists(strExt) Then
-                                strResCsv = strExt
+                            strCheckFile = Path.GetDirectoryName(strOldFileBackup) & "\" & Path.GetFileName(strResCsvFile)
+                            If System.IO.File.Exists(strCheckFile) Then
+                                strResCsv = strCheckFile
                             Else
                                 strResCsv = ""
                             End If
-                            strExt = strOldFileBackup
-                            If System.IO.File.Exists(strExt) Then
-                                strResFile = strExt
+                            strCheckFile = strOldFileBackup
+                            If System.IO.File.Exists(strCheckFile) Then
+                                strResFile = strCheckFile
                             Else
                                 strResFile = ""
                             End If
-                            strExt = strJpgFile
-                            If System.IO.File.Exists(strExt) Then
-                                strResImgFile = strExt
+                            strCheckFile = strJpgFile
+                            If System.IO.File.Exists(strCheckFile) Then
+                                strResImgFile = strCheckFile
                             Else
                                 strResImgFile = ""
                             End If
@@ -1158,7 +1155,7 @@ Public Class frmMain
                                 ' upload record lngResultID. lngDataID receives the data number
                                 ' through ByRef, and a result above 0 counts as imported.
                                 lngDataCnt = fnUpLoadCsvDataToDB(lngRepAtid, _
-                                                                 strReportFile, _
+                                                                 strTableName, _
                                                                  strResCsv, _
                                                                  lngResultID, _
                                                                  strOldFileBackup, _
@@ -1281,7 +1278,7 @@ Public Class frmMain
         Dim strNewFileName As String = ""
         Dim strWriteFolder As String = ""
 
-        Dim strTempOutore As String = ""
+        Dim strOutputFolder As String = ""
 
         '出力先フォルダ作成処理
         Try
@@ -1297,14 +1294,14 @@ Public Class frmMain
             End If
 
             ' The destination is the folder the JPEG already lies in. When the JPEG is missing,
-            ' strTempOutore stays empty and CreateDirectory("") throws ArgumentException. The
+            ' strOutputFolder stays empty and CreateDirectory("") throws ArgumentException. The
             ' function then returns -1 with nothing moved.
             If System.IO.File.Exists(strImgFile) Then
-                strTempOutore = Path.GetDirectoryName(strImgFile)
+                strOutputFolder = Path.GetDirectoryName(strImgFile)
             End If
 
-            If Not Directory.Exists(strTempOutore) Then
-                Directory.CreateDirectory(strTempOutore)
+            If Not Directory.Exists(strOutputFolder) Then
+                Directory.CreateDirectory(strOutputFolder)
             End If
             'ローカル出力フォルダへコピー()
             strNewFileName = Path.GetFileNameWithoutExtension(strCsvFile)
@@ -1313,12 +1310,12 @@ Public Class frmMain
             ' JPEG is moved under the same base. Example: if A.csv already sits in the folder, the
             ' pair becomes A_1.csv and A_1.jpg.
             If System.IO.File.Exists(strCsvFile) Then
-                strWriteFile = fnCheckOverWriteOutputFile(strTempOutore, strNewFileName, ".csv", "")
+                strWriteFile = fnCheckOverWriteOutputFile(strOutputFolder, strNewFileName, ".csv", "")
                 System.IO.File.Move(strCsvFile, strWriteFile)
             End If
 
             If System.IO.File.Exists(strImgFile) Then
-                strWriteFile = strTempOutore & "\" & strNewFileName & ".jpg"
+                strWriteFile = strOutputFolder & "\" & strNewFileName & ".jpg"
                 System.IO.File.Move(strImgFile, strWriteFile)
             End If
 
@@ -1996,15 +1993,15 @@ Public Class frmMain
 
         Dim lngCnt As Long
         Dim lngUpLogID As Long
-        Dim lngDataID As Long
+        Dim lngUpLoadAtNo As Long
         Dim objUpLoad As clsRepUpLoad
         Dim strFilePath As String = ""
         Dim strBackupDntFile As String
         Dim strJpgFile As String = ""
-        Dim lngLogID As Long
+        Dim lngDataAtNo As Long
 
         lngCnt = 0
-        lngDataID = 0
+        lngUpLoadAtNo = 0
 
         Dim strTargetFolder As String = ""
         Dim strDntFileName As String = ""
@@ -2021,15 +2018,15 @@ Public Class frmMain
 
             ' Column 7 holds the upload record number and column 8 the data number appended after
             ' the DB import.
-            lngDataID = CLng(Val(lstTranceResult.FocusedItem.SubItems(7).Text))
+            lngUpLoadAtNo = CLng(Val(lstTranceResult.FocusedItem.SubItems(7).Text))
             strRepID = lstTranceResult.FocusedItem.SubItems(5).Text
-            lngLogID = CLng(Val(lstTranceResult.FocusedItem.SubItems(8).Text))
+            lngDataAtNo = CLng(Val(lstTranceResult.FocusedItem.SubItems(8).Text))
 
-            lngUpLogID = fnGetUpLogID(strRepID)
+            lngUpLogID = fnGetUpLogColumn(strRepID)
 
-            lngCnt = gobjRMData.RepUpLoads.Find(lngDataID, "", "", "", "", "", "", "", "")
+            lngCnt = gobjRMData.RepUpLoads.Find(lngUpLoadAtNo, "", "", "", "", "", "", "", "")
             For Each objUpLoad In gobjRMData.RepUpLoads
-                If objUpLoad.AtNo = lngDataID Then
+                If objUpLoad.AtNo = lngUpLoadAtNo Then
                     strImgFileName = objUpLoad.ImgFileName
                     strFilePath = strImgFileName
                     Exit For
@@ -2043,7 +2040,7 @@ Public Class frmMain
 
             Dim objFrm As New frmConvData
             objFrm.RepID = strRepID
-            objFrm.DataAtNo = lngLogID
+            objFrm.DataAtNo = lngDataAtNo
 
 
             ' The main form stays hidden while frmConvData is open and is shown again after it
@@ -2078,13 +2075,13 @@ Public Class frmMain
     ''' field's zero-based position. Exit For leaves only the field loop, so when several templates
     ''' are found their counts add up. When the field is absent, every visible field is counted.
     ''' </summary>
-    Private Function fnGetUpLogID(ByRef strRepID As String) As Long
+    Private Function fnGetUpLogColumn(ByRef strRepID As String) As Long
         Dim lngFind As Long
         Dim objField As clsRepField
         Dim objRepList As clsRepList
         Dim strExts As String = ""
         Dim strInput As String = "UploadLogID"
-        fnGetUpLogID = 0
+        fnGetUpLogColumn = 0
         On Error Resume Next
         lngFind = gobjRMData.RepLists.Find("", strRepID, "", "", "", "")
         For Each objRepList In gobjRMData.RepLists
@@ -2092,9 +2089,9 @@ Public Class frmMain
 
             For Each objField In gobjRMData.RepFields
                 If objField.ViewField > 0 Then
-                    fnGetUpLogID = fnGetUpLogID + 1
+                    fnGetUpLogColumn = fnGetUpLogColumn + 1
                     If StrConv(objField.FieldName, VbStrConv.Uppercase) = StrConv(strInput, VbStrConv.Uppercase) Then
-                        fnGetUpLogID = fnGetUpLogID - 1
+                        fnGetUpLogColumn = fnGetUpLogColumn - 1
                         Exit For
                     End If
 

@@ -151,7 +151,7 @@ Public Class frmOption
         Dim enmSize As enmPaperSize
         Dim enmDirection As enmPaper
         Dim objList As ListViewItem
-        Dim clsData As clsXmlData
+        Dim objXmlData As clsXmlData
         Dim strCaption As String
 
         strCaption = ""
@@ -173,19 +173,19 @@ Public Class frmOption
             With gobjCallaVia.RepDatas
                 ' Keys are "1", "2", ... in row order. IndexNo is renumbered the same way,
                 ' whatever No the row showed.
-                clsData = .Add(CStr(gobjCallaVia.RepDatas.Count + 1))
-                clsData.IndexNo = lngIndexNo
+                objXmlData = .Add(CStr(gobjCallaVia.RepDatas.Count + 1))
+                objXmlData.IndexNo = lngIndexNo
                 ' Cells hold text such as "1:A4". Val stops at the ":" and returns 1.
-                clsData.PaperSize = Val(objList.SubItems(1).Text)
-                clsData.PapaerDirection = Val(objList.SubItems(2).Text)
+                objXmlData.PaperSize = Val(objList.SubItems(1).Text)
+                objXmlData.PapaerDirection = Val(objList.SubItems(2).Text)
                 ' This joins the two numbers as text. Size 1 with direction 2 gives "12", which
                 ' becomes 12.
-                clsData.RepType = Val(clsData.PaperSize & clsData.PapaerDirection)
-                clsData.RepAXisLorralorFileName = objList.SubItems(3).Text
-                clsData.DefX = Val(objList.SubItems(4).Text)
-                clsData.DefY = Val(objList.SubItems(5).Text)
+                objXmlData.RepType = Val(objXmlData.PaperSize & objXmlData.PapaerDirection)
+                objXmlData.RepAXisLorralorFileName = objList.SubItems(3).Text
+                objXmlData.DefX = Val(objList.SubItems(4).Text)
+                objXmlData.DefY = Val(objList.SubItems(5).Text)
                 ' Every row gets today's date on save, not only the rows that were edited.
-                clsData.Renewal = Format(Now, "yyyy/MM/dd")
+                objXmlData.Renewal = Format(Now, "yyyy/MM/dd")
             End With
         Next
 
@@ -694,7 +694,7 @@ Public Class frmOption
         Dim lngSize As enmPaperSize
         Dim lngDirection As enmPaper
         Dim objList As ListViewItem
-        Dim clsData As clsXmlData
+        Dim objXmlData As clsXmlData
         Dim strCaption As String
 
         strCaption = ""
@@ -703,24 +703,24 @@ Public Class frmOption
 
         lstAxis.Items.Clear()
 
-        For Each clsData In gobjCallaVia.RepDatas
+        For Each objXmlData In gobjCallaVia.RepDatas
             ' The count-based text is replaced at once by the stored IndexNo.
             objList = lstAxis.Items.Add(CStr(lstAxis.Items.Count + 1))
 
-            objList.Text = CStr(clsData.IndexNo)
-            lngSize = CType(clsData.PaperSize, enmPaperSize)
-            lngDirection = CType(clsData.PapaerDirection, enmPaper)
+            objList.Text = CStr(objXmlData.IndexNo)
+            lngSize = CType(objXmlData.PaperSize, enmPaperSize)
+            lngDirection = CType(objXmlData.PapaerDirection, enmPaper)
             ' Any size other than enmA4 shows as A5, and any direction other than enmHol shows as
             ' 縦.
             strCaption = IIf(lngSize = enmPaperSize.enmA4, "A4", "A5")
-            objList.SubItems.Add(CStr(lngSize & ":" & strCaption))
+            objList.SubItems.Add(lngSize & ":" & strCaption)
 
             strCaption = IIf(lngDirection = enmPaper.enmHol, "横", "縦")
-            objList.SubItems.Add(CStr(lngDirection & ":" & strCaption))
-            objList.SubItems.Add(clsData.RepAXisLorralorFileName)
-            objList.SubItems.Add(Format(clsData.DefX, "0.0"))
-            objList.SubItems.Add(Format(clsData.DefY, "0.0"))
-            objList.SubItems.Add(clsData.Renewal)
+            objList.SubItems.Add(lngDirection & ":" & strCaption)
+            objList.SubItems.Add(objXmlData.RepAXisLorralorFileName)
+            objList.SubItems.Add(Format(objXmlData.DefX, "0.0"))
+            objList.SubItems.Add(Format(objXmlData.DefY, "0.0"))
+            objList.SubItems.Add(objXmlData.Renewal)
         Next
         ' This replaces the proportional widths set in sbInitListAxis with widths fitted to the
         ' content.

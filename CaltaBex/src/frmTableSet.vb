@@ -8,7 +8,7 @@ Imports TelroLin.modCallaViaLib
 ''' </summary>
 Public Class frmTableSet
 
-    Private mstrReportIDAtNo As String
+    Private mstrReportID As String
     Private mstrDataType() As String
     ''' <summary>
     ''' This is the number of fixed leading rows. Loops over user rows start here, and row moves may
@@ -27,10 +27,10 @@ Public Class frmTableSet
     ''' </summary>
     Public Property ReportID() As String
         Get
-            Return mstrReportIDAtNo
+            Return mstrReportID
         End Get
         Set(ByVal value As String)
-            mstrReportIDAtNo = value
+            mstrReportID = value
         End Set
     End Property
 
@@ -90,7 +90,7 @@ Public Class frmTableSet
 
     ''' <summary>
     ''' Fills the header controls and the grid from the stored template whose ID is
-    ''' mstrReportIDAtNo.
+    ''' mstrReportID.
     ''' </summary>
     Private Sub sbLoadReportList()
         Dim objListItem As FarPoint.Win.Spread.Column
@@ -113,9 +113,9 @@ Public Class frmTableSet
         ' Set even for a new template. The PDF, TIFF and view buttons build paths from this label.
         lblBaseFolder.Text = gobjInfo.AppDefaultPath & "\LORRALOR_Form"
 
-        If mstrReportIDAtNo = "" Then GoTo sbLoadReportList_Exit
+        If mstrReportID = "" Then GoTo sbLoadReportList_Exit
 
-        lngRet = gobjRMData.RepLists.Find("", mstrReportIDAtNo, "", "", "", "")
+        lngRet = gobjRMData.RepLists.Find("", mstrReportID, "", "", "", "")
         ' For an existing template, the file reference buttons, definition load and code box are
         ' disabled, so its files and code cannot be changed here.
         If lngRet > 0 Then
@@ -164,7 +164,7 @@ Public Class frmTableSet
             ' Only the first record returned by Find is used.
             Exit For
         Next
-        If mstrReportIDAtNo = "" Then GoTo sbLoadReportList_Exit
+        If mstrReportID = "" Then GoTo sbLoadReportList_Exit
 
         With FpSpread1
             lngRet = gobjRMData.RepFields.Find("", CStr(lngAtNo), "", "", "", False)
@@ -639,17 +639,16 @@ sbLoadReportList_Exit:
         Dim lngRepNo As Long
         Dim rfd As DalvaTec.clsRepField
         Dim rit As DalvaTec.clsInfoTable
-        Dim rfdPrev As DalvaTec.clsRepField
+        Dim rfdNew As DalvaTec.clsRepField
         Dim rdoF As DalvaTec.clsRepList
         Dim rdo As DalvaTec.clsRepList = Nothing
-        Dim lngBuf As Long = 0
+        Dim lngRepAtID As Long = 0
 
         Dim intRowIndex As Integer = 0
         Dim lngCnt As Long
-        Dim strTName As String
+        Dim strFieldName As String
         Dim rdoT As DalvaTec.clsRepField
         Dim strRepID As String = ""
-        Dim lngRepAtID As Long = 0
         Dim lngLinkNo As Long = 0, lngBuf2 As Long = 0
         Dim strLinkF As String = ""
         Dim strVals() As String = Nothing
@@ -733,7 +732,7 @@ sbLoadReportList_Exit:
         For Each rdoF In gobjRMData.RepLists
             If StrConv(rdoF.RepTableName, VbStrConv.Lowercase) = StrConv(strTableName, VbStrConv.Lowercase) Then
                 With rdoF
-                    lngBuf = .RepAtID
+                    lngRepAtID = .RepAtID
 
                     .ReportName = Trim(txtRepName.Text)
                     .RepCode = Trim(txtRepCode.Text)
@@ -766,13 +765,13 @@ sbLoadReportList_Exit:
         lngCnt = gobjRMData.RepLists.Find("", strRepID, "", "", "", "")
         For Each rdoF In gobjRMData.RepLists
             If rdoF.RepID = strRepID Then
-                lngBuf = rdoF.RepAtID
+                lngRepAtID = rdoF.RepAtID
                 Exit For
             End If
         Next
 
         ' A RepAtID of 0 means the code was not found after saving, so no fields are written.
-        If lngBuf = 0 Then
+        If lngRepAtID = 0 Then
             MsgBox("テンプレート定義が正しく行えません。データを確認してください。", _
                    vbCritical + vbOKOnly, "テンプレート定義")
             AddSysLog(-1, enmSysLogType.enmInfo, "テンプレート定義が正しく行えません。データを確認してください。" & "[" & strRepID)
@@ -793,14 +792,14 @@ sbLoadReportList_Exit:
             intRowIndex = 0
             For intRecIndex = 1 To intMaxCnt
                 intRow = intRecIndex - 1
-                strTName = Trim(CStr(Me.FpSpread1.ActiveSheet.Cells(intRow, 1).Value))
+                strFieldName = Trim(CStr(Me.FpSpread1.ActiveSheet.Cells(intRow, 1).Value))
                 rfd = rfs.Add(CStr(rfs.Count + 1))
 
                 ' FIndexNo is the row position plus 1, so the saved field order follows the grid
                 ' after rows are moved up or down.
                 rfd.FIndexNo = intRecIndex
-                rfd.RepAtID = lngBuf
-                rfd.FieldName = strTName
+                rfd.RepAtID = lngRepAtID
+                rfd.FieldName = strFieldName
                 sbSetFieldDataFromSpread(intRow, intRowIndex, rfd)
                 ' This overwrites the type that sbSetFieldDataFromSpread took from hidden column
                 ' 18. The combo text in column 2 wins, and Val reads its leading code, so
@@ -813,7 +812,7 @@ sbLoadReportList_Exit:
             ' The in-memory collection is emptied, and then only this template's stored fields are
             ' loaded for matching.
             gobjRMData.RepFields.DeleteAllCollection()
-            lngCnt = gobjRMData.RepFields.Find("", CStr(lngBuf), "", "", "", False)
+            lngCnt = gobjRMData.RepFields.Find("", CStr(lngRepAtID), "", "", "", False)
             For Each rfd In rfs
                 intRow = rfd.FIndexNo - 1
 
@@ -822,7 +821,7 @@ sbLoadReportList_Exit:
                     ' A grid row matches a stored field by template number and by field name,
                     ' ignoring case. Stored fields with no matching row are left in place; nothing
                     ' here removes them.
-                    If rdoT.RepAtID = lngBuf And StrConv(rdoT.FieldName, VbStrConv.Lowercase) = StrConv(rfd.FieldName, VbStrConv.Lowercase) Then
+                    If rdoT.RepAtID = lngRepAtID And StrConv(rdoT.FieldName, VbStrConv.Lowercase) = StrConv(rfd.FieldName, VbStrConv.Lowercase) Then
                         blnFind = True
                         lngBuf2 = rdoT.AtNo
                         sbSetReplistData(rfd, rdoT)
@@ -839,15 +838,15 @@ sbLoadReportList_Exit:
                 Next
 
                 If blnFind = False Then
-                    rfdPrev = gobjRMData.RepFields.Add(CStr(gobjRMData.RepFields.Count + 1))
+                    rfdNew = gobjRMData.RepFields.Add(CStr(gobjRMData.RepFields.Count + 1))
 
-                    sbSetReplistData(rfd, rfdPrev)
-                    rfdPrev.RepAtID = lngBuf
-                    rfdPrev.FieldName = rfd.FieldName
-                    rfdPrev.DataType = rfd.DataType
-                    rfdPrev.FIndexNo = rfd.FIndexNo
+                    sbSetReplistData(rfd, rfdNew)
+                    rfdNew.RepAtID = lngRepAtID
+                    rfdNew.FieldName = rfd.FieldName
+                    rfdNew.DataType = rfd.DataType
+                    rfdNew.FIndexNo = rfd.FIndexNo
 
-                    If rfdPrev.FIndexNo = lngLinkNo Then rfdPrev.LinkRecNo = lngLinkNo
+                    If rfdNew.FIndexNo = lngLinkNo Then rfdNew.LinkRecNo = lngLinkNo
                     ' An existing table gets each new field as an added column. A new table is
                     ' built in one step after the fields are saved.
                     If blnCreate = False Then
@@ -860,7 +859,7 @@ sbLoadReportList_Exit:
             ' The table is created after RepFields.Update, and the fields are read back first, so
             ' CreatRepDataTable sees the saved field set.
             If blnCreate Then
-                lngCnt = gobjRMData.RepFields.Find("", CStr(lngBuf), "", "", "", False)
+                lngCnt = gobjRMData.RepFields.Find("", CStr(lngRepAtID), "", "", "", False)
                 lngCnt = gobjRMData.CreatRepDataTable(strTableName, gobjRMData.RepFields)
             End If
         End If
@@ -954,25 +953,25 @@ sbLoadReportList_Exit:
             strFile = gobjInfo.InfoWD.TargetFolder & objRepList.LORRALORFormatFileName
             rdoF.LORRALORFilePath = strFile
             If IO.File.Exists(strFile) Then
-                rdoF.LORRALORFile = System.IO.File.ReadAllBytes(CStr(strFile))
+                rdoF.LORRALORFile = System.IO.File.ReadAllBytes(strFile)
             End If
 
             strFile = gobjInfo.InfoWD.TargetFolder & objRepList.PDFFormatFileName
             rdoF.PDFFilePath = strFile
             If IO.File.Exists(strFile) Then
-                rdoF.PDFFile = System.IO.File.ReadAllBytes(CStr(strFile))
+                rdoF.PDFFile = System.IO.File.ReadAllBytes(strFile)
             End If
 
             strFile = gobjInfo.InfoWD.TargetFolder & objRepList.TiffFormatFileName
             rdoF.TiffFilePath = strFile
             If IO.File.Exists(strFile) Then
-                rdoF.TiffFile = System.IO.File.ReadAllBytes(CStr(strFile))
+                rdoF.TiffFile = System.IO.File.ReadAllBytes(strFile)
             End If
 
             strFile = gobjInfo.InfoWD.TargetFolder & objRepList.ExcelPrintFormatFile
             rdoF.ExcelFilePath = strFile
             If IO.File.Exists(strFile) Then
-                rdoF.ExcelFile = System.IO.File.ReadAllBytes(CStr(strFile))
+                rdoF.ExcelFile = System.IO.File.ReadAllBytes(strFile)
             End If
 
             lngRet = gobjRMData.RepListObjects.Update("")
@@ -1057,7 +1056,7 @@ sbLoadReportList_Exit:
         Dim intBuf As Integer
         On Error Resume Next
 
-        For intRow = 10 To Me.FpSpread1.ActiveSheet.RowCount - 1
+        For intRow = mlngBASE_DATA_CNT To Me.FpSpread1.ActiveSheet.RowCount - 1
             intBuf = Me.FpSpread1.ActiveSheet.Cells(intRow, 6).Value
             Me.FpSpread1.ActiveSheet.Cells(intRow, 6).Value = IIf(intBuf <> 0, 0, 1)
         Next
@@ -1350,13 +1349,13 @@ cmdRef_Lorralor2_Click_Exit:
         Dim strFileHolder As String
         Dim objOpenFileDialog1 As New System.Windows.Forms.OpenFileDialog()
         '
-        Dim strBaseReadFileName As String = ""
+        Dim strBaseFolder As String = ""
         Dim strWriteFile As String
 
         Dim strLorralorPdfFile As String
         Dim strLorralorTifFile As String
 
-        Dim strFilePdfDest As String = ""
+        Dim strSourceFile As String = ""
         Dim strFindLorralorFile As String = ""
 
         Dim strFndLorralorPdf As String = ""
@@ -1367,10 +1366,10 @@ cmdRef_Lorralor2_Click_Exit:
         Try
 
             '基本フォルダ作成
-            strBaseReadFileName = gobjInfo.AppDefaultPath & "\LORRALOR_Form"       '基本フォルダ
+            strBaseFolder = gobjInfo.AppDefaultPath & "\LORRALOR_Form"       '基本フォルダ
 
-            If IO.Directory.Exists(strBaseReadFileName) = False Then
-                IO.Directory.CreateDirectory(strBaseReadFileName)
+            If IO.Directory.Exists(strBaseFolder) = False Then
+                IO.Directory.CreateDirectory(strBaseFolder)
             End If
             '
             'ファイル読込
@@ -1380,7 +1379,7 @@ cmdRef_Lorralor2_Click_Exit:
                     .Filter = "LORRALOR files (*.LORRALOR)|*.LORRALOR"
                     .FilterIndex = 1
                     .RestoreDirectory = True
-                    .InitialDirectory = strBaseReadFileName
+                    .InitialDirectory = strBaseFolder
                     'ファイルダイアログボックス表示
                     If .ShowDialog() = DialogResult.OK Then
                         strFileHolder = .FileName
@@ -1388,7 +1387,7 @@ cmdRef_Lorralor2_Click_Exit:
                         strPath = IO.Path.GetDirectoryName(strFileHolder)
                         strWriteFile = IO.Path.GetFileName(strFileHolder)
 
-                        strFindLorralorFile = strBaseReadFileName & "\" & strWriteFile
+                        strFindLorralorFile = strBaseFolder & "\" & strWriteFile
                         ' A copy already in the base folder is kept and not overwritten by the
                         ' chosen file.
                         If IO.File.Exists(strFindLorralorFile) = False Then
@@ -1405,7 +1404,6 @@ cmdRef_Lorralor2_Click_Exit:
 
             Else
                 '存在する場合
-                strLorralorFile = strLorralorFile
                 ' PDF and TIFF files are looked for next to the LORRALOR file, in its own folder.
                 strPath = IO.Path.GetDirectoryName(strLorralorFile)
             End If
@@ -1421,11 +1419,11 @@ cmdRef_Lorralor2_Click_Exit:
                 ' When no same-named PDF exists, fnGetMasterFileName supplies one. It is copied
                 ' only if the base folder lacks it, and a blank result leaves the text box
                 ' unchanged.
-                strFndLorralorPdf = fnGetMasterFileName(strPath & strLorralorPdfFile, strBaseReadFileName, enmFileType.enmPdf, strPath)
+                strFndLorralorPdf = fnGetMasterFileName(strPath & strLorralorPdfFile, strBaseFolder, enmFileType.enmPdf, strPath)
                 strLorralorPdfFile = IO.Path.GetFileName(strFndLorralorPdf)
                 If strLorralorPdfFile.Length > 0 Then
-                    If IO.File.Exists(strBaseReadFileName & "\" & strLorralorPdfFile) = False Then
-                        IO.File.Copy(strPath & "\" & strLorralorPdfFile, strBaseReadFileName & "\" & strLorralorPdfFile, True)
+                    If IO.File.Exists(strBaseFolder & "\" & strLorralorPdfFile) = False Then
+                        IO.File.Copy(strPath & "\" & strLorralorPdfFile, strBaseFolder & "\" & strLorralorPdfFile, True)
                     End If
                     Me.txtPdfFile.Text = "\" & strLorralorPdfFile
                 End If
@@ -1433,27 +1431,27 @@ cmdRef_Lorralor2_Click_Exit:
 
                 ' A same-named PDF is always copied over the base folder copy. strLorralorPdfFile
                 ' already starts with "\".
-                strFilePdfDest = strPath & strLorralorPdfFile
-                strFindLorralorFile = strBaseReadFileName & strLorralorPdfFile
-                IO.File.Copy(strFilePdfDest, strFindLorralorFile, True)
+                strSourceFile = strPath & strLorralorPdfFile
+                strFindLorralorFile = strBaseFolder & strLorralorPdfFile
+                IO.File.Copy(strSourceFile, strFindLorralorFile, True)
                 Me.txtPdfFile.Text = strLorralorPdfFile
             End If
             'TIFFの場合
             If IO.File.Exists(strPath & strLorralorTifFile) = False Then
-                strFndLorralorTif = fnGetMasterFileName(strPath & strLorralorTifFile, strBaseReadFileName, enmFileType.enmTif, strPath)
+                strFndLorralorTif = fnGetMasterFileName(strPath & strLorralorTifFile, strBaseFolder, enmFileType.enmTif, strPath)
                 strLorralorTifFile = IO.Path.GetFileName(strFndLorralorTif)
                 If strLorralorTifFile.Length > 0 Then
-                    If IO.File.Exists(strBaseReadFileName & "\" & strLorralorTifFile) = False Then
-                        IO.File.Copy(strPath & "\" & strLorralorTifFile, strBaseReadFileName & "\" & strLorralorTifFile, True)
+                    If IO.File.Exists(strBaseFolder & "\" & strLorralorTifFile) = False Then
+                        IO.File.Copy(strPath & "\" & strLorralorTifFile, strBaseFolder & "\" & strLorralorTifFile, True)
                     End If
                     Me.txtTif.Text = "\" & strLorralorTifFile
                 End If
 
             Else
 
-                strFilePdfDest = strPath & strLorralorTifFile
-                strFindLorralorFile = strBaseReadFileName & strLorralorTifFile
-                IO.File.Copy(strFilePdfDest, strFindLorralorFile, True)
+                strSourceFile = strPath & strLorralorTifFile
+                strFindLorralorFile = strBaseFolder & strLorralorTifFile
+                IO.File.Copy(strSourceFile, strFindLorralorFile, True)
                 Me.txtTif.Text = strLorralorTifFile
             End If
             '
@@ -1524,7 +1522,7 @@ fnUploadLorralorFile_Exit:
         Dim intBuf As Integer
         On Error Resume Next
 
-        For intRow = 10 To Me.FpSpread1.ActiveSheet.RowCount - 1
+        For intRow = mlngBASE_DATA_CNT To Me.FpSpread1.ActiveSheet.RowCount - 1
             intBuf = Me.FpSpread1.ActiveSheet.Cells(intRow, 7).Value
             Me.FpSpread1.ActiveSheet.Cells(intRow, 7).Value = IIf(intBuf <> 0, 0, 1)
         Next
@@ -1572,7 +1570,7 @@ fnUploadLorralorFile_Exit:
         Dim intBuf As Integer
         On Error Resume Next
 
-        For intRow = 10 To Me.FpSpread1.ActiveSheet.RowCount - 1
+        For intRow = mlngBASE_DATA_CNT To Me.FpSpread1.ActiveSheet.RowCount - 1
             intBuf = Me.FpSpread1.ActiveSheet.Cells(intRow, 5).Value
             Me.FpSpread1.ActiveSheet.Cells(intRow, 5).Value = IIf(intBuf <> 0, 0, 1)
         Next
@@ -1706,7 +1704,7 @@ fnUploadLorralorFile_Exit:
 
                 blnBuf = False
                 '
-                For i = 10 To FpSpread1.ActiveSheet.RowCount - 1
+                For i = mlngBASE_DATA_CNT To FpSpread1.ActiveSheet.RowCount - 1
                     ChkCnt = i
                     strBuf3 = FpSpread1.ActiveSheet.Cells(ChkCnt, 1).Text
 

@@ -604,7 +604,7 @@ Module modDispCtrl
 
     ''' <summary>
     ''' One column per field with ViewField >= 1 (every field when blnNoView), in RepFields order;
-    ''' the column sort and fnGetUpLogID count the visible fields in this same order.
+    ''' the column sort and fnGetUpLogColumn count the visible fields in this same order.
     ''' </summary>
     Public Sub sbInitListRepData(ByRef objList As ListView, ByVal objRepFields As clsRepFields, ByVal blnNoView As Boolean)
         sbInitListColumns(objList, False)

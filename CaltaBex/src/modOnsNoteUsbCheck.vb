@@ -76,13 +76,13 @@ Public Module modOnsNoteUsbCheck
         Dim strBeforeFilePath As String = ""
         Dim strRes As String = ""
         Dim strBeforeFileName As String = ""
-        Dim strBeforeFileExt As String = ""
+        Dim strBeforeFileBase As String = ""
         Dim strNewPath As String = ""
 
         'パスと名前を分割
         strBeforeFilePath = Path.GetDirectoryName(strBeforeFullFileName)
         strBeforeFileName = Path.GetFileName(strBeforeFullFileName)
-        strBeforeFileExt = Path.GetFileNameWithoutExtension(strBeforeFullFileName)
+        strBeforeFileBase = Path.GetFileNameWithoutExtension(strBeforeFullFileName)
 
         'ファイル名の作成
 
@@ -95,7 +95,7 @@ Public Module modOnsNoteUsbCheck
             If .UseBaseFileName = 1 Then
                 strRes = strRes & IIf(strRes.Length = 0, "", "_") & .BaseFileName
             Else
-                strRes = strRes & IIf(strRes.Length = 0, "", "_") & strBeforeFileExt
+                strRes = strRes & IIf(strRes.Length = 0, "", "_") & strBeforeFileBase
             End If
 
             If .AddNumber = 1 Then
@@ -539,7 +539,7 @@ Public Module modOnsNoteUsbCheck
 
                 ' The Long conversion rounds half to even: 2,560 bytes (2.5 KB) shows 2, and files
                 ' up to 512 bytes show 0.
-                lngFilesize = Val(objFileListItem.Length.ToString) / 1024
+                lngFilesize = objFileListItem.Length / 1024
                 objItem.SubItems.Add(lngFilesize)
 
                 lngRes = fnCheckDntFileProperty(strBeforeFileName, objPaperSize, objPaperDirection)
@@ -610,9 +610,9 @@ Public Module modOnsNoteUsbCheck
         Dim strBeforeFileName As String
 
         Dim strCheck As String
-        Dim strWork As String
+        Dim strBeforeTempRoot As String
         Dim strCopyPath As String
-        Dim strOrigin As String
+        Dim strCopyToFolder As String
         Dim strNewFileName As String
 
         Dim strCopyDir As String
@@ -625,9 +625,9 @@ Public Module modOnsNoteUsbCheck
         strBeforeFileName = ""
 
         strCheck = ""
-        strWork = ""
+        strBeforeTempRoot = ""
         strCopyPath = ""
-        strOrigin = ""
+        strCopyToFolder = ""
         strNewFileName = ""
         strCopyDir = ""
         strTempVal = ""
@@ -650,7 +650,7 @@ Public Module modOnsNoteUsbCheck
 
             objLists.Items.Clear()
 
-            strOrigin = fnGetCopyToFolderName(strWork)
+            strCopyToFolder = fnGetCopyToFolderName(strBeforeTempRoot)
 
             lngCount = 0
             '戻り値は処理数
@@ -659,7 +659,7 @@ Public Module modOnsNoteUsbCheck
                 lngCount = lngCount + 1
 
                 strTempVal = Path.GetFileName(strBeforeFileName)
-                strNewFileName = strOrigin & "\" & strTempVal
+                strNewFileName = strCopyToFolder & "\" & strTempVal
 
                 ' Files from subfolders are flattened into one folder by name. With copy, a later
                 ' file overwrites an earlier one of the same name; with move, a same-name file
@@ -676,7 +676,7 @@ Public Module modOnsNoteUsbCheck
             ' The whole BeforeTemp tree is listed, not just the folder filled above, so files left
             ' there by earlier runs appear again. The returned count is this listing, not the
             ' number of files copied or moved.
-            For Each strBeforeFileName In My.Computer.FileSystem.GetFiles(strWork, FileIO.SearchOption.SearchAllSubDirectories, "*").Where(Function(f) UCase(Path.GetExtension(f)) = ".DNT")
+            For Each strBeforeFileName In My.Computer.FileSystem.GetFiles(strBeforeTempRoot, FileIO.SearchOption.SearchAllSubDirectories, "*").Where(Function(f) UCase(Path.GetExtension(f)) = ".DNT")
 
                 lngCount = lngCount + 1
                 objItem = objLists.Items.Add(objLists.Items.Count + 1)
@@ -687,7 +687,7 @@ Public Module modOnsNoteUsbCheck
                 strTempVal = Path.GetFileName(strBeforeFileName)
                 objItem.SubItems.Add(strTempVal)
 
-                lngFilesize = Val(objFileListItem.Length.ToString) / 1024
+                lngFilesize = objFileListItem.Length / 1024
                 objItem.SubItems.Add(lngFilesize)
 
                 lngRes = fnCheckDntFileProperty(strBeforeFileName, objPaperSize, objPaperDirection)
@@ -737,7 +737,7 @@ Public Module modOnsNoteUsbCheck
 
     Private Function fnGetCopyToFolderName(ByRef strFolder As String) As String
 
-        Dim strCard As String
+        Dim strCandidate As String
         Dim blnFolder As Boolean
         Dim strPath As String
         Dim msg As String
@@ -770,18 +770,18 @@ Public Module modOnsNoteUsbCheck
                 intNumber = intNumber + 1
                 ' Candidates are matched against every folder under BeforeTemp at any depth, by
                 ' exact string.
-                strCard = strFolder & "\" & strToday & "_" & intNumber
-                blnFolder = fnSearchFolder(objSearchFolder, strCard)
+                strCandidate = strFolder & "\" & strToday & "_" & intNumber
+                blnFolder = fnSearchFolder(objSearchFolder, strCandidate)
                 If blnFolder = True Then
                     ' If every number up to 10001 is taken, the loop stops and returns the
                     ' existing "_10001" folder without creating anything.
                     If intNumber > 10000 Then Exit Do
                 Else
-                    Directory.CreateDirectory(strCard)
+                    Directory.CreateDirectory(strCandidate)
                     Exit Do
                 End If
             Loop
-            strPath = strCard
+            strPath = strCandidate
             Return strPath
         End If
 
@@ -1215,11 +1215,11 @@ Public Module modOnsNoteUsbCheck
         Dim strPackData() As String = Nothing
         Dim strPath As String
         Dim strDntFileName As String
-        Dim strLorralorFileName As String
+        Dim strTableFile As String
         Dim strDBPath As String
         Dim lngRes As Long
         Dim intCount As Integer
-        Dim intMax As Integer
+        Dim intLine As Integer
         Dim intRepCount As Integer
         Dim msg As String
         Dim objTempStrData() As String = Nothing
@@ -1263,26 +1263,26 @@ Public Module modOnsNoteUsbCheck
             '先頭はタイトル
             strDBPath = gobjInfo.InfoStd.DBPath
 
-            For intMax = 2 To intCount
-                objTempStrData = Split(strPackData(intMax), ",")
-                lngRes = modFileAccess.CheckSplitData(strPackData(intMax), 5, objTempStrData, ",")
+            For intLine = 2 To intCount
+                objTempStrData = Split(strPackData(intLine), ",")
+                lngRes = modFileAccess.CheckSplitData(strPackData(intLine), 5, objTempStrData, ",")
                 intRepCount = intRepCount + 1
                 strID = Trim(objTempStrData(0))
                 ' Names from the pack are appended to the pack folder without a separator, so the
                 ' fields must carry their own leading backslash.
-                strLorralorFileName = strPath & objTempStrData(2)
+                strTableFile = strPath & objTempStrData(2)
                 strDntFileName = strPath & objTempStrData(3)
 
 
-                ' Rows whose LORRALOR or DNT file is missing are skipped silently.
-                If File.Exists(strLorralorFileName) And File.Exists(strDntFileName) Then
+                ' Rows whose table file or DNT file is missing are skipped silently.
+                If File.Exists(strTableFile) And File.Exists(strDntFileName) Then
 
                     objProgres.DataCount = intCount
                     objProgres.Msg = "テンプレートテーブル定義作成中"
-                    objProgres.DntFileName = "テンプレートID:" & strID & "...File名:" & strLorralorFileName
+                    objProgres.DntFileName = "テンプレートID:" & strID & "...File名:" & strTableFile
                     objProgres.Update()
 
-                    lngRes = gobjRMData.InportTableFile(strLorralorFileName, strDntFileName, strDBPath, gobjRMData, gobjInfo.AppDefaultPath & "\LORRALOR_Form")
+                    lngRes = gobjRMData.InportTableFile(strTableFile, strDntFileName, strDBPath, gobjRMData, gobjInfo.AppDefaultPath & "\LORRALOR_Form")
                     gobjRMData.SysLogs.AddLog(enmSysLogType.enmInportData, 0, "", "メモテンプレートデータベース生成")
 
                 End If
