@@ -142,14 +142,7 @@ namespace LORRALOR.COMMON
             LORRALORData.LORRALORSummary = LORRALORData.LORRALORSummary.Replace(System.Environment.NewLine, "\n");
             using (XmlWriter wt = XmlWriter.Create(DataFilePath, settings))
             {
-                try
-                {
-                    serializer.Serialize(wt, LORRALORData);
-                }
-                catch (System.Exception)
-                {
-                    throw;
-                }
+                serializer.Serialize(wt, LORRALORData);
                 wt.Close();
             }
         }
