@@ -502,7 +502,7 @@ Partial Public Class frmDntManager
     ''' </summary>
     Private Function fnLoadDntSaveFolder() As String
         '手書きDB配置フォルダを返す。
-        Dim lngUpLogID As Long          '最新UPログID
+        Dim lngUpLogCol As Long          '最新UPログの列
         Dim lngUpLogKeyColum As Long   　'最新UPログID複数該当の場合KEY列位置
         Dim strUpLogKey As String       '最新UPログKEY
         Dim lngAtNo As Long             '司書番号
@@ -526,13 +526,13 @@ Partial Public Class frmDntManager
             If lstData.FocusedItem Is Nothing Then Exit Try
 
             lngWork = Val(lstData.FocusedItem.Text)
-            lngUpLogID = fnGetUpLogColumn(strUpLogKey)
+            lngUpLogCol = fnGetUpLogColumn(strUpLogKey)
             ' A value of zero or less ends the search with an empty folder.
-            If lngUpLogID <= 0 Then Exit Try
+            If lngUpLogCol <= 0 Then Exit Try
 
             ' The value from fnGetUpLogColumn is used as the subitem index of the column that holds
             ' AtNo.
-            lngAtNo = Val(lstData.FocusedItem.SubItems(CInt(lngUpLogID)).Text)
+            lngAtNo = Val(lstData.FocusedItem.SubItems(CInt(lngUpLogCol)).Text)
 
             lngUpLoadID = gobjRMData.RepUpLoads.Find(CStr(lngAtNo), "", "", "", "", "", "", "", "")
 

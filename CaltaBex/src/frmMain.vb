@@ -1992,7 +1992,7 @@ Public Class frmMain
         Dim strOldFileBackup As String = ""
 
         Dim lngCnt As Long
-        Dim lngUpLogID As Long
+        Dim lngUpLogCol As Long
         Dim lngUpLoadAtNo As Long
         Dim objUpLoad As clsRepUpLoad
         Dim strFilePath As String = ""
@@ -2022,7 +2022,7 @@ Public Class frmMain
             strRepID = lstTranceResult.FocusedItem.SubItems(5).Text
             lngDataAtNo = CLng(Val(lstTranceResult.FocusedItem.SubItems(8).Text))
 
-            lngUpLogID = fnGetUpLogColumn(strRepID)
+            lngUpLogCol = fnGetUpLogColumn(strRepID)
 
             lngCnt = gobjRMData.RepUpLoads.Find(lngUpLoadAtNo, "", "", "", "", "", "", "", "")
             For Each objUpLoad In gobjRMData.RepUpLoads

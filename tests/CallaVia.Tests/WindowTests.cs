@@ -167,8 +167,15 @@ namespace CallaVia.Tests
                 // A culture with a decimal comma saves the list so that it reads back.
                 CultureInfo culture = Thread.CurrentThread.CurrentCulture;
                 Thread.CurrentThread.CurrentCulture = new CultureInfo("de-DE");
-                try { XClsAppInfo.PutAppInfo(); XClsAppInfo.GetAppInfo(); }
-                finally { Thread.CurrentThread.CurrentCulture = culture; }
+                try
+                {
+                    XClsAppInfo.PutAppInfo();
+                    XClsAppInfo.GetAppInfo();
+                }
+                finally
+                {
+                    Thread.CurrentThread.CurrentCulture = culture;
+                }
                 Assert.Equal(new SizeF(1.5f, -2f), XClsAppInfo.CalibrationList[data.PageData[0].DNTFileName]);
                 Assert.Equal("-2", Registry("", "A4MarginLeft"));
                 Assert.Equal("1.5", Registry("", "A4MarginTop"));
