@@ -91,8 +91,8 @@ Public Class clsXmlDataSets
         Dim strType As String
         Dim oret As Long
 
-        ' Any exception ends the whole loop in the empty catch. Rows added before it stay in
-        ' dtTbl.
+        ' Any exception ends the whole loop and is passed on to the caller. Rows added before it
+        ' stay in dtTbl.
         Try
             row = Nothing
 
@@ -131,10 +131,10 @@ Public Class clsXmlDataSets
             Next
 
         Catch ex As Exception
-
+            Throw
         End Try
 
-        ' Counts the data lines visited, including one interrupted by an exception.
+        ' Counts the data lines visited.
         Return lngRowCount
     End Function
 
@@ -338,6 +338,9 @@ Public Class clsXmlDataSets
             Else
                 ' このファイルがある＝ファイルからデータセットを構成し、テーブルを取得する
                 oret = GetXmlDataSet(strXmlFile, dtSet)
+                If oret <> 0 Then
+                    Return oret
+                End If
                 ' dtTbl is Nothing when the loaded file has no table with this name.
                 dtTbl = dtSet.Tables("R" & strRepID)
             End If
@@ -356,8 +359,10 @@ Public Class clsXmlDataSets
             dtSet = Nothing
 
         Catch ex As Exception
-
+            Return -1
         End Try
+
+        Return 0
     End Function
 
 End Class
