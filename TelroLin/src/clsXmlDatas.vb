@@ -193,12 +193,13 @@ Public Class clsXmlDatas
         Dim xs As New XmlSerializer(GetType(clsXmlData()))
         Dim fs As FileStream = New _
             System.IO.FileStream(strFileName, _
-                System.IO.FileMode.Open)
+                System.IO.FileMode.Open, System.IO.FileAccess.Read, System.IO.FileShare.Read)
 
         arrayData = xs.Deserialize(fs)
 
         lngCount = 0
 
+        If arrayData IsNot Nothing Then
         For Each objDtl In arrayData
             objDtlN = New clsXmlData
             lngCount = lngCount + 1
@@ -219,6 +220,7 @@ Public Class clsXmlDatas
             objDtlN.Renewal = objDtl.Renewal
             mCol.Add(objDtlN, Format(lngCount, ""))
         Next objDtl
+        End If
 
         ' Under Resume Next this runs even when deserializing failed, so the stream is still
         ' closed.
