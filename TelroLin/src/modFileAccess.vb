@@ -40,10 +40,10 @@ Module modFileAccess
             Return False
         End If
         Return True
-' Any error is logged and still returns True, the same as a found file.
+' Any error is logged and returns False, the same as a missing file.
 ErrHandler:
         gobjLogging.ErrLog(Err.Number, "FILE", "modFileIO.CheckFile Method" & Err.Description, Nothing)
-        Return True
+        Return False
     End Function
 
     ''' <summary>
