@@ -89,7 +89,7 @@ Public Class clsCsvFields
             GoTo ErrorConditionHandler
         End If
 
-        mCol.Remove(vntIndexKey)
+        If lngRetDel >= 0 Then mCol.Remove(vntIndexKey)
 
         ' Returns the row count from fnDeleteDB, which is -1 when the command failed. When an
         ' error was raised, the result is minus the error number.
@@ -194,7 +194,10 @@ ErrorHandler:
             ' The collection is already cleared at this point, so a load that fails partway leaves
             ' it partly filled.
             lngRet = fnAddDBData(objDst)
-            If lngRet < 0 Then GoTo ErrorHandler
+            If lngRet < 0 Then
+                lngRet = -lngRet
+                GoTo ErrorConditionHandler
+            End If
             Find = lngRet
             Exit Function
         End If
@@ -550,6 +553,10 @@ ErrorHandler:
             Else
                 lngRet = fnInsertDB(objTmp, mstrTABLE_NAME)
             End If
+            If lngRet < 0 Then
+                lngRet = -lngRet
+                GoTo ErrorConditionHandler
+            End If
 
 CountUp:
             lngCount = lngCount + 1
@@ -667,6 +674,7 @@ ErrorHandler:
                     Else
                         lngRet = fnInsertDB(objTmp, mstrTABLE_NAME)
                     End If
+                    If lngRet < 0 Then GoTo InErrorHandler
 CountUp:
                     objTmp = Nothing
                 End If
@@ -783,6 +791,7 @@ InErrorHandler:
                     Else
                         lngRet = fnInsertDB(objTmp, mstrTABLE_NAME)
                     End If
+                    If lngRet < 0 Then GoTo InErrorHandler
                 End If
 CountUp:
                 objTmp = Nothing
