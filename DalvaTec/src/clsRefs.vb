@@ -181,8 +181,8 @@ Public Class clsRefs
         If strSQL = "" Then
             ' Set error code
             ' lngResult : Database error
-            lngSource = -1
-            ' lngSource is -1 here, so this path logs and returns 1.
+            lngSource = 1
+            ' lngSource is 1 here, so this path logs and returns -1.
             LogErrA(-lngSource, "DB", "clsRefs:Delete Method DeleteNG:" & vntIndexKey, False)
 
             GoTo L0
@@ -195,9 +195,9 @@ Public Class clsRefs
 
         End If
 
-        ' Runs whatever fnDeleteDB returned, so the item leaves the collection even when the
+        ' Runs only when fnDeleteDB succeeded, so the item stays in the collection when the
         ' delete reported -1.
-        mCol.Remove(vntIndexKey)
+        If lngResult >= 0 Then mCol.Remove(vntIndexKey)
 
         ' Set return value
         Return lngResult
@@ -261,7 +261,9 @@ L1:     lngSource = Err.Number
             lngReturn = fnAddDBData(dst)
             If lngReturn < 0 Then
                 ' Set internal error code
-                GoTo L2
+                lngResult = -lngReturn
+                Call fnRemoveMember(mCol)
+                GoTo L0
             End If
 
             ' Set return value
@@ -659,6 +661,10 @@ L0:     LogErrA(Err.Number, "DB", "clsRef:fnGetSelectSQL Method" & Err.Descripti
                 ' Insert row in tbl
                 lngReturn = fnInsertDB(objTmp, mstrTABLE_NAME)
 
+                If lngReturn < 0 Then
+                    lngErrNo = -lngReturn
+                    GoTo L2
+                End If
             End If
 
             ' Add row number
@@ -760,6 +766,7 @@ L4:     Update = -Err.Number
 
         '加工対象ファイルをクローズ
         FileClose(shtFileNum)
+        shtFileNum = 0
 
         shtDes = 0
 
@@ -840,7 +847,10 @@ L4:     Update = -Err.Number
         Return lngReturn
 
         ' P1 Write the error log
-L1:     LogErrA(Err.Number, "FILE", "clsWorkClasses.fnWorkClassInitialize Method" & Err.Description & "==" & strErrFileName, False)
+L1:     If Err.Number <> 0 Then lngResult = Err.Number
+        LogErrA(lngResult, "FILE", "clsWorkClasses.fnWorkClassInitialize Method" & Err.Description & "==" & strErrFileName, False)
+        If shtFileNum > 0 Then FileClose(shtFileNum)
+        Return -lngResult
 
     End Function
 
