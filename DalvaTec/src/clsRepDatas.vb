@@ -98,7 +98,7 @@ Public Class clsRepDatas
 
         strWHERE = ""
         On Error GoTo Err_Renamed
-        strWHERE = " AtNo = " & lngAtNo
+        strWHERE = " WHERE AtNo = " & lngAtNo
         intRet = fnDeleteDB(strTableName, strWHERE)
         Delete = intRet
         Exit Function
@@ -230,7 +230,8 @@ Err_Renamed:
 
             intRet = fnAddDBData(objDst, strTableName, objRepFs)
             If intRet < 0 Then
-                GoTo Err_Renamed
+                intRet = -intRet
+                GoTo Exit_Renamed
             Else
                 Return intRet
             End If
@@ -302,7 +303,8 @@ Err_Renamed:
 
             intRet = fnAddDBData(objDst, strTableName, objRepFs)
             If intRet < 0 Then
-                GoTo Err_Renamed
+                lngErrNo = -intRet
+                GoTo Exit_Renamed
             Else
                 Dim objRd As clsRepData
                 For Each objRd In mCol
@@ -318,6 +320,7 @@ Exit_Renamed:
         FindFromUpLog = -lngErrNo
         Exit Function
 Err_Renamed:
+        lngErrNo = Err.Number
         Call LogErrA(Err.Number, "DB", "clsRepData:Find Method" & Err.Description)
         FindFromUpLog = -lngErrNo
 
@@ -827,7 +830,7 @@ Err_Renamed:
                         End If
                     End If
                 Next
-                If blnHit = False And objRepF.FieldName.IndexOf("C_") > 0 Then
+                If blnHit = False And objRepF.FieldName.IndexOf("C_") >= 0 Then
                     Call fnDataSetDB(cmd, objRepF, objRepF.FieldName, "")
                 End If
             Next
@@ -948,6 +951,11 @@ Err_Renamed:
             Else
                 intRet = fnInsertDB(objTmpData, objRefFs, strTableName)
 
+            End If
+
+            If intRet < 0 Then
+                lngErrNo = -intRet
+                GoTo Exit_Renamed
             End If
 
             intUpDateCnt = intUpDateCnt + 1
@@ -1534,7 +1542,7 @@ Err_Renamed:
         strValue = ""
         If strData <> "" Then
             'データが数値なら
-            If IsNumeric(Microsoft.VisualBasic.Left(strData, 1)) Then
+            If IsNumeric(Microsoft.VisualBasic.Left(strData, 1)) Or (Microsoft.VisualBasic.Left(strData, 1) = "-" And IsNumeric(Microsoft.VisualBasic.Mid(strData, 2, 1))) Then
                 strValue = strData
             Else
                 strValue = Microsoft.VisualBasic.Mid(strData, 2)
@@ -1710,6 +1718,7 @@ Err_Renamed:
         Call sbDeleteCsvFile(strCsvFileName)
 
         lngResDataAtNo = 0
+        GetFileInport = -1
 
     End Function
 
