@@ -112,7 +112,7 @@ Public Class clsRepFieldDestincts
             ilngErrCode = glngERR_DELT_COL
         Else
             iCnt = fnAddDBData(rsFind, "tbl_RepField_Tmp", strFindKey)
-            If iCnt < 0 Then GoTo ErrorHandler
+            If iCnt < 0 Then ilngErrCode = -iCnt : GoTo ErrorExit
             Return iCnt
         End If
 
