@@ -130,6 +130,10 @@ Public Class clsRepFields
 
         If strSql <> "" Then
             lngExitCode = fnDeleteDB(mstrTABLE_NAME, strWhereSql)
+            If lngExitCode < 0 Then
+                Delete = lngExitCode
+                Exit Function
+            End If
         Else
             lngErrNo = -1
             Call LogErrA(-lngErrNo, "DB", "clsRepFields:Delete Method DeleteNG:" & vntIndexKey, False)
@@ -254,7 +258,7 @@ ErrorHandler:
                 ' Find returns the number of rows loaded, which is 0 when none match.
                 Find = lngExitCode
             Else
-                GoTo ErrorHandler
+                Find = lngExitCode
             End If
             Exit Function
         End If
@@ -742,6 +746,10 @@ ErrorHandler:
             Else
                 lngReturnValue = fnInsertDB(objTmp, mstrTABLE_NAME)
             End If
+            If lngReturnValue < 0 Then
+                lngErrNum = -lngReturnValue
+                GoTo EXIT_FUNCTION
+            End If
             ' Inserts are counted as well as updates, so the result is the number of items
             ' written. An update failure of -1 from fnUpdateDB sets lngErrNum to 1 and makes
             ' Update return -1.
@@ -910,6 +918,10 @@ ErrorHandler:
                 Else
                     intRet = fnInsertDB(objTmp, mstrTABLE_NAME)
                 End If
+                If intRet < 0 Then
+                    lngErrNum = -intRet
+                    GoTo ErrorHandler
+                End If
 
                 objTmp = Nothing
             End If
@@ -1063,6 +1075,10 @@ ErrorHandler:
                     End If
                 Else
                     lngReturnValue = fnInsertDB(objTmp, mstrTABLE_NAME)
+                End If
+                If lngReturnValue < 0 Then
+                    lngErrNum = -lngReturnValue
+                    GoTo ErrorHandler
                 End If
 
             End If
