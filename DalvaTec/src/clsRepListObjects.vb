@@ -10,7 +10,7 @@ Public Class clsRepListObjects
     Implements System.Collections.IEnumerable
 
     ''' <summary>
-    ''' Assigned only in fnInsertDB; stays 0 until a positive highest AtNo has been read.
+    ''' Assigned in fnInsertDB and fnInsertDBFile; stays 0 until a positive highest AtNo has been read.
     ''' </summary>
     Private mlngLastID As Long
 
@@ -248,7 +248,8 @@ ErrorHandler:
         iResult = fnAddDBData(objDst)
 
         If iResult < 0 Then
-            GoTo ErrorHandler
+            iRet = -iResult
+            GoTo Exit_Handle
         End If
 
         ' Number of records loaded; 0 when nothing matches.
@@ -573,35 +574,35 @@ ErrorHandler:
             ' that column's stored value unchanged. LOAD_FILE is part of the SQL text, so the
             ' database evaluates it and resolves the path where the database runs.
             If System.IO.File.Exists(objTmp.LORRALORFilePath) Then
-                strSQLFile = " LORRALORFile = LOAD_FILE(" & strQ & objTmp.LORRALORFilePath & strQ & ")"
+                strSQLFile = " LORRALORFile = LOAD_FILE(" & strQ & fnSqlPath(objTmp.LORRALORFilePath) & strQ & ")"
             End If
 
             If System.IO.File.Exists(objTmp.PDFFilePath) Then
                 If strSQLFile.Length > 0 Then
                     strSQLFile = strSQLFile & ", "
                 End If
-                strSQLFile = strSQLFile & " PDFFile = LOAD_FILE(" & strQ & objTmp.PDFFilePath & strQ & ")"
+                strSQLFile = strSQLFile & " PDFFile = LOAD_FILE(" & strQ & fnSqlPath(objTmp.PDFFilePath) & strQ & ")"
             End If
 
             If System.IO.File.Exists(objTmp.TiffFilePath) Then
                 If strSQLFile.Length > 0 Then
                     strSQLFile = strSQLFile & ", "
                 End If
-                strSQLFile = strSQLFile & " TiffFile = LOAD_FILE(" & strQ & objTmp.TiffFilePath & strQ & ")"
+                strSQLFile = strSQLFile & " TiffFile = LOAD_FILE(" & strQ & fnSqlPath(objTmp.TiffFilePath) & strQ & ")"
             End If
 
             If System.IO.File.Exists(objTmp.ExcelFilePath) Then
                 If strSQLFile.Length > 0 Then
                     strSQLFile = strSQLFile & ", "
                 End If
-                strSQLFile = strSQLFile & " ExcelFile = LOAD_FILE(" & strQ & objTmp.ExcelFilePath & strQ & ")"
+                strSQLFile = strSQLFile & " ExcelFile = LOAD_FILE(" & strQ & fnSqlPath(objTmp.ExcelFilePath) & strQ & ")"
             End If
 
             If System.IO.File.Exists(objTmp.ReserveFilePath) Then
                 If strSQLFile.Length > 0 Then
                     strSQLFile = strSQLFile & ", "
                 End If
-                strSQLFile = strSQLFile & " ReserveFile = LOAD_FILE(" & strQ & objTmp.ReserveFilePath & strQ & ")"
+                strSQLFile = strSQLFile & " ReserveFile = LOAD_FILE(" & strQ & fnSqlPath(objTmp.ReserveFilePath) & strQ & ")"
             End If
 
             strSql = " UPDATE " & strTableName & " "
@@ -692,7 +693,7 @@ ErrorHandler:
             ' are left out of the insert.
             If System.IO.File.Exists(objTmp.LORRALORFilePath) Then
                 strSQlClol = "LORRALORFile "
-                strSQLFile = " LOAD_FILE(" & strQ & objTmp.LORRALORFilePath & strQ & ")"
+                strSQLFile = " LOAD_FILE(" & strQ & fnSqlPath(objTmp.LORRALORFilePath) & strQ & ")"
             End If
 
             If System.IO.File.Exists(objTmp.PDFFilePath) Then
@@ -705,7 +706,7 @@ ErrorHandler:
                 End If
 
                 strSQlClol = strSQlClol & "PDFFile "
-                strSQLFile = strSQLFile & " LOAD_FILE(" & strQ & objTmp.PDFFilePath & strQ & ")"
+                strSQLFile = strSQLFile & " LOAD_FILE(" & strQ & fnSqlPath(objTmp.PDFFilePath) & strQ & ")"
             End If
 
             If System.IO.File.Exists(objTmp.TiffFilePath) Then
@@ -718,7 +719,7 @@ ErrorHandler:
                 End If
 
                 strSQlClol = strSQlClol & "TiffFile "
-                strSQLFile = strSQLFile & " LOAD_FILE(" & strQ & objTmp.TiffFilePath & strQ & ")"
+                strSQLFile = strSQLFile & " LOAD_FILE(" & strQ & fnSqlPath(objTmp.TiffFilePath) & strQ & ")"
             End If
 
             If System.IO.File.Exists(objTmp.ExcelFilePath) Then
@@ -729,7 +730,7 @@ ErrorHandler:
                     strSQLFile = strSQLFile & ", "
                 End If
                 strSQlClol = strSQlClol & "ExcelFile "
-                strSQLFile = strSQLFile & " LOAD_FILE(" & strQ & objTmp.ExcelFilePath & strQ & ")"
+                strSQLFile = strSQLFile & " LOAD_FILE(" & strQ & fnSqlPath(objTmp.ExcelFilePath) & strQ & ")"
             End If
 
             If System.IO.File.Exists(objTmp.ReserveFilePath) Then
@@ -742,7 +743,7 @@ ErrorHandler:
                 End If
 
                 strSQlClol = strSQlClol & "ReserveFile "
-                strSQLFile = strSQLFile & " LOAD_FILE(" & strQ & objTmp.ReserveFilePath & strQ & ")"
+                strSQLFile = strSQLFile & " LOAD_FILE(" & strQ & fnSqlPath(objTmp.ReserveFilePath) & strQ & ")"
             End If
 
 
@@ -758,6 +759,11 @@ ErrorHandler:
             lngRowAff = fnExecuteSql(objTmp, strSql)
 
             fnInsertDBFile = lngRowAff
+
+            Dim lngID As Long = fnGetLastID()
+            If lngID > 0 Then
+                mlngLastID = lngID
+            End If
 
         Catch ex As Exception
             LogErrA(-1, "DB", "clsRepListObjects:fnInsertDBFile Method" & ex.GetHashCode & "//" & ex.Message, False)
@@ -971,6 +977,11 @@ ErrorHandler:
                 End If
             Else
                 iResult = CInt(fnInsertDBFile(objTmp, strTableName))
+
+                If iResult < 0 Then
+                    lngRet = -iResult
+                    GoTo Exit_Handle
+                End If
             End If
 
             ' The count is items processed, not rows affected; it stays 0 when strAtNo matches no
@@ -1067,6 +1078,7 @@ ErrorHandler:
             ary(intRows) = LineInput(intFileNum)
         Loop
         FileClose(intFileNum)
+        intFileNum = 0
 
         intCol = 0
         For intRow = 1 To intRows
@@ -1108,8 +1120,8 @@ ErrorHandler:
 
                 objRepList = Nothing
             End If
-            ' The return value is the number of lines read, counting skipped lines. Any failure
-            ' ends in the handler, which leaves the return value at 0.
+            ' The return value is the number of lines read, counting skipped lines. A failed
+            ' update returns its negated error code; any other failure leaves the return value at 0.
             lngRtn = intCol
         Next
 
@@ -1117,7 +1129,14 @@ ErrorHandler:
 
 ErrorHandler:
 
-        LogErrA(Err.Number, "FILE", "clsWorkClasses.fnWorkClassInitialize Method" & Err.Description & "==" & strErrMsg, False)
+        LogErrA(IIf(Err.Number <> 0, Err.Number, lngRet), "FILE", "clsWorkClasses.fnWorkClassInitialize Method" & Err.Description & "==" & strErrMsg, False)
+
+        If intFileNum <> 0 Then
+            FileClose(intFileNum)
+        End If
+        If lngRet <> 0 Then
+            GetFileInport = -lngRet
+        End If
 
     End Function
 End Class

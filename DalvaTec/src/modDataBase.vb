@@ -342,6 +342,11 @@ ErrExit:
         Return ("" & objValue).Replace("'", "''")
     End Function
 
+    ' A file path inside a double-quoted LOAD_FILE literal, where a backslash escapes
+    Friend Function fnSqlPath(ByVal strPath As String) As String
+        Return Replace(Replace(strPath, "\", "\\"), """", """""")
+    End Function
+
     '**********************************************************************
     ' Name          fnGetDateString
     ' Function      Create date String,and return
