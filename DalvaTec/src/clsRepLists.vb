@@ -204,7 +204,8 @@ ErrorHandler:
             lngRetVal = fnAddDBData(objdst)
 
             If lngRetVal < 0 Then
-                GoTo ErrorHandler
+                Find = lngRetVal
+                Exit Function
             End If
 
             objdst = Nothing
@@ -706,6 +707,10 @@ ErrorHandler:
                 lngRetVal = fnInsertDB(objMembers, mstrTABLE_NAME)
             End If
 NextAdd:
+            If lngRetVal < 0 Then
+                Ct = -lngRetVal
+                GoTo ErrorExit
+            End If
             Ct = Ct + 1
 NextRec:
             If blnFindKey Then
@@ -892,6 +897,9 @@ ErrorHandler:
                         lngRetVal = fnInsertDB(objRepList, mstrTABLE_NAME)
                     End If
 NextAddData:
+                    If lngRetVal < 0 Then
+                        GoTo ErrorHandler
+                    End If
 
                     'copy file
                     'copy LORRALOR File
