@@ -107,7 +107,11 @@ Public Class clsRepToCsvDataDists
 		lngRt = fnRemoveMember(mCol)
 		If lngRt <> 0 Then lngErrNum = glngERR_DELT_COL : GoTo ErrorExit
 		lngRow = fnAddDBData(dst, "tbl_RepToCsvData_Tmp", strFindKey)
-		If lngRow < 0 Then GoTo ErrorHandler
+		If lngRow < 0 Then
+			Call fnRemoveMember(mCol)
+			Find = lngRow
+			Exit Function
+		End If
 		Find = lngRow
 		Exit Function
 		
