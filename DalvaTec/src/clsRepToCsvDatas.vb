@@ -93,6 +93,10 @@ Public Class clsRepToCsvDatas
         strSql = fnGetSelectSQL(mCol.Item(vntIndexKey).AtNo, "", "", "", "", False, True, strWhereSql)
         If strSql <> "" Then
             lngDbRet = fnDeleteDB(mstrTABLE_NAME, strWhereSql)
+            If lngDbRet < 0 Then
+                Delete = lngDbRet
+                Exit Function
+            End If
         Else
             lngErrNo = -1
             Call LogErrA(-lngErrNo, "DB", "clsRepToCsvDatas:Delete Method DeleteNG:" & vntIndexKey, False)
@@ -208,7 +212,8 @@ ErrorHandler:
             ' A positive result is the number of rows loaded.
             lngErrNo = fnAddDBData(ds)
             If lngErrNo < 0 Then
-                GoTo ErrorHandler
+                Find = lngErrNo
+                Exit Function
             End If
 
             Find = lngErrNo
@@ -556,6 +561,10 @@ ErrorHandler:
             Else
                 lngRet = fnInsertDB(objTmp, mstrTABLE_NAME)
             End If
+            If lngRet < 0 Then
+                lngErrNo = -lngRet
+                GoTo NormalizeExit
+            End If
 ' Inserts fall through to here as well, so they are counted like updates.
 NextCount:
             lngCnt += 1
@@ -635,6 +644,7 @@ ErrorHandler:
         Loop
         'ファイルクローズ
         FileClose(intFile1)
+        intFile1 = 0
         intLine = 0
 
         For intI = 1 To intLineCount
@@ -707,6 +717,10 @@ ErrorHandler:
                 Else
                     lngRet = fnInsertDB(objTmp, mstrTABLE_NAME)
                 End If
+                If lngRet < 0 Then
+                    lngErrNo = -lngRet
+                    GoTo ErrorHandler
+                End If
 NormalizeExit1:
                 objTmp = Nothing
             End If
@@ -716,6 +730,7 @@ NormalizeExit1:
         Return intLine
 ErrorHandler:
         Call LogErrA(Err.Number, "FILE", "clsWorkClasses.fnWorkClassInitialize Method" & Err.Description & "==" & strText, False)
+        If intFile1 > 0 Then FileClose(intFile1)
         Return -1
 
     End Function
@@ -826,6 +841,10 @@ ErrorHandler:
                     End If
                 Else
                     lngRet = fnInsertDB(objTmp, mstrTABLE_NAME)
+                End If
+                If lngRet < 0 Then
+                    lngErrNo = -lngRet
+                    GoTo ErrorHandler
                 End If
 
             End If
