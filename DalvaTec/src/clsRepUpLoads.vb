@@ -282,7 +282,11 @@ ReTry:
 
         lngFind = fnAddDBData(dst)
 
-        If Not lngFind >= 0 Then GoTo ErrorHandler
+        If Not lngFind >= 0 Then
+            Call fnRemoveMember(mCol)
+            lngIReturn = -lngFind
+            GoTo Error_Exit
+        End If
         Find = lngFind
 
         Exit Function
@@ -581,7 +585,8 @@ ErrorHandler:
         End If
 
         ' When both dates are valid, UpLoadDate is compared with midnight of each day, so a time
-        ' later than midnight on the end day falls outside the range. A valid start date alone
+        ' later than midnight on the end day falls outside the range; callers pass the day after the
+        ' last day they want. A valid start date alone
         ' matches only that exact midnight. An end date alone adds no filter.
         If IsDate(strSDate) And IsDate(strEDate) Then
             strWork = IIf(Not Trim(strWork) = "", strWork & " AND ", strWork)
@@ -962,6 +967,10 @@ ErrorHandler:
             Else
                 lngIReturn = fnInsertDB(objTmp, strTable)
             End If
+            If lngIReturn < 0 Then
+                lngReturn = -lngIReturn
+                GoTo Error_Exit
+            End If
 
 Next_Read:
 
@@ -1055,8 +1064,8 @@ ErrorHandler:
     ''' <summary>
     ''' For each CSV line whose first field is numeric, updates the row with that AtNo. RepID is set
     ''' to the same number, and the other columns come from a new clsRepUpLoad that has only Key and
-    ''' RepID set. Returns the number of lines read, including skipped ones. On error it returns the
-    ''' last CheckSplitData result, which is 0 when the file is missing.
+    ''' RepID set. Returns the number of lines read, including skipped ones. On error it returns
+    ''' minus the error code.
     ''' </summary>
     Public Function GetFileInport(ByRef strFileName As String) As Integer
         Dim strKey As String
@@ -1087,6 +1096,7 @@ ErrorHandler:
 
         If Len(Dir(strFileName, FileAttribute.Normal)) <= 0 Then
             strMessage = strFileName & "無し"
+            lngReturn = 53
             GoTo ErrorHandler
         End If
 
@@ -1144,10 +1154,11 @@ ErrorHandler:
         Exit Function
 
 ErrorHandler:
+        If lngReturn = 0 Then lngReturn = Err.Number
 
         LogErrA(Err.Number, "FILE", "clsWorkClasses.fnWorkClassInitialize Method" & Err.Description & "==" & strMessage)
 
-        GetFileInport = rtnWork
+        GetFileInport = -lngReturn
 
     End Function
 
