@@ -143,6 +143,9 @@ Public Class clsRepUploadUsers
             objTmp = mCol.Item(vntIndexKey)
 
             Delete = fnDeleteDB(mstrTABLE_NAME, strWhereSQL)
+            If Delete < 0 Then
+                Exit Function
+            End If
 
         Else
             lngErrNo = -1
@@ -189,6 +192,7 @@ ErrOnLine:
             lngRet = fnDeleteDB(mstrTABLE_NAME, strWhereSQL)
 
             If lngRet < 0 Then
+                lngErrNo = -lngRet
                 LogErrA(-lngRet, "DB", "clsRepUploadUsers:DeleteLogID Method DeleteRepID NG:LogID=" & lngLogID, False)
             Else
                 LogErrA(0, "DB", "clsRepUploadUsers:DeleteLogID Method DeleteRepID :LogID=" & lngLogID, False)
@@ -245,7 +249,8 @@ ErrOnLine:
 
         lngRet = fnAddDBData(objDst)
         If lngRet < 0 Then
-            GoTo ErrOnLine
+            lngErrNo = -lngRet
+            GoTo ErrNoData
         End If
 
         Return lngRet
@@ -445,7 +450,7 @@ ErrOnLine:
             ' fnSetDBPara, because binding is positional.
             strColumnSql = " (userid ,username ,UploadLogID ,RepID ,Renewal) "
 
-            strValueSql = " VALUES(" & " @userid" & " ,?username" & " ,?UploadLogID" & " ,?RepID" & " ,?Renewal" & ")"
+            strValueSql = " VALUES(" & " @userid" & " ,@username" & " ,@UploadLogID" & " ,@RepID" & " ,@Renewal" & ")"
             strInDBSql = strInDBSql & strColumnSql & strValueSql
 
             lngRet = fnSetDBPara(objTmp, strInDBSql)
@@ -571,6 +576,10 @@ ErrOnLine:
 
             Else
                 lngRet = fnInsertDB(objTmp, mstrTABLE_NAME)
+                If lngRet < 0 Then
+                    lngErrNo = -lngRet
+                    GoTo ErrNoData
+                End If
             End If
 
             lngCnt = lngCnt + 1
