@@ -189,7 +189,8 @@ Public Class clsSysLogs
         lngResult = fnAddDBData(dtsTmp)
         If lngResult < 0 Then  ' < 0 の場合
             '---	DataSet作成エラーの場合
-            GoTo Err_Renamed
+            Find = lngResult
+            Exit Function
         Else
             '----------------------------
             '''--機能説明    件数を返す
@@ -366,6 +367,7 @@ Err_Renamed:
 
             '----------------------------
             '''--機能説明    コレクション作成
+            typObj.Key = VB6.Format(typObj.AtID)
             mCol.Add(typObj, VB6.Format(typObj.AtID), Nothing, Nothing)
 
             '----------------------------
@@ -511,7 +513,8 @@ Err_Renamed:
 
         ElseIf (IsDate(strSEventDay) And IsDate(strEEventDay) = False) Then
             strWhere = IIf(Trim((strWhere)) <> "", strWhere & " AND ", strWhere)
-            strWhere = strWhere & " CDATE(EventTime) = '" & VB6.Format(DateValue(strSEventDay), "yyyy/MM/dd") & "' "
+            strWhere = strWhere & " CDATE(EventTime) >= '" & VB6.Format(DateValue(strSEventDay), "yyyy/MM/dd") & _
+                                "' AND CDATE(EventTime) < '" & VB6.Format(DateValue(strSEventDay).AddDays(1), "yyyy/MM/dd") & "' "
         End If
         '-- Where Sql文を保存
         strWhereSql = IIf(Len(strWhere) > 0, " WHERE " & strWhere, "")
@@ -767,7 +770,9 @@ Err_Renamed:
             '----------------------------
             '''--機能説明    更新件数を足す
             '''----
-            Update = Update + 1
+            If Result >= 0 Then
+                Update = Update + 1
+            End If
 Quick:
             If updateBln = True Then
                 Exit Function
