@@ -107,7 +107,8 @@ Public Class clsUserDescriptions
         Else
             lngRtn = fnAddDBData(objRcdst, "tbl_User_Tmp", strFindKey)                                'DBデータをcollectionに格納する (in this class)
             If lngRtn < 0 Then
-                GoTo ErrorHandler
+                lngErr = -lngRtn
+                GoTo ErrorExit
             End If
 
             Return lngRtn
