@@ -146,7 +146,8 @@ Public Class clsUsers
         'UPGRADE_WARNING: オブジェクト パラメータを渡す際にプロキシ オブジェクトを変更するのは正しくない場合があります。 プロキシ オブジェクトは、COM コンポーネントへの ByRef パラメータとして渡される場合にのみ、ヒープに保存された値を更新します。
         intRtn = fnAddDBData(objDBDyna, Trim(mstrTABLE_NAME))
         If intRtn < 0 Then
-            GoTo ErrorHandler
+            Find = intRtn
+            Exit Function
         End If
         Find = intRtn
 
@@ -265,6 +266,10 @@ ErrorHandler:
         If Trim(strComments) <> "" Then
             strWhere = IIf(Trim(strWhere) <> "", strWhere & " AND ", strWhere)
             strWhere = strWhere & " Comments " & strWorkEqual & " '" & Replace(strComments, "'", "''") & strWorkPer & "'" '変更20080516
+        End If
+        If Trim(strShopCode) <> "" Then
+            strWhere = IIf(Trim(strWhere) <> "", strWhere & " AND ", strWhere)
+            strWhere = strWhere & " ShopCode " & strWorkEqual & " '" & Replace(strShopCode, "'", "''") & strWorkPer & "'"
         End If
         strWhereSql = IIf(Len(strWhere) > 0, " WHERE " & strWhere, "")
         fnGetSelectSQL = fnGetSelectSQL & strWhereSql & " ORDER BY userid"
@@ -500,7 +505,7 @@ ErrorHandler:
 
 
             If intRtn < 0 Then
-                intErrCode = intRtn
+                intErrCode = 0 - intRtn
                 GoTo ErrorHandler
             End If
             intUpdateCnt = intUpdateCnt + 1
@@ -785,7 +790,7 @@ ErrorHandler:
             '件数繰り返し
             intj = 0
 
-            For intk = LBound(strInBuf) To UBound(strInBuf)
+            For intk = LBound(strInBuf) + 2 To UBound(strInBuf)
 
                 lngReadCount = 20
 
@@ -944,10 +949,10 @@ FileInput_ErrorHandler:
         strSQL = fnGetSelectSQL(strUserID, "", "", "", "", True, strWhereSql)
 
         '変更20060824
-        If strSQL <> "" Then
+        If strSQL <> "" And strWhereSql <> "" Then
             intRtn = fnDeleteDB(mstrTABLE_NAME, strWhereSql)
         Else
-            intErrCode = -1
+            intErrCode = 1
             Call LogErrA(-intErrCode, "DB", "clsUsers:Delete Method DeleteNG:" & strUserID, False)
             GoTo CONTINUE1
         End If
