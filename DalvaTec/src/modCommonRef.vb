@@ -70,6 +70,7 @@ Module modCommonRef
         Exit Function
 
 ErrorHandler:
+        CheckFile = False
         modVeldeBexEnum.LogErrA(Err.Number, "FILE", "modFileIO.CheckFile Method" & Err.Description, False)
 
     End Function
