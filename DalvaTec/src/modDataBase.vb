@@ -41,7 +41,7 @@ Module modDataBase
     '***** Action String,Format String... *****
     Public Const gstrCOMBO_SEP As String = ";"
     Public Const gstrFIXCHR As String = "?"
-    Public Const gstrLIKECHR As String = "*"
+    Public Const gstrLIKECHR As String = "%"
     Private Const mstrSQL_TERM_STRING As String = ";"
     '***** Data Validation *****
     Public Const gstrDATA_NOTHING As String = ""
@@ -311,6 +311,8 @@ DBErr:
             LogErrA(-1, "DBB", "modDatabase.fnExecuteSqlOnLine Method" & ex.GetHashCode & "//" & ex.Message, False)
             Return 0
 
+        Finally
+            gobjDBConnetction.Close()
         End Try
     End Function
 
@@ -444,7 +446,7 @@ ErrExit:
                 End If
             Case enmFieldType.enmText
                 If strValue <> gstrNO_STRING Then
-                    fnSetSql = strField & " = '" & fnQuoteSqlText(strValue) & gstrLIKECHR & "'"
+                    fnSetSql = strField & " LIKE '" & fnQuoteSqlText(strValue) & gstrLIKECHR & "'"
                 End If
             Case enmFieldType.enmDateTime
                 If IsDate(strValue) = True And IsDate(strValue2) = True Then
@@ -454,7 +456,7 @@ ErrExit:
                     fnSetSql = strField & " = '" & fnQuoteSqlText(strValue) & "'"
                 Else
                     If strValue <> gstrNO_STRING Then
-                        fnSetSql = strField & " = '" & fnQuoteSqlText(strValue) & gstrLIKECHR & "'"
+                        fnSetSql = strField & " LIKE '" & fnQuoteSqlText(strValue) & gstrLIKECHR & "'"
                     End If
                 End If
             Case Else
@@ -464,6 +466,8 @@ ErrExit:
         If strSqlString <> gstrNO_STRING Then
             If fnSetSql <> gstrNO_STRING Then
                 fnSetSql = strSqlString & " AND " & fnSetSql
+            Else
+                fnSetSql = strSqlString
             End If
         End If
 
@@ -474,6 +478,7 @@ ErrExit:
         Dim objCat As Catalog
         Dim objTBL As ADOX.Table
         Dim intResult As Long
+        Dim adoConnection As ADODB.Connection = Nothing
 
         If gobjDBConnetction Is Nothing Then
             intResult = OpenDB(gstrDbPath, gstrDbFile)
@@ -486,6 +491,9 @@ ErrExit:
 
         Try
             objCat = New Catalog
+            adoConnection = New ADODB.Connection
+            adoConnection.Open(gobjDBConnetction.ConnectionString)
+            objCat.ActiveConnection = adoConnection
             For Each objTBL In objCat.Tables
                 If StrConv(objTBL.Name, vbUpperCase) = StrConv(strTableName, vbUpperCase) Then
                     blnRetval = True
@@ -496,6 +504,11 @@ ErrExit:
             fnSearchTable = blnRetval
         Catch ex As Exception
             fnSearchTable = False
+        Finally
+            If adoConnection IsNot Nothing AndAlso adoConnection.State = ObjectStateEnum.adStateOpen Then
+                adoConnection.Close()
+            End If
+            gobjDBConnetction.Close()
         End Try
 
     End Function
@@ -603,6 +616,11 @@ ErrExit:
         Catch ex As Exception
             blnRetval = False
             Return blnRetval
+        Finally
+            Try
+                objCat.ActiveConnection.Close()
+            Catch ex As Exception
+            End Try
         End Try
         objCat = Nothing
         Try

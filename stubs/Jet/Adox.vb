@@ -23,10 +23,25 @@ Namespace Global.ADOX
         Public ReadOnly Tables As New Tables(Me)
         Friend ConnectionString As String
 
-        ' 接続文字列（または ADODB.Connection）の DB を使う
-        Public WriteOnly Property ActiveConnection() As Object
+        Private mobjActive As Object
+
+        ' 接続文字列（または ADODB.Connection）の DB を使い、その DB にある表を Tables に並べる
+        Public Property ActiveConnection() As Object
+            Get
+                Return mobjActive
+            End Get
             Set(ByVal value As Object)
+                mobjActive = value
                 ConnectionString = If(TypeOf value Is ADODB.Connection, CType(value, ADODB.Connection).ConnectionString, CStr(value))
+                Tables.Clear()
+                Using objConn As New Mono.Data.Sqlite.SqliteConnection("Data Source=" & JetSql.DataSourceOf(ConnectionString))
+                    objConn.Open()
+                    Using objReader = New Mono.Data.Sqlite.SqliteCommand("SELECT name FROM sqlite_master WHERE type = 'table'", objConn).ExecuteReader()
+                        While objReader.Read()
+                            Tables.Add(New Table With {.Name = objReader.GetString(0), .Catalog = Me})
+                        End While
+                    End Using
+                End Using
             End Set
         End Property
 
@@ -38,6 +53,9 @@ Namespace Global.ADOX
             Using objConn As New Mono.Data.Sqlite.SqliteConnection("Data Source=" & strFile)
                 objConn.Open()
             End Using
+            Dim objActive As New ADODB.Connection
+            objActive.Open(strConnect)
+            mobjActive = objActive
         End Sub
 
         Friend Sub Execute(ByVal strSql As String)
@@ -166,11 +184,23 @@ End Namespace
 
 Namespace Global.ADODB
 
+    Friend Enum ObjectStateEnum
+        adStateClosed = 0
+        adStateOpen = 1
+    End Enum
+
+    ' SQLite は開いたままのファイルを持たないので、開閉は状態だけ
     Friend Class Connection
         Public ConnectionString As String
+        Public State As ObjectStateEnum
 
         Public Sub Open(ByVal strConnect As String)
             ConnectionString = strConnect
+            State = ObjectStateEnum.adStateOpen
+        End Sub
+
+        Public Sub Close()
+            State = ObjectStateEnum.adStateClosed
         End Sub
     End Class
 
