@@ -142,7 +142,7 @@ Module modFileAccess
 
 lngErrHandle:
         Call LogErrA(Err.Number, "FILE", "modFileIO.CheckFile Method" & Err.Description)
-        Return CheckFile
+        Return False
 
     End Function
 
