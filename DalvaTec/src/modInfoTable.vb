@@ -145,6 +145,7 @@ Public Class clsInfoFields
         Try
             objCatalog = New ADOX.Catalog
             With objCatalog
+                .ActiveConnection = gobjDBConnetction.ConnectionString
                 For Each objTable In .Tables
                     ' Both names are upper-cased, so the match ignores case.
                     If StrConv(objTable.Name, vbUpperCase) = StrConv(strTableName, vbUpperCase) Then
