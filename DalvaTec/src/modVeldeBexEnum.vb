@@ -579,7 +579,7 @@ ErrorHandle:
 
         For intCntA = LBound(strArray) To UBound(strArray)
             ' Each part must read as 0 to 255. One out-of-range part fails the whole address.
-            If Val(strArray(intCntA)) < 0 Or Val(strArray(intCntA)) > 255 Then
+            If strArray(intCntA) = "" Or strArray(intCntA) Like "*[!0-9]*" Or Val(strArray(intCntA)) < 0 Or Val(strArray(intCntA)) > 255 Then
                 Return False
             End If
         Next
