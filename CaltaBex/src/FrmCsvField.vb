@@ -58,7 +58,7 @@ Public Class frmCsvField
 
         intFIndexNo = 0
         If (strTxt.IndexOf(":") > 0) Then
-            strArray = Split(strTxt, ":")
+            strArray = Split(strTxt, ":", 2)
             intFIndexNo = CInt(Val(strArray(0)))
             strFieldName = Trim(strArray(1))
         Else
@@ -102,7 +102,7 @@ Public Class frmCsvField
             strText = obj.FIndexNo & ":" & obj.ColHeader
             cboCsv.Items.Add(strText)
             If obj.FIndexNo = mintFIndexNo Then
-                strSelectFieldName = obj.FieldName
+                strSelectFieldName = strText
             End If
         Next
 
