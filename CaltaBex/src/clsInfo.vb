@@ -747,6 +747,7 @@ pErr:
 			Call fnWriteIniReg(wstrSection, wstrKey, mstr_KEY_DATACOPY, CStr(.DataCopy))
 			Call fnWriteIniReg(wstrSection, wstrKey, mstr_KEY_TRANCEDNT, CStr(.TranceDnt))
 			Call fnWriteIniReg(wstrSection, wstrKey, mstr_KEY_UserIDLen, CStr(.UserIDLen))
+			Call fnWriteIniReg(wstrSection, wstrKey, mstr_KEY_JpegQuality, CStr(.JpegQuality))
 			Call fnWriteIniReg(wstrSection, wstrKey, mstr_KEY_DBPATH, CStr(.DBPath))
 			Call fnWriteIniReg(wstrSection, wstrKey, mstr_KEY_DBFILE, CStr(.DBFile))
 			Call fnWriteIniReg(wstrSection, wstrKey, mstr_KEY_HeaderApply, CStr(.HeaderApply))
