@@ -16,6 +16,7 @@ Public Class frmConvList
         Dim csvfiles As String
         Dim DirFiles As String
         Dim strFullCsv As String
+        Dim objFiles As System.Collections.ObjectModel.ReadOnlyCollection(Of String)
 
         DirFiles = ""
         intCnt = 0
@@ -31,10 +32,17 @@ Public Class frmConvList
 
         wfolder = gobjInfo.InfoWD.TargetFolder
 
-        For Each csvfiles In My.Computer.FileSystem.GetFiles( _
+        Err.Clear()
+        objFiles = My.Computer.FileSystem.GetFiles( _
                 wfolder, _
                Microsoft.VisualBasic.FileIO.SearchOption.SearchAllSubDirectories, _
                 "*.CSV")
+        If Err.Number <> 0 Then
+            MsgBox(Err.Description, MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
+
+        For Each csvfiles In objFiles
 
             intCnt = intCnt + 1
 
@@ -125,13 +133,13 @@ Public Class frmConvList
 
         Dim strFileName As String = ""
         Dim wfolder As String
-        Dim objFormJpg As frmConvData
+        Dim objFormJpg As frmConvData = Nothing
 
         wfolder = gobjInfo.InfoWD.TargetFolder
 
         strDntPath = wfolder & "\" & "Dnt"
 
-        ' Any exception ends the load without a message.
+        ' Any exception ends the load with a message.
         Try
             If lstView.Items.Count = 0 Then
                 Exit Sub
@@ -166,6 +174,11 @@ Public Class frmConvList
             objFormJpg.ShowDialog()
 
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+        Finally
+            If objFormJpg IsNot Nothing Then
+                objFormJpg.Dispose()
+            End If
         End Try
 
     End Sub
