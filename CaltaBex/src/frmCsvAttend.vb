@@ -280,7 +280,10 @@ errExit:
                 strCsvTitle)
 
         Me.Cursor = Windows.Forms.Cursors.Default
-        If lngCsvAtID <= 0 Then MsgBox("NG")
+        If lngRes < 0 Or lngCsvAtID <= 0 Then
+            MsgBox("NG")
+            Exit Sub
+        End If
 
         '---項目リスト更新
         Me.Cursor = Windows.Forms.Cursors.WaitCursor
@@ -290,8 +293,7 @@ errExit:
 
         Me.Cursor = Windows.Forms.Cursors.Default
 
-        ' Success is judged only by the field update. The list update's result is not checked
-        ' here.
+        ' Success is judged by the field update once the list update above has passed.
         If lngRes > 0 Then
             MsgBox("データベースに登録できました。", MsgBoxStyle.Information, "データベース登録")
             Me.DialogResult = Windows.Forms.DialogResult.OK
@@ -351,6 +353,7 @@ errExit:
             End With
 
             lngRet = objCsvLists.Update()
+            If lngRet < 0 Then Return lngRet
             ' Re-reading by code after Update is what lets a new record's ID reach the caller.
             lngRet = objCsvLists.Find("", strCsvCode)
 
