@@ -239,6 +239,7 @@ ErrorHandler:
 
         If mlngCSVAtID <= 0 Then
             MsgBox("NG")
+            Exit Sub
         End If
 
         Me.Cursor = Cursors.WaitCursor
@@ -360,18 +361,19 @@ ErrorHandler:
             ' the stored mapping.
             If lngRecCnt > 0 Then
                 lngRtc1 = gobjRMData.RepToCsvDatas.Update("")
+                If lngRtc1 < 0 Then lngRecCnt = lngRtc1
             End If
 
             lngRtc = lngRecCnt
 
         Catch ex As Exception
             ' Any exception is reported as -1, which cmdApply_Click treats as failure.
-            lngRtc1 = -1
+            lngRtc = -1
         End Try
 
 
         '終了処理
-        Return lngRtc1
+        Return lngRtc
 
     End Function
 
