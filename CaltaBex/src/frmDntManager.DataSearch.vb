@@ -57,7 +57,7 @@ Partial Public Class frmDntManager
         strSQL4 = ""
         strKeyWord = ""
 
-        On Error Resume Next
+        On Error GoTo ErrFind
 
         strDataTemplate = cboDataTemplate.Text
         If (Val(strDataTemplate) = 0) And (IsNumeric(Strings.Left(strDataTemplate, 1)) = False) Then
@@ -205,6 +205,11 @@ Partial Public Class frmDntManager
         End If
 
         Return lngRows
+
+ErrFind:
+        Me.lstData.Items.Clear()
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, "帳票検索")
+        Return 0
 
     End Function
 
@@ -596,6 +601,7 @@ Partial Public Class frmDntManager
         frmPdfView = New frmPdfView
         frmPdfView.PdfFileName = strPDF
         frmPdfView.ShowDialog()
+        frmPdfView.Dispose()
         frmPdfView = Nothing
 
     End Sub
@@ -606,6 +612,7 @@ Partial Public Class frmDntManager
         frmSplash = New frmSplashScreen()
         frmSplash.ViewMode = 1
         frmSplash.ShowDialog()
+        frmSplash.Dispose()
 
     End Sub
 
