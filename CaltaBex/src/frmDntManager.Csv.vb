@@ -159,6 +159,7 @@ Partial Public Class frmDntManager
 
         If lngCsvAtID = 0 Then
             MsgBox("出力ファイルの割当を行うファイル定義を選択してください。", MsgBoxStyle.Critical, "出力ファイル割当")
+            Exit Sub
         End If
         frmCsvRep = New frmCsvRepAttend
         frmCsvRep.CsvAtID = lngCsvAtID
@@ -277,7 +278,7 @@ Partial Public Class frmDntManager
         Dim objColumn As Object
         Dim strSEPA As String = ""
         Dim strWork As String = ""
-        Dim objWriter As System.IO.StreamWriter
+        Dim objWriter As System.IO.StreamWriter = Nothing
 
         Dim lngRet As Long
         Dim ii As Integer
@@ -307,7 +308,7 @@ Partial Public Class frmDntManager
                 strData(intIndex) = objColumn.text
                 intIndex = intIndex + 1
             Next
-            ' Cell texts are joined as they are, without quotes.
+            ' Header texts are joined as they are, without quotes.
             strWork = Join(strData, ",")
             objWriter.WriteLine(strWork)
             strData = Nothing
@@ -323,7 +324,7 @@ Partial Public Class frmDntManager
                 ' An item with more subitems than there are slots throws here. The exception is
                 ' caught and -1 is returned.
                 For Each objListViewSubItem In objListViewItem.SubItems
-                    strData(intIndex) = objListViewSubItem.text
+                    strData(intIndex) = fnCsvField(objListViewSubItem.text)
                     intIndex = intIndex + 1
                 Next
                 strWork = Join(strData, ",")
@@ -336,6 +337,7 @@ Partial Public Class frmDntManager
 
         Catch ex As Exception
             strMsg = ex.Message
+            If objWriter IsNot Nothing Then objWriter.Close()
             fnOutputListViewToCsv = -1
         End Try
 

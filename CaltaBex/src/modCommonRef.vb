@@ -162,4 +162,11 @@ Module modCommonRef
         End With
 
     End Sub
+
+    ' A CSV cell, quoted where it holds a comma, a quote or a line break
+    Public Function fnCsvField(ByVal strText As String) As String
+        If strText Is Nothing Then Return strText
+        If strText.IndexOfAny(New Char() {","c, """"c, ControlChars.Cr, ControlChars.Lf}) < 0 Then Return strText
+        Return """" + strText.Replace("""", """""") + """"
+    End Function
 End Module
