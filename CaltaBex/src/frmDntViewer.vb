@@ -329,8 +329,8 @@ Public Class frmDntViewer
 
         ' A zero or negative ratio is drawn at 100%.
         If lngRatio <= 0 Then
-            tlsComboRatio.Text = CStr(lngRatio)
             lngRatio = 100
+            tlsComboRatio.Text = CStr(lngRatio)
         End If
 
         If mvarImages Is Nothing Then Exit Sub
@@ -386,6 +386,7 @@ Public Class frmDntViewer
         Me.Close()
     End Sub
     Private Sub tlsXAxisDef_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles tlsXAxisDef.KeyDown
+        On Error Resume Next
         If e.KeyCode = Keys.Enter Then
             ' Text that is not numeric reverts to the last accepted offset before redrawing.
             If IsNumeric(tlsXAxisDef.Text) = False Then
