@@ -107,6 +107,8 @@ Public Class frmFormDefinition
                 MsgBox("入力されたファイルが存在しません。", MsgBoxStyle.Exclamation, "テンプレート定義")
                 Exit Sub
             End If
+        Else
+            mstrRepFileName = ""
         End If
         ' Any state other than A4 checked counts as A5, and any state other than horizontal counts
         ' as vertical.
@@ -183,7 +185,7 @@ Public Class frmFormDefinition
         strFileName = System.IO.Path.GetFileNameWithoutExtension(strLorralorPath)
         strPdfPath = strPdfPath & "\" & strFileName & ".pdf"
         If System.IO.File.Exists(strPdfPath) = False Then
-            If MsgBox("テンプレート元PDFファイルが見つかりません。" & vbCrLf & "手動でPDFファイルを選択しますか？", MsgBoxStyle.Question Or MsgBoxStyle.Critical Or MsgBoxStyle.YesNo, "テンプレートアップロード") = MsgBoxResult.Yes Then
+            If MsgBox("テンプレート元PDFファイルが見つかりません。" & vbCrLf & "手動でPDFファイルを選択しますか？", MsgBoxStyle.Question Or MsgBoxStyle.YesNo, "テンプレートアップロード") = MsgBoxResult.Yes Then
                 strPdfPath = fnGetFile(System.IO.Path.GetDirectoryName(strLorralorPath), enmFileType.enmPdf, "")
                 If System.IO.File.Exists(strPdfPath) = False Then
                     MsgBox("テンプレート元PDFファイルが選択されませんでした。", MsgBoxStyle.Exclamation, "テンプレートアップロード")
@@ -200,13 +202,21 @@ Public Class frmFormDefinition
         '
         strDestPath = strFilePath & "\" & strFileName & ".lorralor"
         ' Existing files of the same name in the template folder are overwritten.
+        Err.Clear()
         System.IO.File.Copy(strLorralorPath, strDestPath, True)
+        If Err.Number <> 0 And StrComp(strLorralorPath, strDestPath, CompareMethod.Text) <> 0 Then
+            MsgBox("テンプレートファイルのコピーに失敗しました。", MsgBoxStyle.Exclamation, "テンプレートアップロード")
+            Exit Sub
+        End If
         ' The text box points at the copy before the PDF is copied, so it is set even if the PDF
         ' copy fails.
         txtRepLorralorFile.Text = strDestPath
         '
         strDestPath = strFilePath & "\" & strFileName & ".pdf"
         System.IO.File.Copy(strPdfPath, strDestPath, True)
+        If Err.Number <> 0 And StrComp(strPdfPath, strDestPath, CompareMethod.Text) <> 0 Then
+            MsgBox("テンプレート元PDFファイルのコピーに失敗しました。", MsgBoxStyle.Exclamation, "テンプレートアップロード")
+        End If
     End Sub
 
     Private Sub cmdRef_1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
