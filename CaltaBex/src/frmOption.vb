@@ -20,7 +20,12 @@ Public Class frmOption
         ' This must come after fnSaveInit, which copies the control values into the objects
         ' returned by gobjInfo.InfoStd and InfoWD.
         gobjInfo.SaveIni()
+        Err.Clear()
         Call sbSaveXmlAxis()
+        If Err.Number <> 0 Then
+            MsgBox("軸データの保存に失敗しました。", MsgBoxStyle.Critical, "設定NG")
+            Exit Sub
+        End If
         gobjCallaVia.CallaViaExeFile = txtCallaVia.Text
 
         ' NumericUpDown1 is hidden. It is still saved, so the value loaded from MaxFindCount goes
@@ -162,7 +167,7 @@ Public Class frmOption
         lngIndexNo = 0
         blnRet = False
 
-        On Error Resume Next
+        On Error GoTo 0
 
         ' The collection is cleared first and then rebuilt from the list rows in display order, so
         ' the list becomes the only source of the saved axis data.
@@ -190,6 +195,9 @@ Public Class frmOption
         Next
 
         blnRet = gobjCallaVia.SaveXml("")
+        If blnRet = False Then
+            Throw New System.ApplicationException("軸データの保存に失敗しました。")
+        End If
 
     End Sub
     '-------------------------------------------------------------------
@@ -686,6 +694,7 @@ Public Class frmOption
                 .Close()
             End If
         End With
+        objFrmAxis.Dispose()
 
     End Sub
 
