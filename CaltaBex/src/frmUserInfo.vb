@@ -81,12 +81,12 @@ Public Class frmUserInfo
         On Error Resume Next
 
         Dim strUserID As String = Trim(_txtUser_0.Text)
-        nResult = AddUserRegisterToDB(strUserID)
+        nResult = AddUserRegisterToDB(strMsg)
         If nResult > 0 Then
             MsgBox("ユーザデータを登録しました。", MsgBoxStyle.Information, Me.Text)
             Me.DialogResult = System.Windows.Forms.DialogResult.OK
         Else
-            MsgBox("ユーザデータの登録ができませんでした。", MsgBoxStyle.Exclamation, Me.Text)
+            MsgBox(IIf(strMsg <> "", strMsg, "ユーザデータの登録ができませんでした。"), MsgBoxStyle.Exclamation, Me.Text)
             gobjLogging.ErrLog(-nResult, "FRM", Me.Name & ":cmdAdd_Click Method 登録NG" & strUserID, Nothing)
             Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
         End If
@@ -256,7 +256,7 @@ Public Class frmUserInfo
     ''' ユーザーデータをDBに登録
     ''' </summary>
     Private Function UserDataSave(ByRef strUserID As String) As Integer
-        On Error Resume Next
+        On Error GoTo ErrHandler
 
         Dim strPassword As String = ""
         Dim bolAuthFirst As Boolean = False
@@ -312,6 +312,9 @@ Public Class frmUserInfo
         iResult = gobjRMData.Users.Update("")
 
         UserDataSave = iResult
+        Exit Function
+ErrHandler:
+        UserDataSave = -1
         If Err.Number <> 0 Then
             gobjLogging.ErrLog(-Err.Number, "FRM", Me.Name & ":UserDataSave Method" & Err.Description, Nothing)
         End If
