@@ -132,7 +132,7 @@ Module modCommonRef
     Public Sub CutMaxLength(ByRef objText As TextBox)
 
         On Error Resume Next
-        objText.Text = Microsoft.VisualBasic.Left(objText.Text, (objText.Text - 1))
+        If objText.MaxLength > 0 Then objText.Text = Microsoft.VisualBasic.Left(objText.Text, objText.MaxLength)
 
     End Sub
     Public Sub SelectMaxLength(ByRef objText As TextBox)
