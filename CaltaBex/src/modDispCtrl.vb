@@ -343,10 +343,10 @@ Module modDispCtrl
 
         On Error Resume Next
 
-        strClr = Left(Hex(lngColor) & "000000", 6)
-        strR = Mid(strClr, 1, 2)
+        strClr = Right("000000" & Hex(lngColor), 6)
+        strR = Mid(strClr, 5, 2)
         strG = Mid(strClr, 3, 2)
-        strB = Mid(strClr, 5, 2)
+        strB = Mid(strClr, 1, 2)
 
     End Sub
 
