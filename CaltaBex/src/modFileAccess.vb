@@ -64,6 +64,7 @@ FuncRet:
 		
 		'Write an error log when an error occurs
         gobjLogging.ErrLog(Err.Number, "FILE", "modFileIO.CheckFile Method" & Err.Description, Nothing)
+		CheckFile = False
 		Exit Function
 		
 	End Function
