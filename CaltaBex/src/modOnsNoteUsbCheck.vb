@@ -115,7 +115,7 @@ Public Module modOnsNoteUsbCheck
 
         strRes = strRes & ".DNT"
         ' The return value is the bare name; the full path goes out through strResFullName.
-        strResFullName = strOutputFilePath & "\" & strRes
+        strResFullName = strOutputFilePath & strNewPath & "\" & strRes
         fnMakeFileName = strRes
 
     End Function
@@ -558,12 +558,8 @@ Public Module modOnsNoteUsbCheck
                     objItem.SubItems.Add("")
                     objItem.SubItems.Add("")
                     objItem.SubItems.Add("")
-                    objItem.SubItems.Add("")
-                    objItem.SubItems.Add("")
                     objItem.SubItems.Add(strBeforeFileName)
                 Else
-                    objItem.SubItems.Add("")
-                    objItem.SubItems.Add("")
                     objItem.SubItems.Add("")
                     objItem.SubItems.Add("")
                     objItem.SubItems.Add("")
@@ -1277,7 +1273,7 @@ Public Module modOnsNoteUsbCheck
                 ' Rows whose table file or DNT file is missing are skipped silently.
                 If File.Exists(strTableFile) And File.Exists(strDntFileName) Then
 
-                    objProgres.DataCount = intCount
+                    objProgres.DataCount = intLine
                     objProgres.Msg = "テンプレートテーブル定義作成中"
                     objProgres.DntFileName = "テンプレートID:" & strID & "...File名:" & strTableFile
                     objProgres.Update()
@@ -1292,7 +1288,7 @@ Public Module modOnsNoteUsbCheck
 
 
         Catch ex As Exception
-
+            lngRes = -1
         Finally
         End Try
 
