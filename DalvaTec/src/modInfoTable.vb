@@ -178,6 +178,8 @@ Public Class clsInfoFields
             Call gobjLogging.ErrLog(Err.Number, "DB", "clsInfoFields:Find Method" & ex.Message)
             Find = -1
 
+        Finally
+            gobjDBConnetction.Close()
         End Try
 
     End Function
@@ -365,6 +367,8 @@ Public Class clsInfoTables
             Call gobjLogging.ErrLog(Err.Number, "DB", "clsInfoFields:Find Method" & ex.Message)
             Find = -1
 
+        Finally
+            gobjDBConnetction.Close()
         End Try
 
     End Function
