@@ -587,13 +587,13 @@ ErrorHandler:
         ' When both dates are valid, UpLoadDate is compared with midnight of each day, so a time
         ' later than midnight on the end day falls outside the range; callers pass the day after the
         ' last day they want. A valid start date alone
-        ' matches only that exact midnight. An end date alone adds no filter.
+        ' matches that whole day. An end date alone adds no filter.
         If IsDate(strSDate) And IsDate(strEDate) Then
             strWork = IIf(Not Trim(strWork) = "", strWork & " AND ", strWork)
             strWork = strWork & " CDATE(UpLoadDate) >= #" & VB6.Format(DateValue(strSDate), "yyyy/MM/dd") & "# AND CDATE(UpLoadDate) <= #" & VB6.Format(DateValue(strEDate), "yyyy/MM/dd") & "#"
         ElseIf IsDate(strSDate) And Not IsDate(strEDate) Then
             strWork = IIf(Not Trim(strWork) = "", strWork & " AND ", strWork)
-            strWork = strWork & " CDATE(UpLoadDate) = #" & VB6.Format(DateValue(strSDate), "yyyy/MM/dd") & "# "
+            strWork = strWork & " CDATE(UpLoadDate) >= #" & VB6.Format(DateValue(strSDate), "yyyy/MM/dd") & "# AND CDATE(UpLoadDate) < #" & VB6.Format(DateValue(strSDate).AddDays(1), "yyyy/MM/dd") & "# "
         End If
 
         strWhereSql = IIf(Len(strWork) > 0, " WHERE " & strWork, "")
@@ -701,7 +701,7 @@ ErrorHandler:
             strWork = strWork & " UpLoadDate >= '" & VB6.Format(DateValue(strSDate), "yyyy/MM/dd") & "' AND UpLoadDate <= '" & VB6.Format(DateValue(strEDate), "yyyy/MM/dd") & "'"
         ElseIf IsDate(strSDate) And Not IsDate(strEDate) Then
             strWork = IIf(Not Trim(strWork) = "", strWork & " AND ", strWork)
-            strWork = strWork & " UpLoadDate = '" & VB6.Format(DateValue(strSDate), "yyyy/MM/dd") & "' "
+            strWork = strWork & " UpLoadDate >= '" & VB6.Format(DateValue(strSDate), "yyyy/MM/dd") & "' AND UpLoadDate < '" & VB6.Format(DateValue(strSDate).AddDays(1), "yyyy/MM/dd") & "' "
         End If
 
         strWhereSql = IIf(Len(strWork) > 0, " WHERE " & strWork, "")
