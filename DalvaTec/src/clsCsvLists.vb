@@ -174,7 +174,8 @@ DeleteDataError:
         ' ５．読み込んだデータを抽出する
         lngRtn = Me.fnAddDBData(obj)
         If lngRtn < 0 Then
-            GoTo FindError
+            lngRtnErr = -lngRtn
+            GoTo ConstructExit
         End If
         obj = Nothing
         'OKの場合は、コレクション数を返す
@@ -590,6 +591,7 @@ fnGetSelectSQLError:
             Else
                 intRtn = fnInsertDB(objTmp, mstrTABLE_NAME)
             End If
+            If intRtn < 0 Then GoTo UpdateEnd
 UpdateRoop:
             '作成件数
             lngCnt = lngCnt + 1
@@ -601,7 +603,7 @@ UpdateRoop:
         Exit Function
         'Forを抜けるとすぐに関数終了
 UpdateEnd:
-        Update = -intRtn
+        Update = intRtn
 
         'ログへ書き込み
         LogErrA(intRtn, "DB", "clsCsvList:Update Method", False)
@@ -719,6 +721,7 @@ UpdateError:
                     Else
                         lngRtn = fnInsertDB(objCsv, mstrTABLE_NAME)
                     End If
+                    If lngRtn < 0 Then GoTo GetFileinputError
                     objCsv = Nothing
                 Else
                     lngRtn = intCsvCode
@@ -837,6 +840,7 @@ GetFileinputError:
                     Else
                         lngRtn = fnInsertDB(objField, mstrTABLE_NAME)
                     End If
+                    If lngRtn < 0 Then GoTo GetCsvFileinputError
                     objField = Nothing
                 Else
                     lngRtn = intCsvCode
