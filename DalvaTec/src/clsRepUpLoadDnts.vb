@@ -279,7 +279,8 @@ DeleteExit:
 		lngCnt = fnAddDBData(objDst)
 		' The count includes rows whose images were null.
 		If lngCnt < 0 Then
-			GoTo FindErr
+			lngErrors = -lngCnt
+			GoTo FindExit
 		Else
 			Find = lngCnt
 		End If
@@ -839,6 +840,7 @@ fnGetSelectSQLErr:
             Else
                 lRet = fnInsertDBFile(objTmp, strTableName)
             End If
+            If lRet < 0 Then lngErrors = -lRet : GoTo fnUpDateExit
             
             'レコード更新件数ｶｳﾝﾄ処理
             intCntUp = intCntUp + 1
@@ -939,6 +941,7 @@ fnUpDateExit:
             strCsvLine(j) = LineInput(intFileNo)
         Loop
         FileClose(intFileNo)
+        intFileNo = 0
 
         shtCntDp = 0
 
@@ -992,6 +995,7 @@ fnUpDateExit:
 ' returns 0, as the header states.
 GetFileInportErr:
         Call LogErrA(Err.Number, "FILE", "clsRepUpLoadDnts.fnWorkClassInitialize Method" & Err.Description & "==" & strErrMsg)
+        If intFileNo > 0 Then FileClose(intFileNo)
 
     End Function
 End Class
