@@ -627,11 +627,10 @@ fnGetSelectSQLErr:
         Try
             ' A missing file, or an empty file name, leaves that image column out of the statement
             ' instead of failing. The file is read by LOAD_FILE inside the SQL, with its path
-            ' placed between double quotes as text, so the path must not itself contain a double
-            ' quote.
+            ' placed between double quotes as text, escaped by fnSqlPath.
             If System.IO.File.Exists(objTmp.DntFileName) = True Then
                 strSqlEnd = "DntImg "
-                strSqlFile = " LOAD_FILE(" & strQuote & objTmp.DntFileName & strQuote & ")"
+                strSqlFile = " LOAD_FILE(" & strQuote & fnSqlPath(objTmp.DntFileName) & strQuote & ")"
             End If
             
             If System.IO.File.Exists(objTmp.JpgFileName) = True Then
@@ -642,7 +641,7 @@ fnGetSelectSQLErr:
                     strSqlFile = strSqlFile & ", "
                 End If
                 strSqlEnd = strSqlEnd & "DntImgJpeg "
-                strSqlFile = strSqlFile & " LOAD_FILE(" & strQuote & objTmp.JpgFileName & strQuote & ")"
+                strSqlFile = strSqlFile & " LOAD_FILE(" & strQuote & fnSqlPath(objTmp.JpgFileName) & strQuote & ")"
             End If
             
             strSqlStart = " INSERT INTO " & strTableName & " "
@@ -739,13 +738,13 @@ fnGetSelectSQLErr:
             If System.IO.File.Exists(objTmp.DntFileName) = True Then
                 ' On update, a missing file leaves the stored image unchanged, because only files
                 ' that are found are added to the SET list.
-                strSqlFile = "DntImg = LOAD_FILE(" & strQuote & objTmp.DntFileName & strQuote & ")"
+                strSqlFile = "DntImg = LOAD_FILE(" & strQuote & fnSqlPath(objTmp.DntFileName) & strQuote & ")"
             End If
             If System.IO.File.Exists(objTmp.JpgFileName) = True Then
                 If strSqlFile.Length > 0 Then
                     strSqlFile = strSqlFile & ", "
                 End If
-                strSqlFile = strSqlFile & "DntImgJpeg = LOAD_FILE(" & strQuote & objTmp.JpgFileName & strQuote & ")"
+                strSqlFile = strSqlFile & "DntImgJpeg = LOAD_FILE(" & strQuote & fnSqlPath(objTmp.JpgFileName) & strQuote & ")"
             End If
 
             strSqlStart = " UPDATE " & strTableName & " "
