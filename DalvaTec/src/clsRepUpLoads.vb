@@ -355,7 +355,11 @@ ReTry:
 
         lngFind = fnAddDBData(dst, True)
 
-        If Not lngFind >= 0 Then GoTo ErrorHandler
+        If Not lngFind >= 0 Then
+            Call fnRemoveMember(mCol)
+            lngIReturn = -lngFind
+            GoTo Error_Exit
+        End If
         FindList = lngFind
 
         Exit Function
@@ -1114,6 +1118,7 @@ ErrorHandler:
 
         'ファイル閉じる
         FileClose(nFileNumber)
+        nFileNumber = 0
         lngResult = 0
 
         For nInx = 1 To nEnd
@@ -1155,6 +1160,7 @@ ErrorHandler:
 
 ErrorHandler:
         If lngReturn = 0 Then lngReturn = Err.Number
+        If nFileNumber > 0 Then FileClose(nFileNumber)
 
         LogErrA(Err.Number, "FILE", "clsWorkClasses.fnWorkClassInitialize Method" & Err.Description & "==" & strMessage)
 
