@@ -814,6 +814,7 @@ ErrorHandler:
                 strBuff(num) = LineInput(intFileNo)
             Loop
             FileClose(intFileNo)
+            intFileNo = 0
 
             Ix = Nothing
 
@@ -944,6 +945,7 @@ NextAddData:
 ErrorHandler:
             ' Logging error
             Call LogErrA(Err.Number, "FILE", "clsWorkClasses.fnWorkClassInitialize Method" & Err.Description & "==" & strMsg, False)
+            If intFileNo > 0 Then FileClose(intFileNo)
             Return -1
     End Function
 
@@ -1016,6 +1018,7 @@ ErrorHandler:
                 strBuff(num) = LineInput(intFileNo)
             Loop
             FileClose(intFileNo)
+            intFileNo = 0
 
             Ix = Nothing
 
@@ -1092,6 +1095,7 @@ ErrorHandler:
                         lngRetVal = fnInsertDB(objRepList, mstrTABLE_NAME)
                     End If
 NextAddData:
+                    If lngRetVal < 0 Then GoTo ErrorHandler
 
 
                     'remove object
@@ -1115,6 +1119,7 @@ NextAddData:
 ErrorHandler:
             ' Logging error
             Call LogErrA(Err.Number, "FILE", "clsWorkClasses.fnWorkClassInitialize Method" & Err.Description & "==" & strMsg, False)
+            If intFileNo > 0 Then FileClose(intFileNo)
             Return -1
     End Function
 
