@@ -669,6 +669,7 @@ UpdateError:
 
             Loop
             FileClose(intFN)
+            intFN = 0
             intCsvCode = 0
             'フォームページ繰り返し------------------------------------
             For intCnt = 1 To intMax
@@ -738,6 +739,7 @@ UpdateError:
 GetFileinputError:
         LogErrA(Err.Number, "FILE", "clsWorkClasses.fnWorkClassInitialize Method" & _
         Err.Description & "==" & strTmp, False)
+        If intFN > 0 Then FileClose(intFN)
         GetFileInport = -1
     End Function
     '------------------------------------------------------------------------
@@ -746,7 +748,7 @@ GetFileinputError:
     '------------------------------------------------------------------------
     Public Function GetFileInportCsv(ByRef strFileName As String, strDBPath As String, ByRef objRmData As clsZalviNixDB, _
                                      ByRef strCsvCode As String, ByRef strNewTableName As String) As Integer
-        Dim intCnt As Short, intMax As Short
+        Dim intFN, intCnt As Short, intMax As Short
         Dim strTmp As String
         strTmp = ""
         Dim lngRtn As Integer
@@ -774,7 +776,6 @@ GetFileinputError:
             objCsv = Nothing
             'CSVファイル取り込み
             fnGetCsvFileData(strFileName, objCsv2, objCsv)
-            Dim intFN As Short
             intFN = FreeFile()
             FileOpen(intFN, strFileName, OpenMode.Input)
             intMax = 0 'カウンタリセット
@@ -786,6 +787,7 @@ GetFileinputError:
 
             Loop
             FileClose(intFN)
+            intFN = 0
             intCsvCode = 0
             'フォームページ繰り返し------------------------------------
             For intCnt = 1 To intMax
@@ -855,6 +857,7 @@ GetFileinputError:
 GetCsvFileinputError:
         LogErrA(Err.Number, "FILE", "clsWorkClasses.fnWorkClassInitialize Method" & _
         Err.Description & "==" & strTmp, False)
+        If intFN > 0 Then FileClose(intFN)
         GetFileInportCsv = -1
 
     End Function
