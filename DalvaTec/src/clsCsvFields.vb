@@ -618,6 +618,7 @@ ErrorHandler:
                 strRec(i) = LineInput(j)
             End While
             FileClose(j)
+            j = 0
 
             ' データのレコード数をカウント
             lngRecCount = 0
@@ -687,6 +688,7 @@ CountUp:
         'エラー処理
 InErrorHandler:
         Call LogErrA(Err.Number, "FILE", "clsWorkClasses.fnWorkClassInitialize Method" & Err.Description & "==" & strErrMsg, False)
+        If j > 0 Then FileClose(j)
         GetFileInport = -1
     End Function
     Public Function GetCsvFileInport(ByRef strFileName As String, ByRef lngCsvAtID As Long, ByRef strCsvCode As String) As Integer

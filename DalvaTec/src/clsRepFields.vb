@@ -843,6 +843,7 @@ ErrorHandler:
 
         End While
         FileClose(intFileNo)
+        intFileNo = 0
 
         intWrtLine = 0
 
@@ -932,6 +933,7 @@ ErrorHandler:
 
 ErrorHandler:
         LogErrA(Err.Number, "FILE", "clsWorkClasses.fnWorkClassInitialize Method" & Err.Description & "==" & strMsg, False)
+        If intFileNo > 0 Then FileClose(intFileNo)
         GetFileInport = -1
         Exit Function
     End Function
