@@ -782,6 +782,7 @@ ErrorHandler:
             Loop
 
             FileClose(intFNo)
+            intFNo = 0
 
             'All Or Nothing方式なのでエラー時にテーブルデータを初期化する（データの取込件数を表示）
             RaiseEvent UsersGetCount(CLng(inti))
@@ -930,6 +931,7 @@ ErrorHandler:
 FileInput_ErrorHandler:
 
         Call LogErr(0 - Err.Number, enmSysLogType.enmInportUser, -1, , strErrFileName & "//" & Err.Description)
+        If intFNo > 0 Then FileClose(intFNo)
 
     End Function 'UserInport
 
