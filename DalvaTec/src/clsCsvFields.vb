@@ -84,7 +84,7 @@ Public Class clsCsvFields
         If strSql <> "" Then
             lngRetDel = fnDeleteDB(mstrTABLE_NAME, strWhereSql)
         Else
-            lngRet = -1
+            lngRet = 1
             Call LogErrA(-lngRet, "DB", "clsCsvFields:Delete Method DeleteNG:" & vntIndexKey, False)
             GoTo ErrorConditionHandler
         End If
@@ -132,7 +132,7 @@ ErrorHandler:
         If strWhereSql <> "" Then
             lngRetDel = fnDeleteDB(mstrTABLE_NAME, strWhereSql)
         Else
-            lngRet = -1
+            lngRet = 1
             Call LogErrA(-lngRet, "DB", "clsCsvFields:DeleteData Method DeleteNG:" & strRepID, False)
             GoTo ErrorConditionHandler
         End If

@@ -106,7 +106,7 @@ Public Class clsCsvLists
         If strWhereSql <> "" Then
             intRtnCode = fnDeleteDB(mstrTABLE_NAME, strWhereSql)
         Else
-            lngRtn = -1
+            lngRtn = 1
             LogErrA(-lngRtn, "DB", "clsCsvLists:DeleteData Method DeleteNG:" & strCsvID, False)
 
             GoTo ConstructExit

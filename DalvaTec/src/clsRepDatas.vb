@@ -138,7 +138,7 @@ Err_Renamed:
             intRet = fnDeleteDB(strTableName, strWHERE)
             Call LogErrA(0, "DB", "clsRepDatas:Delete Method Delete:" & lngDataID)
         Else
-            lngErrNo = -1
+            lngErrNo = 1
             Call LogErrA(-lngErrNo, "DB", "clsRepDatas:Delete Method DeleteNG:" & lngDataID)
             GoTo Exit_Renamed
         End If

@@ -135,7 +135,7 @@ Public Class clsRepFields
                 Exit Function
             End If
         Else
-            lngErrNo = -1
+            lngErrNo = 1
             Call LogErrA(-lngErrNo, "DB", "clsRepFields:Delete Method DeleteNG:" & vntIndexKey, False)
             GoTo EXIT_FUNCTION
         End If
@@ -192,7 +192,7 @@ ErrorHandler:
             If strWhereSql <> "" Then
                 lngExitCode = fnDeleteDB(mstrTABLE_NAME, strWhereSql)
             Else
-                lngErrNo = -1
+                lngErrNo = 1
                 Call LogErrA(-lngErrNo, "DB", "clsRepFields:DeleteData Method DeleteNG:" & strRepID, False)
                 GoTo EXIT_FUNCTION
             End If

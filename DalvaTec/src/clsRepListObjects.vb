@@ -159,7 +159,7 @@ Public Class clsRepListObjects
             iResult = fnDeleteDB(mstrTABLE_NAME, strWhereSql)
 
         Else
-            iRet = -1
+            iRet = 1
             LogErrA(-iRet, "DB", "clsRepListObjects:Delete Method DeleteNG:" & lngAtID, False)
 
             GoTo Exit_Handle

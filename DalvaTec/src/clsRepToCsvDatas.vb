@@ -98,7 +98,7 @@ Public Class clsRepToCsvDatas
                 Exit Function
             End If
         Else
-            lngErrNo = -1
+            lngErrNo = 1
             Call LogErrA(-lngErrNo, "DB", "clsRepToCsvDatas:Delete Method DeleteNG:" & vntIndexKey, False)
             GoTo NormalizeExit
         End If
@@ -148,7 +148,7 @@ ErrorHandler:
             If strWhereSql <> "" Then
                 lngDbRet = fnDeleteDB(mstrTABLE_NAME, strWhereSql)
             Else
-                lngErrNo = -1
+                lngErrNo = 1
                 Call LogErrA(-lngErrNo, "DB", "clsRepToCsvDatas:DeleteData Method DeleteNG:" & strCSVAtID, False)
                 GoTo NormalizeExit
             End If

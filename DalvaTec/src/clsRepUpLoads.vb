@@ -159,7 +159,7 @@ Public Class clsRepUpLoads
         If Not strSql = "" Then
             lngDelete = fnDeleteDB(mstrTABLE_NAME, strWhereSql)
         Else
-            lngIReturn = -1
+            lngIReturn = 1
             LogErrA(-lngIReturn, "DB", "clsRepUploads:Delete Method DeleteNG:" & lngAtID)
             GoTo ERROR_Exit
         End If
@@ -204,7 +204,7 @@ ErrorHandler:
             ' Logged with code 0 as a record of the deletion, not as an error.
             LogErrA(0, "DB", "clsRepUploads:Delete Method Delete:" & lngLogID)
         Else
-            lngIReturn = -1
+            lngIReturn = 1
             LogErrA(-lngIReturn, "DB", "clsRepUploads:Delete Method DeleteNG:" & lngLogID)
             GoTo ERROR_Exit
         End If

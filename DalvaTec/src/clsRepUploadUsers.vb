@@ -148,7 +148,7 @@ Public Class clsRepUploadUsers
             End If
 
         Else
-            lngErrNo = -1
+            lngErrNo = 1
             LogErrA(-lngErrNo, "DB", "clsRepUploadUsers:Delete Method DeleteNG:" & vntIndexKey, False)
             GoTo ErrNoDatd
         End If
