@@ -437,8 +437,8 @@ Public Class frmConvData
         On Error Resume Next
         ' A zoom of 0 or less falls back to 100 %.
         If lngRatio <= 0 Then
-            tlsComboRatio.Text = lngRatio
             lngRatio = 100
+            tlsComboRatio.Text = lngRatio
         End If
         ' Nothing is drawn before the image object exists.
         If mvarImages Is Nothing Then
@@ -1108,7 +1108,7 @@ Public Class frmConvData
         Dim lngI As Long
         Dim strText As String = ""
         Dim lngObject As Long
-        Dim objStreamWriter As System.IO.StreamWriter
+        Dim objStreamWriter As System.IO.StreamWriter = Nothing
         Try
             lngCnt = objFpList.RowCount
             lngI = 1
@@ -1125,7 +1125,7 @@ Public Class frmConvData
             lngObject = 0
 
             For i = 0 To objFpList.RowCount - 1
-                strAryFields(i) = objFpList.Rows(i).Label
+                strAryFields(i) = fnCsvField(objFpList.Rows(i).Label)
             Next
             strText = Join(strAryFields, ",")
             objStreamWriter.WriteLine(strText)
@@ -1137,9 +1137,9 @@ Public Class frmConvData
                 Try
                     ' Image cells write the file path from column 6 instead of the picture.
                     If Convert.ToString(objFpList.GetCellType(i, 0)) = "ImageCellType" Then
-                        strAryFields(i) = objFpList.GetValue(i, 6)
+                        strAryFields(i) = fnCsvField(objFpList.GetValue(i, 6))
                     Else
-                        strAryFields(i) = objFpList.GetValue(i, 0)
+                        strAryFields(i) = fnCsvField(objFpList.GetValue(i, 0))
                     End If
 
                 Catch ex As Exception
@@ -1152,6 +1152,7 @@ Public Class frmConvData
             Return lngI
         Catch ex As Exception
             strMsg = ex.Message
+            If objStreamWriter IsNot Nothing Then objStreamWriter.Close()
             Return -1
         End Try
     End Function

@@ -436,6 +436,7 @@ Public Class frmDntViewer
         sbRedraw(lngRatio)
     End Sub
     Private Sub mnuViewPhotoFram_Click(sender As System.Object, e As System.EventArgs) Handles mnuViewPhotoFram.Click
+        On Error Resume Next
         Dim lngRatio As Long
         ' sbRedraw reads the menu's checked state, so toggle it before redrawing.
         mnuViewPhotoFram.Checked = Not (mnuViewPhotoFram.Checked)
