@@ -91,6 +91,7 @@ Partial Public Class frmDntManager
         If frmCsv.ShowDialog() = DialogResult.OK Then
             lngCsvAtID = fnFindCsvList()
         End If
+        frmCsv.Dispose()
 
         frmCsv = Nothing
 
@@ -112,6 +113,7 @@ Partial Public Class frmDntManager
         If frmCsv.ShowDialog() = DialogResult.OK Then
             lngCsvAtID = fnFindCsvList()
         End If
+        frmCsv.Dispose()
 
     End Sub
 
@@ -165,6 +167,7 @@ Partial Public Class frmDntManager
         frmCsvRep.CsvAtID = lngCsvAtID
 
         frmCsvRep.ShowDialog()
+        frmCsvRep.Dispose()
 
     End Sub
 
@@ -174,6 +177,7 @@ Partial Public Class frmDntManager
 
         frmDataToCsv = New frmDataAttendToCsv
         frmDataToCsv.ShowDialog()
+        frmDataToCsv.Dispose()
 
 
     End Sub
@@ -192,6 +196,7 @@ Partial Public Class frmDntManager
         If frmCsv.ShowDialog() = DialogResult.OK Then
             lngCsvAtID = fnFindCsvList()
         End If
+        frmCsv.Dispose()
     End Sub
 
     Private Sub tlsToolsRepInport_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tlsToolsRepInport.Click
@@ -225,6 +230,7 @@ Partial Public Class frmDntManager
         ' The manager stays hidden while the modal dialog is open and reappears after it closes.
         Me.Hide()
         frmDataToCsv.ShowDialog()
+        frmDataToCsv.Dispose()
         Me.Show()
     End Sub
     ''' <summary>
@@ -305,10 +311,10 @@ Partial Public Class frmDntManager
 
             intIndex = 0
             For Each objColumn In objLists.Columns
-                strData(intIndex) = objColumn.text
+                strData(intIndex) = fnCsvField(objColumn.text)
                 intIndex = intIndex + 1
             Next
-            ' Header texts are joined as they are, without quotes.
+            ' Header texts are quoted where needed, as the cells are.
             strWork = Join(strData, ",")
             objWriter.WriteLine(strWork)
             strData = Nothing
