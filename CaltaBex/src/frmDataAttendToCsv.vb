@@ -62,7 +62,7 @@ Public Class frmDataAttendToCsv
         strY = ""
         strUserID = ""
 
-        On Error Resume Next
+        On Error GoTo ErrFind
         ''抽出条件の設定
         dtmDT = dtpDataS.Value()
         strTimeS = Format(dtmDT, "yyyy/MM/dd")
@@ -147,6 +147,11 @@ Public Class frmDataAttendToCsv
 
         ' Returns the Find count as text; fnLoadRepField converts it back with CLng.
         Return CStr(lngCnt)
+
+ErrFind:
+        objLists.Items.Clear()
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, "帳票検索")
+        Return "0"
 
     End Function
 
@@ -568,7 +573,7 @@ Public Class frmDataAttendToCsv
                     End If
                 Next
 
-                Dim lvcol1 As ListView.ColumnHeaderCollection
+                Dim lvcol1 As ColumnHeader
                 For Each lvcol1 In lstRecordNos.Columns
 
 
@@ -576,9 +581,10 @@ Public Class frmDataAttendToCsv
 
 
             End If
+            objfrmView.Dispose()
             Me.Show()
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         End Try
         Me.Show()
     End Sub

@@ -46,7 +46,7 @@ Partial Public Class frmDntManager
                 End If
             Next
             ' A return of -1 means no upload record was found. Otherwise the return stays 0,
-            ' including when an exception is swallowed below.
+            ' including when an exception is caught below.
             If blnFoundDnt = False Then
                 fnShowDntView = -1
                 Exit Function
@@ -79,9 +79,11 @@ Partial Public Class frmDntManager
             frmView.RepID = objUpLog.RepID
 
             frmView.ShowDialog()
+            frmView.Dispose()
 
         Catch objEx As Exception
             'システムエラー
+            MsgBox(objEx.Message, MsgBoxStyle.Exclamation)
         End Try
 
     End Function
@@ -271,6 +273,7 @@ Partial Public Class frmDntManager
             frmTemp.ReportID = strRepID
             If frmTemp.ShowDialog() = DialogResult.OK Then
             End If
+            frmTemp.Dispose()
 
             ' The list is reloaded whether or not the dialog returned OK.
             lngRC = fnFindTemplateList()
@@ -729,9 +732,11 @@ Partial Public Class frmDntManager
                 lngRC = fnFindRepData(False, True)
                 lstData.AutoResizeColumns(ColumnHeaderAutoResizeStyle.HeaderSize)
             End If
+            frmView.Dispose()
 
         Catch objEx As Exception
             'システムエラー
+            MsgBox(objEx.Message, MsgBoxStyle.Exclamation)
         End Try
 
 

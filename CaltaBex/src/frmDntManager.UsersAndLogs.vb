@@ -121,6 +121,7 @@ Partial Public Class frmDntManager
         Dim frmOption As New frmOption
 
         frmOption.ShowDialog()
+        frmOption.Dispose()
 
     End Sub
 
@@ -136,6 +137,7 @@ Partial Public Class frmDntManager
             ' 追加/更新した場合はコンボボックスを再設定する
             Call sbInitComboUserDescription(cboUserDepartment, False)
         End If
+        frmUserInfo.Dispose()
     End Sub
 
     Private Sub tlsMasterUserFind_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tlsMasterUserFind.Click
@@ -236,6 +238,7 @@ Partial Public Class frmDntManager
                 lngCount = fnFindUserList()
                 Call sbInitComboUserDescription(cboUserDepartment, False)
             End If
+            cFrmSyuUserInfo.Dispose()
 
             fnUpdateUserInfo = 1
         Catch ex As Exception

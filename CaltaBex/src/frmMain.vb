@@ -562,6 +562,7 @@ Public Class frmMain
             objFrm.Close()
 
         End If
+        objFrm.Dispose()
 
         Call sbChangeButtonEnable()
     End Sub
@@ -1687,6 +1688,7 @@ Public Class frmMain
 
 
         End If
+        objFrm.Dispose()
 
     End Sub
 
@@ -1700,6 +1702,7 @@ Public Class frmMain
         Me.Hide()
         mblnShowManagerNow = True
         objFrm.ShowDialog()
+        objFrm.Dispose()
         Me.Show()
         mblnShowManagerNow = False
         Me.WindowState = FormWindowState.Normal
@@ -1765,6 +1768,7 @@ Public Class frmMain
 
         End If
         objFrm.Close()
+        objFrm.Dispose()
 
 
         objFrm = Nothing
@@ -1894,6 +1898,7 @@ Public Class frmMain
         Dim objFrm As New frmSplashScreen
         objFrm.ViewMode = 1
         objFrm.ShowDialog()
+        objFrm.Dispose()
     End Sub
 
     Private Sub tlsViewManager_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tlsViewManager.Click
@@ -1901,6 +1906,7 @@ Public Class frmMain
         Me.Hide()
         mblnShowManagerNow = True
         objFrm.ShowDialog()
+        objFrm.Dispose()
         mblnShowManagerNow = False
         Me.Show()
         Me.WindowState = FormWindowState.Normal
@@ -1929,6 +1935,7 @@ Public Class frmMain
         Dim objFrm As New frmDataAttendToCsv
         Me.Hide()
         objFrm.ShowDialog()
+        objFrm.Dispose()
         Me.Show()
     End Sub
 
@@ -1942,6 +1949,7 @@ Public Class frmMain
         Dim objFrm As New frmDataAttendToCsv
         Me.Hide()
         objFrm.ShowDialog()
+        objFrm.Dispose()
         Me.Show()
     End Sub
 
@@ -1949,6 +1957,7 @@ Public Class frmMain
         Dim objFrm As New frmDataAttendToCsv
 
         objFrm.ShowDialog()
+        objFrm.Dispose()
     End Sub
 
     Private Sub mnuHelpDoc_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHelpDoc.Click
@@ -2063,7 +2072,7 @@ Public Class frmMain
             objFrm.Dispose()
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         End Try
 
 
