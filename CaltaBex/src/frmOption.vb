@@ -433,7 +433,7 @@ Public Class frmOption
         ' The check uses the text as typed, not the path rebuilt from DBPath and DBFile.
         If System.IO.File.Exists(strDBPathandFile) = False Then
 
-            If MsgBox("データベースファイルが設定されていません。", MsgBoxStyle.Critical + MsgBoxStyle.YesNo + MsgBoxStyle.Question, "設定NG") = MsgBoxResult.Yes Then
+            If MsgBox("データベースファイルが設定されていません。", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "設定NG") = MsgBoxResult.Yes Then
                 gobjRMData.OpenDB(objInfoStd.DBPath, objInfoStd.DBFile)
             Else
                 ' This returns before the InfoWD block runs, so TargetFolder and RunMode are not
