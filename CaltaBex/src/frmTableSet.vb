@@ -761,6 +761,7 @@ sbLoadReportList_Exit:
         ' The list must be saved before the lookup below, which reads back the RepAtID assigned to
         ' the code.
         lngCnt = gobjRMData.RepLists.Update("")
+        If lngCnt < 0 Then GoTo cmdApply_Click_Exit
 
         lngCnt = gobjRMData.RepLists.Find("", strRepID, "", "", "", "")
         For Each rdoF In gobjRMData.RepLists
@@ -863,6 +864,7 @@ sbLoadReportList_Exit:
                 lngCnt = gobjRMData.CreatRepDataTable(strTableName, gobjRMData.RepFields)
             End If
         End If
+cmdApply_Click_Exit:
         Me.FpSpread1.ResumeLayout()
         Me.Cursor = Cursors.Default
         ' Success needs lngCnt > 0 from the last call: CreatRepDataTable for a new table,
