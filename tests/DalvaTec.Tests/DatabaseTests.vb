@@ -127,6 +127,12 @@ Public Class DatabaseTests
 
             Assert.Equal(1, db.RepDatas.DeleteAtNo(1, tableName))
             Assert.Equal(0, db.RepDatas.FindCount(tableName))
+
+            ' A negative number keeps its sign.
+            File.WriteAllText(csv, "Name,Qty" & vbCrLf & "Pear,-5" & vbCrLf)
+            Assert.Equal(1, db.RepDatas.GetFileInport(db.RepFields, tableName, 1, "101", csv, db.SysLogs, 8, "b.dnt", atNo))
+            Assert.Equal(1, db.RepDatas.Find(db.RepFields, tableName, CStr(atNo)))
+            Assert.Equal("-5", db.RepDatas(CStr(atNo)).DataValues("F_2_1_N_5").DataValue)
         End Using
     End Sub
 
