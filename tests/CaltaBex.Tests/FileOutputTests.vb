@@ -156,7 +156,7 @@ Public Class FileOutputTests
             session.Start()
             For Each code As String In {"C01", "C02"}
                 Dim list As DalvaTec.clsCsvList = modCommonRef.gobjRMData.CsvLists.Add(code)
-                list.CsvCode = code : list.CsvTitle = "Title " & code : list.CsvFileName = code & ".CSV"
+                list.CsvCode = code : list.CsvTitle = "Title " & code & If(code = "C01", ", daily", "") : list.CsvFileName = code & ".CSV"
             Next
             Assert.Equal(2, modCommonRef.gobjRMData.CsvLists.Update(""))
             Dim exported As String = session.Tmp.File("list.csv")
@@ -179,7 +179,8 @@ Public Class FileOutputTests
             Dim lines As String() = File.ReadAllLines(exported, SJis)
             Assert.Equal(3, lines.Length)
             Assert.StartsWith("ID,コード,タイトル,ファイル名,更新日時", lines(0))
-            Assert.StartsWith("1,C01,Title C01,C01.CSV,", lines(1))
+            ' A comma in a cell is quoted, so the columns after it stay in place.
+            Assert.StartsWith("1,C01,""Title C01, daily"",C01.CSV,", lines(1))
             Assert.Equal(1, modCommonRef.gobjRMData.CsvLists.Find())
         End Using
     End Sub
