@@ -91,10 +91,10 @@ Public Class frmCsvField
     Private Sub frmCsvField_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Dim obj As clsCsvField
         Dim strText As String
-        Dim strSelectFieldName As String
+        Dim strSelectedItem As String
 
         strText = ""
-        strSelectFieldName = ""
+        strSelectedItem = ""
         cboCsv.Items.Clear()
         ' A blank first entry lets the user pick no field.
         cboCsv.Items.Add("")
@@ -102,11 +102,11 @@ Public Class frmCsvField
             strText = obj.FIndexNo & ":" & obj.ColHeader
             cboCsv.Items.Add(strText)
             If obj.FIndexNo = mintFIndexNo Then
-                strSelectFieldName = strText
+                strSelectedItem = strText
             End If
         Next
 
-        cboCsv.Text = strSelectFieldName
+        cboCsv.Text = strSelectedItem
 
     End Sub
 End Class

@@ -13,9 +13,9 @@ Public Class frmConvList
         Dim objFInfo As System.IO.FileInfo
         Dim objItem As System.Windows.Forms.ListViewItem
         Dim wfolder As String
-        Dim csvfiles As String
+        Dim strCsvFile As String
         Dim DirFiles As String
-        Dim strFullCsv As String
+        Dim strImgFile As String
         Dim objFiles As System.Collections.ObjectModel.ReadOnlyCollection(Of String)
 
         DirFiles = ""
@@ -42,14 +42,14 @@ Public Class frmConvList
             Exit Sub
         End If
 
-        For Each csvfiles In objFiles
+        For Each strCsvFile In objFiles
 
             intCnt = intCnt + 1
 
             objItem = lstView.Items.Add(CStr(lstView.Items.Count + 1))
             objItem.Text = CStr(intCnt)
-            objFInfo = New System.IO.FileInfo(csvfiles)
-            stFileName = System.IO.Path.GetFileName(csvfiles)
+            objFInfo = New System.IO.FileInfo(strCsvFile)
+            stFileName = System.IO.Path.GetFileName(strCsvFile)
 
             objItem.SubItems.Add(stFileName)
             ' Bytes to kilobytes, rounded to even: 1536 bytes gives 2, and 2560 bytes also gives
@@ -61,14 +61,14 @@ Public Class frmConvList
             objItem.SubItems.Add("")
             objItem.SubItems.Add("")
             objItem.SubItems.Add("")
-            objItem.SubItems.Add(csvfiles)
+            objItem.SubItems.Add(strCsvFile)
             ' The image is expected beside the CSV with the same base name, so C:\w\a\x.CSV maps
             ' to C:\w\a\x.jpg; its existence is not checked here.
-            strFullCsv = System.IO.Path.GetDirectoryName(csvfiles) _
-                & "\" & System.IO.Path.GetFileNameWithoutExtension(csvfiles) & ".jpg"
-            objItem.SubItems.Add(strFullCsv)
+            strImgFile = System.IO.Path.GetDirectoryName(strCsvFile) _
+                & "\" & System.IO.Path.GetFileNameWithoutExtension(strCsvFile) & ".jpg"
+            objItem.SubItems.Add(strImgFile)
 
-        Next csvfiles
+        Next strCsvFile
 
     End Sub
 #End Region

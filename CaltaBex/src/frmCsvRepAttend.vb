@@ -270,9 +270,9 @@ ErrorHandler:
         Dim objRepToCsvData As DalvaTec.clsRepToCsvData
         Dim lngIdx As Integer
         Dim lngRtc1 As Long
-        Dim strP As String = ""
+        Dim strRepCode As String = ""
         Dim strH As String
-        Dim strHedaer As String = ""
+        Dim strHeader As String = ""
         Dim lngCnt As Long = 0
         Dim lngFindex As Long = 0
         Dim lngGetRepAtID As Long
@@ -303,13 +303,13 @@ ErrorHandler:
 
             For lngIdx = 0 To (lngRecMax - 1)
 
-                strP = fpList_Sheet1.GetValue(lngIdx, 1)
-                strSplit = Split(strP, ":")
+                strRepCode = fpList_Sheet1.GetValue(lngIdx, 1)
+                strSplit = Split(strRepCode, ":")
                 ' The text before the first ":" is the report code.
-                strP = strSplit(0)
+                strRepCode = strSplit(0)
 
                 For Each objRepList In gobjRMData.RepLists
-                    If objRepList.RepCode = strP Then
+                    If objRepList.RepCode = strRepCode Then
                         lngGetRepAtID = objRepList.RepAtID
                         Exit For
                     End If
@@ -319,7 +319,7 @@ ErrorHandler:
                 lngRtc1 = gobjRMData.RepFields.Find(lngAtNo, lngGetRepAtID, "", "", "", False)
                 lngLinkOrderNo = Val(fpList_Sheet1.GetValue(lngIdx, 4))
                 lngLinkFieldNo = Val(fpList_Sheet1.GetValue(lngIdx, 5))
-                strHedaer = Trim(fpList_Sheet1.GetValue(lngIdx, 6))
+                strHeader = Trim(fpList_Sheet1.GetValue(lngIdx, 6))
                 strLinkField = Trim(fpList_Sheet1.GetValue(lngIdx, 3))
 
 
@@ -337,7 +337,7 @@ ErrorHandler:
                     objRepToCsvData.LinkTableID = lngCsvAtID
                     objRepToCsvData.LinkFieldNo = lngLinkFieldNo
                     objRepToCsvData.LinkOrderNo = lngLinkOrderNo
-                    objRepToCsvData.LinkField = strHedaer
+                    objRepToCsvData.LinkField = strHeader
 
 
                     For Each objRepField In gobjRMData.RepFields
@@ -616,11 +616,11 @@ ErrorHandler:
         Dim strSelData As String = ""
         Dim lngGetCsvAtID As Long = 0
         Dim strAtNo As String = ""
-        Dim intCount As Integer
+        Dim intSelFIndexNo As Integer
         Dim objCell As New FarPoint.Win.Spread.CellType.TextCellType
         Dim strHeader As String = ""
         Dim strFieldName As String = ""
-        Dim strColHedear As String = ""
+        Dim strColHeader As String = ""
 
         Dim objCsvField As DalvaTec.clsCsvField
 
@@ -648,8 +648,8 @@ ErrorHandler:
                     strAtNo = objCsvField.AtNo
                     strSelData = strDim(lngPos)
                     strFieldName = objCsvField.FieldName
-                    intCount = objCsvField.FIndexNo
-                    strColHedear = objCsvField.ColHeader
+                    intSelFIndexNo = objCsvField.FIndexNo
+                    strColHeader = objCsvField.ColHeader
                 End If
 
                 lngPos = lngPos + 1
@@ -662,14 +662,14 @@ ErrorHandler:
 
         ' Column 3 is written even without a match, as 0. In that case the text columns keep their
         ' old contents.
-        objList.ActiveSheet.SetValue(intRow, intCol + 2, intCount)
+        objList.ActiveSheet.SetValue(intRow, intCol + 2, intSelFIndexNo)
 
         If strFieldName.Length > 0 Then
             objList.ActiveSheet.SetValue(intRow, intCol + 3, strFieldName)
         End If
 
-        If strColHedear.Length > 0 Then
-            objList.ActiveSheet.SetValue(intRow, intCol + 4, strColHedear)
+        If strColHeader.Length > 0 Then
+            objList.ActiveSheet.SetValue(intRow, intCol + 4, strColHeader)
         End If
 
         Return lngPos
@@ -1093,7 +1093,7 @@ ErrorHandler:
         Dim lngRecCnt As Integer
         Dim lngIDX As Integer
         Dim objCsvField As DalvaTec.clsCsvField
-        Dim strHedaer As String
+        Dim strHeader As String
 
         On Error Resume Next
 
@@ -1104,10 +1104,10 @@ ErrorHandler:
 
         lngRecCnt = fpList_Sheet1.RowCount
         For lngIDX = 0 To lngRecCnt - 1
-            strHedaer = Trim(fpList_Sheet1.GetValue(lngIDX, 2))
+            strHeader = Trim(fpList_Sheet1.GetValue(lngIDX, 2))
 
             For Each objCsvField In gobjRMData.CsvFields
-                If objCsvField.ColHeader = strHedaer Then
+                If objCsvField.ColHeader = strHeader Then
                     ' fnGetOrderNo counts before column 5 of this row is written, so each further
                     ' row matched to the same column gets the next order number.
                     fpList_Sheet1.SetValue(lngIDX, 4, fnGetOrderNo(objCsvField.FIndexNo))

@@ -274,7 +274,7 @@ Partial Public Class frmDntManager
     ''' </summary>
     Private Function fnOutputListViewToCsv(ByVal strFileName As String, ByRef objLists As ListView, ByRef strMsg As String) As Long
         '指定したファイルにリストビューの項目を出力する
-        Dim lngColumFildCount As Integer        '見出し項目の数
+        Dim lngColumnCount As Integer        '見出し項目の数
         Dim lngDataCount As Integer             'データ数
         Dim lngSubItemCount As Integer          'サブアイテムの数
         Dim aryList As ListViewItem.ListViewSubItem()
@@ -293,7 +293,7 @@ Partial Public Class frmDntManager
         Try
             strMsg = ""
 
-            lngColumFildCount = objLists.Columns.Count      '見出し行数
+            lngColumnCount = objLists.Columns.Count      '見出し行数
             lngDataCount = objLists.Items.Count
 
             If lngDataCount = 0 Then
@@ -307,7 +307,7 @@ Partial Public Class frmDntManager
 
             ' ReDim strData(n) gives n+1 slots. With 3 columns, each line gets an empty fourth
             ' field, for example "a,b,c,".
-            ReDim strData(lngColumFildCount)
+            ReDim strData(lngColumnCount)
 
             intIndex = 0
             For Each objColumn In objLists.Columns
@@ -320,7 +320,7 @@ Partial Public Class frmDntManager
             strData = Nothing
 
             For Each objListViewItem In objLists.Items
-                ReDim strData(lngColumFildCount)
+                ReDim strData(lngColumnCount)
                 intIndex = 0
 
                 ' SubItems(0) is the item's own text, so the loop below starts at index 0 and

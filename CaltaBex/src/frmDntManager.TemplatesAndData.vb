@@ -25,14 +25,14 @@ Partial Public Class frmDntManager
         Dim strImgFile As String = ""
         Dim strImgName As String = ""
         Dim blnFoundDnt As Boolean = False
-        Dim strRepBaseBath As String
-        Dim strImgBath As String
-        Dim strDntBath As String
+        Dim strRepBasePath As String
+        Dim strImgPath As String
+        Dim strDntPath As String
 
         '基準パスの取得
-        strRepBaseBath = gobjInfo.InfoWD.TargetFolder
-        strDntBath = strRepBaseBath & "\Dnt"
-        strImgBath = strRepBaseBath & "\Img"
+        strRepBasePath = gobjInfo.InfoWD.TargetFolder
+        strDntPath = strRepBasePath & "\Dnt"
+        strImgPath = strRepBasePath & "\Img"
 
         Try
             lngRC = gobjRMData.RepUpLoads.Find(lngUpID, "", "", "", "", "", "", "", "")
@@ -52,8 +52,8 @@ Partial Public Class frmDntManager
                 Exit Function
             End If
 
-            strDnt = strDntBath & "\" & strDntName
-            strImgFile = strImgBath & "\" & strImgName
+            strDnt = strDntPath & "\" & strDntName
+            strImgFile = strImgPath & "\" & strImgName
 
             ' The Dnt file goes to the viewer only when TranceDnt is checked and the file exists.
             ' Otherwise an empty name is passed.

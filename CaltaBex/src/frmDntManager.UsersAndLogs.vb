@@ -437,7 +437,7 @@ Partial Public Class frmDntManager
         Dim strpapersizeDir As String
 
         Dim dtLogStart As Date
-        Dim strFimeName As String = ""
+        Dim strRepID As String = ""
         Dim strTypeName As String
         Dim strTemplateName As String
         Dim intPos As Integer
@@ -458,14 +458,14 @@ Partial Public Class frmDntManager
                 ' sets no file filter.
                 intPos = Me.cboUpLogTemplate.Text.IndexOf(":")
                 If intPos <> -1 Then
-                    strFimeName = Strings.Left(cboUpLogTemplate.Text, intPos)
+                    strRepID = Strings.Left(cboUpLogTemplate.Text, intPos)
                     strTemplateName = Mid(cboUpLogTemplate.Text, intPos + 2)
                 Else
-                    strFimeName = ""
+                    strRepID = ""
                     strTemplateName = ""
                 End If
             Else
-                strFimeName = ""
+                strRepID = ""
             End If
             '日付をSQL SERVERの条件にあった文字に設定する。
             dtLogStart = Me.dtpUpLogStart.Value
@@ -487,7 +487,7 @@ Partial Public Class frmDntManager
             '----------------------------------------------------------------------
             'データの検索 
             '----------------------------------------------------------------------
-            lngret = gobjRMData.RepUpLoads.Find("", strFimeName, strYear, strMonth, strDay, _
+            lngret = gobjRMData.RepUpLoads.Find("", strRepID, strYear, strMonth, strDay, _
                 strLogStartDate, strLogEndDate, strTypeName, strUserID)
 
             lngCount = gobjRMData.RepUpLoads.Count

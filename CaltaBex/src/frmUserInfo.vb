@@ -108,8 +108,8 @@ Public Class frmUserInfo
 
         Dim iRet As Integer
 
-        Dim strUseID As String = Trim(_txtUser_0.Text)
-        If Not IsNumeric(strUseID) Then
+        Dim strUserID As String = Trim(_txtUser_0.Text)
+        If Not IsNumeric(strUserID) Then
             'ユーザID必須
             strMsg = "ユーザIDが入力されていません。"
             Exit Function
@@ -117,7 +117,7 @@ Public Class frmUserInfo
 
         Dim strPassword As String = Trim(Me.txtPassword.Text)
 
-        iRet = UserDataSave(strUseID)
+        iRet = UserDataSave(strUserID)
 
         'ユーザーIDは登録後、キーなので書き換えることができなくなる。
         mstrUserID = _txtUser_0.Text
