@@ -167,8 +167,6 @@ Public Class frmOption
         lngIndexNo = 0
         blnRet = False
 
-        On Error GoTo 0
-
         ' The collection is cleared first and then rebuilt from the list rows in display order, so
         ' the list becomes the only source of the saved axis data.
         gobjCallaVia.RepDatas.DeleteAllCollection()
