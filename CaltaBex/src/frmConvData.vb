@@ -151,8 +151,8 @@ Public Class frmConvData
                 strTif = gobjInfo.AppDefaultPath & "\LORRALOR_Form" & objLst.TiffFormatFileName
                 ' For printing, PaperSize 1 means A4 and PaperType 0 means landscape. sbSetPaper
                 ' may override both.
-                mblnA4 = IIf(objLst.PaperSize = 1, True, False)
-                mblnHol = IIf(objLst.PaperType = 0, True, False)
+                mblnA4 = IIf(objLst.PaperSize = enmPaperSize.enmA4, True, False)
+                mblnHol = IIf(objLst.PaperType = enmPaper.enmHol, True, False)
                 Exit For
             End If
         Next
@@ -1105,13 +1105,10 @@ Public Class frmConvData
     Private Function fnOutputSpreadToCsv(ByVal strFileName As String, ByRef objFpList As FarPoint.Win.Spread.SheetView, ByRef strMsg As String) As Long
         Dim i As Integer
         Dim lngCnt As Integer
-        Dim lngI As Long
         Dim strText As String = ""
-        Dim lngObject As Long
         Dim objStreamWriter As System.IO.StreamWriter = Nothing
         Try
             lngCnt = objFpList.RowCount
-            lngI = 1
             If lngCnt = 0 Then
                 Return Nothing
             End If
@@ -1122,7 +1119,6 @@ Public Class frmConvData
             ' ReDim gives lngCnt + 1 slots, so each line ends with one empty field: rows a, b, c
             ' give "a,b,c,".
             ReDim strAryFields(lngCnt)
-            lngObject = 0
 
             For i = 0 To objFpList.RowCount - 1
                 strAryFields(i) = fnCsvField(objFpList.Rows(i).Label)
@@ -1131,7 +1127,6 @@ Public Class frmConvData
             objStreamWriter.WriteLine(strText)
             strAryFields = Nothing
             ReDim strAryFields(lngCnt)
-            lngObject = 0
             For i = 0 To objFpList.RowCount - 1
                 ' A value that fails to read leaves its field empty, and the export goes on.
                 Try
@@ -1149,7 +1144,7 @@ Public Class frmConvData
             objStreamWriter.WriteLine(strText)
             objStreamWriter.Close()
 
-            Return lngI
+            Return 1
         Catch ex As Exception
             strMsg = ex.Message
             If objStreamWriter IsNot Nothing Then objStreamWriter.Close()

@@ -413,7 +413,7 @@ Partial Public Class frmDntManager
 
 
                 ' PaperType 0 selects optType1; any other value selects optType2.
-                If objRepList.PaperType = 0 Then
+                If objRepList.PaperType = enmPaper.enmHol Then
                     optType1.Checked = True
                     optType2.Checked = False
                 Else

@@ -149,7 +149,7 @@ Public Class frmTableSet
 
             ' PaperType 0 is optType1 (横) and anything else is optType2 (縦). cmdApply_Click saves
             ' the same mapping back.
-            If rdo.PaperType = 0 Then
+            If rdo.PaperType = enmPaper.enmHol Then
                 optType1.Checked = True
                 optType2.Checked = False
             Else
@@ -741,7 +741,7 @@ sbLoadReportList_Exit:
                     .RepID = .RepCode
 
                     .PaperSize = Val(cboSize.Text)
-                    .PaperType = IIf(optType1.Checked = True, 0, 1)
+                    .PaperType = IIf(optType1.Checked = True, enmPaper.enmHol, enmPaper.enmVer)
 
                     .LORRALORFormatFileName = Trim(txtLorralor.Text)
                     .PDFFormatFileName = Trim(txtPdfFile.Text)
