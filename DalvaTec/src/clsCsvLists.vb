@@ -970,7 +970,7 @@ GetMaxCsvIDError:
         Dim intRtn As Integer 'プロシージャ関数復帰コード
         Dim vntRtn As Object ' DB関数復帰コード
         Dim obj As New DataSet
-        Dim StartDate As Date = "#2007/07/01#"
+        Dim StartDate As Date = gstrZERO_DATE
         Dim objDtp As New OleDb.OleDbDataAdapter
 
         Dim objR As DataRow

@@ -1087,13 +1087,13 @@ Err_Renamed:
         Dim strWork As String
         Dim strFileName As String
         Dim dtmDate As Date
-        Dim intNum As Single
+        Dim sngNum As Single
 
         strPara = ""
         lngNum = 0
         strSql = ""
         strWork = ""
-        intNum = 0
+        sngNum = 0
         dtmDate = Nothing
 
 
@@ -1114,8 +1114,8 @@ Err_Renamed:
                     cmd.Parameters.AddWithValue(strPara, lngNum)
 
                 Case enmDBDataType.enmDecimel
-                    intNum = Val(strValue)
-                    cmd.Parameters.AddWithValue(strPara, intNum)
+                    sngNum = Val(strValue)
+                    cmd.Parameters.AddWithValue(strPara, sngNum)
 
                 Case enmDBDataType.enmDate
 
@@ -1216,13 +1216,13 @@ Err_Renamed:
         Dim strWork As String
         Dim strFileName As String
         Dim dtmDate As Date
-        Dim intNum As Single
+        Dim sngNum As Single
 
         strPara = ""
         lngNum = 0
         strSql = ""
         strWork = ""
-        intNum = 0
+        sngNum = 0
         dtmDate = Nothing
 
 
@@ -1240,8 +1240,8 @@ Err_Renamed:
                     cmd.Parameters.AddWithValue(strPara, lngNum)
 
                 Case enmDBDataType.enmDecimel
-                    intNum = Val(strValue)
-                    cmd.Parameters.AddWithValue(strPara, intNum)
+                    sngNum = Val(strValue)
+                    cmd.Parameters.AddWithValue(strPara, sngNum)
 
                 Case enmDBDataType.enmDate
 
@@ -1317,7 +1317,7 @@ Err_Renamed:
         Dim strWork As String
         Dim strFileName As String
         Dim dtmDate As Date
-        Dim intNum As Single
+        Dim sngNum As Single
         Dim strFindKey As String = ""
         Dim strFindValue As String = ""
         Dim strFindValueNo As String = ""
@@ -1329,7 +1329,7 @@ Err_Renamed:
         lngNum = 0
         strSql = ""
         strWork = ""
-        intNum = 0
+        sngNum = 0
         dtmDate = Nothing
         Dim strDefalut As String = ""
         Dim strTmp2 As String
@@ -1439,8 +1439,8 @@ Err_Renamed:
                     objDataValue.DataValue = lngNum
 
                 Case enmDBDataType.enmDecimel
-                    intNum = Val(fnChangeNumeric(strValue))
-                    objDataValue.DataValue = intNum
+                    sngNum = Val(fnChangeNumeric(strValue))
+                    objDataValue.DataValue = sngNum
 
                 Case enmDBDataType.enmDate
                     If IsDate(strValue) Then

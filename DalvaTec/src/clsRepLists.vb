@@ -248,7 +248,7 @@ ErrorHandler:
             lngRetVal = lngRetVal + 1
 
             'Add Member Data
-            objTmp.Key = Trim(CStr("" & objDR("RepAtID")))
+            objTmp.Key = Trim("" & objDR("RepAtID"))
             objTmp.RepAtID = Val("" & objDR("RepAtID"))
             objTmp.RepID = Trim("" & objDR("RepID"))
             objTmp.RepCode = Trim("" & objDR("RepCode"))
@@ -1322,7 +1322,7 @@ ErrorHandler:
         Dim strTmp As String
         Dim strUketsukeYmd As String
 
-        dateMiddleDt = CDate("#2007/07/01#")
+        dateMiddleDt = CDate(gstrZERO_DATE)
 
         objDa = New OleDbDataAdapter
         lngCount = 0

@@ -92,12 +92,12 @@ Public Class clsRepToCsvDataDists
 		Dim lngRt As Integer
 		Dim strSQL As String
 		Dim dst As New DataSet
-		Dim Dad As New OleDb.OleDbDataAdapter
+		Dim objAdp As New OleDb.OleDbDataAdapter
 		
 		On Error GoTo ErrorHandler
 		strSQL = fnGetSelectSQL(strFindKey, strWhereField, strWhereKey, lngDataType)
 		If strSQL <> "" Then
-			dst = fnCreateDynaset(strSQL, Dad, "tbl_RepToCsvData_Tmp")
+			dst = fnCreateDynaset(strSQL, objAdp, "tbl_RepToCsvData_Tmp")
 		Else
 			lngErrNum = glngERR_MAKE_SQL
 			GoTo ErrorExit

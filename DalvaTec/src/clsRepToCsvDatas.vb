@@ -511,7 +511,7 @@ ErrorHandler:
         Dim lngCnt As Integer
         Dim lngRet As Integer
         Dim lngErrNo As Integer
-        Dim lngAtNo As String = ""
+        Dim strTargetRepAtID As String = ""
         Dim objTable As DataTable
 
 
@@ -528,9 +528,9 @@ ErrorHandler:
             End If
 
             If Trim(strRepAtID) = "" Then
-                lngAtNo = objTmp.RepAtID
+                strTargetRepAtID = objTmp.RepAtID
             Else
-                lngAtNo = strRepAtID
+                strTargetRepAtID = strRepAtID
             End If
 
 

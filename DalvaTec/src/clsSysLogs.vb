@@ -222,7 +222,7 @@ Err_Renamed:
         Dim dtmLastDay As Date
         Dim drgTmp As DataRow               'DataRow
         Dim dtcTmp As DataColumn            'DataColumn
-        dtmLastDay = CDate("#2007/07/01#")
+        dtmLastDay = CDate(gstrZERO_DATE)
 
         Try
 
@@ -253,7 +253,7 @@ Err_Renamed:
                         If Not drgTmp.IsNull(dtcTmp) Then
                             dtmLastDay = CType(drgTmp.Item(dtcTmp), System.DateTime)
                         Else
-                            dtmLastDay = CType((Format("#2007/07/01#", "yyyy/MM/dd HH:mm:ss")), System.DateTime)
+                            dtmLastDay = CType((Format(gstrZERO_DATE, "yyyy/MM/dd HH:mm:ss")), System.DateTime)
                         End If
                     Next
                 Next

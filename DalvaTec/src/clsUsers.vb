@@ -216,12 +216,12 @@ ErrorHandler:
 
     End Function
 
-    Private Function fnGetDeleteSQL(ByVal strUsrID As Integer) As String
+    Private Function fnGetDeleteSQL(ByVal intUserID As Integer) As String
         '処理概要：DELETE文のSQLを作成
         On Error GoTo ErrorHandler
 
         fnGetDeleteSQL = "DELETE FROM tbl_user WHERE"
-        fnGetDeleteSQL = fnGetDeleteSQL & " userid = '" & VB6.Format(strUsrID) & "'" '変更20090105
+        fnGetDeleteSQL = fnGetDeleteSQL & " userid = '" & VB6.Format(intUserID) & "'" '変更20090105
 
         Exit Function
 
@@ -828,7 +828,7 @@ ErrorHandler:
 
                     If blnFg = True Then
                         objTmp = New clsUser
-                        objTmp.Key = CInt(intj)
+                        objTmp.Key = intj
 
                         objTmp.UserID = strWriteData
                         mCol.Add(objTmp, VB6.Format(objTmp.UserID))

@@ -513,44 +513,39 @@ ErrExit:
 
     End Function
 
-    Private Function fnCheckSouceIPAddress(ByVal strIPAddress As String) As Boolean
+    Private Function fnCheckSourceIPAddress(ByVal strIPAddress As String) As Boolean
 
         On Error Resume Next
 
         Dim strSeparate() As String = Nothing
         Dim intCnt As Integer
         If strIPAddress = gstrNO_STRING Then
-            fnCheckSouceIPAddress = False
+            fnCheckSourceIPAddress = False
             Exit Function
         End If
 
         strSeparate = Split(strIPAddress, ".")
         For intCnt = LBound(strSeparate) To UBound(strSeparate)
             If Val(strSeparate(intCnt)) < 0 Or Val(strSeparate(intCnt)) > 255 Then
-                fnCheckSouceIPAddress = False
+                fnCheckSourceIPAddress = False
                 Exit Function
             End If
         Next
         If UBound(strSeparate) <> 3 Then
-            fnCheckSouceIPAddress = False
+            fnCheckSourceIPAddress = False
             Exit Function
         End If
 
-        fnCheckSouceIPAddress = True
-
-        Return fnCheckSouceIPAddress
+        Return True
 
     End Function
 
     Private Function fnGetIPAddressFromPCName(ByVal strHost As String) As String
-        Dim strRetVal As String
         Dim objIPh As System.Net.IPHostEntry
         'This is a diffrent way to get an IPAddress object for a host using
         'the System.Net.Dns class.
         objIPh = System.Net.Dns.GetHostEntry(strHost)
-        Dim objIP As System.Net.IPAddress = objIPh.AddressList(0)
-        strRetVal = objIP.ToString
-        Return strRetVal
+        Return objIPh.AddressList(0).ToString
     End Function
 
     '2007/06/15
