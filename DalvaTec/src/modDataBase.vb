@@ -526,7 +526,7 @@ ErrExit:
 
         strSeparate = Split(strIPAddress, ".")
         For intCnt = LBound(strSeparate) To UBound(strSeparate)
-            If Val(strSeparate(intCnt)) < 0 Or Val(strSeparate(intCnt)) > 255 Then
+            If strSeparate(intCnt) = "" Or strSeparate(intCnt) Like "*[!0-9]*" Or Val(strSeparate(intCnt)) < 0 Or Val(strSeparate(intCnt)) > 255 Then
                 fnCheckSourceIPAddress = False
                 Exit Function
             End If
