@@ -138,14 +138,14 @@ Public Class clsInfo
 	''' </summary>
 	Private Function fnReadIniFile(ByRef strFileName As String, ByRef strSectionName As String, ByRef strKeyName As String) As String
 		On Error GoTo pErr
-		Dim strBuffW As New StringBuilder(512)
+		Dim strBuffW As New StringBuilder(mlngMAX_SET_DATA_BYTE)
 		Dim lngResult As Integer
 		fnReadIniFile = ""
 
-		lngResult = GetPrivateProfileString(strSectionName, strKeyName, "", strBuffW, 512, strFileName)
+		lngResult = GetPrivateProfileString(strSectionName, strKeyName, "", strBuffW, mlngMAX_SET_DATA_BYTE, strFileName)
 
 		If lngResult > 0 Then
-			fnReadIniFile = Left(strBuffW.ToString(), strBuffW.Length())
+			fnReadIniFile = strBuffW.ToString()
 		End If
 pExit:
 		Exit Function
@@ -748,8 +748,8 @@ pErr:
 			Call fnWriteIniReg(wstrSection, wstrKey, mstr_KEY_TRANCEDNT, CStr(.TranceDnt))
 			Call fnWriteIniReg(wstrSection, wstrKey, mstr_KEY_UserIDLen, CStr(.UserIDLen))
 			Call fnWriteIniReg(wstrSection, wstrKey, mstr_KEY_JpegQuality, CStr(.JpegQuality))
-			Call fnWriteIniReg(wstrSection, wstrKey, mstr_KEY_DBPATH, CStr(.DBPath))
-			Call fnWriteIniReg(wstrSection, wstrKey, mstr_KEY_DBFILE, CStr(.DBFile))
+			Call fnWriteIniReg(wstrSection, wstrKey, mstr_KEY_DBPATH, .DBPath)
+			Call fnWriteIniReg(wstrSection, wstrKey, mstr_KEY_DBFILE, .DBFile)
 			Call fnWriteIniReg(wstrSection, wstrKey, mstr_KEY_HeaderApply, CStr(.HeaderApply))
 			Call fnWriteIniReg(wstrSection, wstrKey, mstr_KEY_CSVExportFolder, .CSVExportFolder)
 			Call fnWriteIniReg(wstrSection, wstrKey, mstr_KEY_SELECTCOLOR, CStr(ColorTranslator.ToOle(.SelectColorArea)))
