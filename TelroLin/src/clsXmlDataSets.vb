@@ -93,46 +93,41 @@ Public Class clsXmlDataSets
 
         ' Any exception ends the whole loop and is passed on to the caller. Rows added before it
         ' stay in dtTbl.
-        Try
-            row = Nothing
+        row = Nothing
 
-            lngRowCount = 0
-            For Each objCsvData In objCsvDatas
-                lngRowCount = lngRowCount + 1
-                ' １行分のデータを処理する
-                For Each objDValue In objCsvData.DataValues
+        lngRowCount = 0
+        For Each objCsvData In objCsvDatas
+            lngRowCount = lngRowCount + 1
+            ' １行分のデータを処理する
+            For Each objDValue In objCsvData.DataValues
 
-                    ' 該当するカラム項目の定義体を参照し、該当のIndexNoの
-                    '  定義を参照する
-                    For Each objHCsvData In objCsvHDatas
-                        For Each objHDValue In objHCsvData.DataValues
-                            If objHDValue.IndexNo = objDValue.IndexNo Then
-                                If objDValue.IndexNo = 1 Then
-                                    ' A new row starts only at the value with IndexNo 1. Values of
-                                    ' a line without one are written into the previous row object.
-                                    row = dtTbl.NewRow()
-                                End If
-                                strHeader = fnSplitHeader(objHDValue.DataValue, _
-                                                      objHDValue.IndexNo, _
-                                                      strFieldName, _
-                                                      intLen)
-                                ' This is built the same way as in sbAppendField: header
-                                ' "X_Y_T_20/NAME" at IndexNo 3 gives column "C3_NAME".
-                                strFieldName = "C" & objHDValue.IndexNo & "_" & strFieldName
-                                ' Values are stored as text. A column typed Single or DateTime
-                                ' converts them, and a value it cannot convert throws.
-                                row(strFieldName) = objDValue.DataValue
-                                Exit For
+                ' 該当するカラム項目の定義体を参照し、該当のIndexNoの
+                '  定義を参照する
+                For Each objHCsvData In objCsvHDatas
+                    For Each objHDValue In objHCsvData.DataValues
+                        If objHDValue.IndexNo = objDValue.IndexNo Then
+                            If objDValue.IndexNo = 1 Then
+                                ' A new row starts only at the value with IndexNo 1. Values of
+                                ' a line without one are written into the previous row object.
+                                row = dtTbl.NewRow()
                             End If
-                        Next
+                            strHeader = fnSplitHeader(objHDValue.DataValue, _
+                                                  objHDValue.IndexNo, _
+                                                  strFieldName, _
+                                                  intLen)
+                            ' This is built the same way as in sbAppendField: header
+                            ' "X_Y_T_20/NAME" at IndexNo 3 gives column "C3_NAME".
+                            strFieldName = "C" & objHDValue.IndexNo & "_" & strFieldName
+                            ' Values are stored as text. A column typed Single or DateTime
+                            ' converts them, and a value it cannot convert throws.
+                            row(strFieldName) = objDValue.DataValue
+                            Exit For
+                        End If
                     Next
                 Next
-                dtTbl.Rows.Add(row)
             Next
-
-        Catch ex As Exception
-            Throw
-        End Try
+            dtTbl.Rows.Add(row)
+        Next
 
         ' Counts the data lines visited.
         Return lngRowCount
