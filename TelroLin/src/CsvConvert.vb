@@ -41,12 +41,10 @@ Public Class clsAxises
         Get
             'used when referencing an element in the collection
             'vntIndexKey contains either the Index or Key to the collection
-            Dim objItem As clsAxis
             ' An integer argument is a 1-based position and a string argument is a key, so
             ' Item(1) and Item("1") can return different members. A missing key or an
             ' out-of-range position throws.
-            objItem = mCol.Item(vntIndexKey)
-            Return objItem
+            Return mCol.Item(vntIndexKey)
 
         End Get
     End Property
@@ -55,9 +53,7 @@ Public Class clsAxises
     Public ReadOnly Property Count() As Integer
         Get
             ' used when retrieving the number of elements in the collection
-            Dim intCount As Integer
-            intCount = mCol.Count()
-            Return intCount
+            Return mCol.Count()
         End Get
     End Property
 
@@ -66,9 +62,7 @@ Public Class clsAxises
 
         'this property allows you to enumerate
         'this collection with the For...Each syntax
-        Dim objEnumerator As System.Collections.IEnumerator
-        objEnumerator = mCol.GetEnumerator()
-        Return objEnumerator
+        Return mCol.GetEnumerator()
     End Function
 
 
@@ -142,9 +136,7 @@ Public Class clsAxisDatas
 
     Default ReadOnly Property Item(ByVal vntIndexKey As Object) As clsAxisData
         Get
-            Dim objItem As clsAxisData
-            objItem = mCol.Item(vntIndexKey)
-            Return objItem
+            Return mCol.Item(vntIndexKey)
 
         End Get
     End Property
@@ -153,9 +145,7 @@ Public Class clsAxisDatas
     Public ReadOnly Property Count() As Integer
         Get
 
-            Dim intCount As Integer
-            intCount = mCol.Count()
-            Return intCount
+            Return mCol.Count()
         End Get
     End Property
 
@@ -163,9 +153,7 @@ Public Class clsAxisDatas
     Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
 
 
-        Dim objEnumerator As System.Collections.IEnumerator
-        objEnumerator = mCol.GetEnumerator()
-        Return objEnumerator
+        Return mCol.GetEnumerator()
     End Function
 
 
@@ -260,9 +248,7 @@ Public Class clsAxisDims
     Default ReadOnly Property Item(ByVal vntIndexKey As Object) As clsAxisDim
         Get
 
-            Dim objItem As clsAxisDim
-            objItem = mCol.Item(vntIndexKey)
-            Return objItem
+            Return mCol.Item(vntIndexKey)
 
         End Get
     End Property
@@ -271,9 +257,7 @@ Public Class clsAxisDims
     Public ReadOnly Property Count() As Integer
         Get
 
-            Dim intCount As Integer
-            intCount = mCol.Count()
-            Return intCount
+            Return mCol.Count()
         End Get
     End Property
 
@@ -281,9 +265,7 @@ Public Class clsAxisDims
     Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
 
 
-        Dim objEnumerator As System.Collections.IEnumerator
-        objEnumerator = mCol.GetEnumerator()
-        Return objEnumerator
+        Return mCol.GetEnumerator()
     End Function
 
 
@@ -360,9 +342,7 @@ Public Class clsCsvDatas
 
     Default ReadOnly Property Item(ByVal vntIndexKey As Object) As clsCsvData
         Get
-            Dim objItem As clsCsvData
-            objItem = mCol.Item(vntIndexKey)
-            Return objItem
+            Return mCol.Item(vntIndexKey)
 
         End Get
     End Property
@@ -371,9 +351,7 @@ Public Class clsCsvDatas
     Public ReadOnly Property Count() As Integer
         Get
 
-            Dim intCount As Integer
-            intCount = mCol.Count()
-            Return intCount
+            Return mCol.Count()
         End Get
     End Property
 
@@ -381,9 +359,7 @@ Public Class clsCsvDatas
     Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
 
 
-        Dim objEnumerator As System.Collections.IEnumerator
-        objEnumerator = mCol.GetEnumerator()
-        Return objEnumerator
+        Return mCol.GetEnumerator()
     End Function
 
 
@@ -542,9 +518,7 @@ Public Class clsDataValues
     Default ReadOnly Property Item(ByVal vntIndexKey As Object) As clsDataValue
         Get
 
-            Dim objItem As clsDataValue
-            objItem = mCol.Item(vntIndexKey)
-            Return objItem
+            Return mCol.Item(vntIndexKey)
 
         End Get
     End Property
@@ -553,9 +527,7 @@ Public Class clsDataValues
     Public ReadOnly Property Count() As Integer
         Get
 
-            Dim intCount As Integer
-            intCount = mCol.Count()
-            Return intCount
+            Return mCol.Count()
         End Get
     End Property
 
@@ -563,9 +535,7 @@ Public Class clsDataValues
     Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
 
 
-        Dim objEnumerator As System.Collections.IEnumerator
-        objEnumerator = mCol.GetEnumerator()
-        Return objEnumerator
+        Return mCol.GetEnumerator()
     End Function
 
 
