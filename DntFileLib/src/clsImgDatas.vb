@@ -910,12 +910,12 @@ EndDraw:
     Private Function fnRemoveMember(ByRef objCol As Collection) As Integer
         Dim intCount As Short
         Dim i As Short
-        Dim un As Short
+        Dim intIndex As Short
         On Error Resume Next
         intCount = 0
         ' The count is read once at loop start and the first item is removed each time, since the
         ' rest shift down after each removal.
-        For un = 1 To objCol.Count
+        For intIndex = 1 To objCol.Count
             objCol.Remove(1)
         Next
 

@@ -418,8 +418,7 @@ namespace LORRALOR.COMMON
 
 		public static string GetCaption(string name)
 		{
-			string ret = CClsCaption.GetCaption(string.Format("{0}{1}", CAPTION_PREFIX, name));
-			return ret;
+			return CClsCaption.GetCaption(string.Format("{0}{1}", CAPTION_PREFIX, name));
 		}
 
 		#endregion
