@@ -818,10 +818,11 @@ ErrorHandler:
                     strWriteData = Right(("000000") & Val(strWKInBuf(0)), intUserColLen)
 
                     intRtn = Find(strWriteData, , , , , True) '変更20060824
+                    If intRtn < 0 Then GetFileInport = intRtn : GoTo FileInput_ErrorHandler
 
                     blnFg = False
 
-                    If intRtn <= 0 Then
+                    If intRtn = 0 Then
                         blnFg = True
                     End If
 
