@@ -107,6 +107,7 @@ Public Class clsInfoFields
     ''' </summary>
     Public Function Find(ByVal strTableName As String) As Integer
         Dim objCatalog As ADOX.Catalog
+        Dim objAdoConn As ADODB.Connection = Nothing
         Dim objTable As ADOX.Table
         Dim objColumn As ADOX.Column
         Dim objInfoField As clsInfoField
@@ -144,8 +145,10 @@ Public Class clsInfoFields
 
         Try
             objCatalog = New ADOX.Catalog
+            objAdoConn = New ADODB.Connection
+            objAdoConn.Open(gobjDBConnetction.ConnectionString)
             With objCatalog
-                .ActiveConnection = gobjDBConnetction.ConnectionString
+                .ActiveConnection = objAdoConn
                 For Each objTable In .Tables
                     ' Both names are upper-cased, so the match ignores case.
                     If StrConv(objTable.Name, vbUpperCase) = StrConv(strTableName, vbUpperCase) Then
@@ -179,6 +182,7 @@ Public Class clsInfoFields
             Find = -1
 
         Finally
+            If objAdoConn IsNot Nothing AndAlso objAdoConn.State = ObjectStateEnum.adStateOpen Then objAdoConn.Close()
             gobjDBConnetction.Close()
         End Try
 
