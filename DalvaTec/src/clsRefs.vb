@@ -745,6 +745,7 @@ L4:     Update = -Err.Number
 
             ' The file name goes into the log text at L1.
             strErrFileName = strFileName & "無し"
+            lngResult = 53
             GoTo L1
         End If
 
@@ -806,6 +807,7 @@ L4:     Update = -Err.Number
                         fn = fnCreateDynaset(strSql, adp, mstrTABLE_NAME)
                     Else
                         ' Database file open error
+                        lngResult = glngERR_MAKE_SQL
                         GoTo L1
                     End If
 
