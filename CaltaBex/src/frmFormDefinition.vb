@@ -213,6 +213,7 @@ Public Class frmFormDefinition
         txtRepLorralorFile.Text = strDestPath
         '
         strDestPath = strFilePath & "\" & strFileName & ".pdf"
+        Err.Clear()
         System.IO.File.Copy(strPdfPath, strDestPath, True)
         If Err.Number <> 0 And StrComp(strPdfPath, strDestPath, CompareMethod.Text) <> 0 Then
             MsgBox("テンプレート元PDFファイルのコピーに失敗しました。", MsgBoxStyle.Exclamation, "テンプレートアップロード")
