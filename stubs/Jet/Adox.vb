@@ -34,14 +34,15 @@ Namespace Global.ADOX
                 mobjActive = value
                 ConnectionString = If(TypeOf value Is ADODB.Connection, CType(value, ADODB.Connection).ConnectionString, CStr(value))
                 Tables.Clear()
-                Using objConn As New Mono.Data.Sqlite.SqliteConnection("Data Source=" & JetSql.DataSourceOf(ConnectionString))
-                    objConn.Open()
-                    Using objReader = New Mono.Data.Sqlite.SqliteCommand("SELECT name FROM sqlite_master WHERE type = 'table'", objConn).ExecuteReader()
-                        While objReader.Read()
-                            Tables.Add(New Table With {.Name = objReader.GetString(0), .Catalog = Me})
-                        End While
-                    End Using
-                End Using
+                Dim objConn As New OleDbConnection With {.ConnectionString = ConnectionString}
+                objConn.Open()
+                Try
+                    For Each objRow As DataRow In objConn.GetSchema("Tables").Rows
+                        Tables.Add(New Table With {.Name = CStr(objRow("TABLE_NAME")), .Catalog = Me})
+                    Next
+                Finally
+                    objConn.Close()
+                End Try
             End Set
         End Property
 
