@@ -561,6 +561,8 @@ Public Class clsImgDatas
             If mintJpegDrawHight = 0 Then mintJpegDrawHight = intCardHight
             If mintJpegDrawWidth = 0 Then mintJpegDrawWidth = intCardWidth
 
+            intImgBaseLeft = mintDefX * 10
+            intImgBaseTop = mintDefY * 10
             lngRtn = fnDrawJpeg(g, objDnt.PPDir, mintJpegDrawWidth, mintJpegDrawHight, intImgBaseLeft, intImgBaseTop, blnPhotoFrm)
 
             ' Without stroke dimensions the selection areas and strokes are skipped, but the jump
@@ -568,8 +570,6 @@ Public Class clsImgDatas
             If (objDnt.DntH = 0 Or objDnt.DntW = 0) Then GoTo DisposeGraphics
             pPn = System.Drawing.Pens.Black
             lngRtn = fnDrawDntBmp(objDnt, g, intCardWidth, intCardHight, intCurX, intCurY, intPenWidth, False, pPn, 0, blnPrt)
-            intImgBaseLeft = mintDefX * 10
-            intImgBaseTop = mintDefY * 10
 DisposeGraphics:
             g.Dispose()
 

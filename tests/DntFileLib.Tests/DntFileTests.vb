@@ -133,6 +133,31 @@ Public Class DntFileTests
     End Sub
 
     <Fact>
+    Public Sub PhotosMoveWithTheStrokeOffset()
+        Using tmp As New TempFolder
+            Dim dnt As New DntData
+            dnt.LoadDntDataFile(WriteDnt(tmp.File("p.DNT"), A4W, A4H, 0, {1, 2000, 4000, 6000, 4000}), False)
+            ' The first red pixel of the photo along row 1050 and then down its column.
+            Dim corner = Function(defX As Integer, defY As Integer) As Point
+                             Dim img As New clsImgDatas
+                             img.DefX = defX
+                             img.DefY = defY
+                             Dim photo As New Bitmap(40, 30)
+                             Using g As Graphics = Graphics.FromImage(photo)
+                                 g.Clear(Color.Red)
+                             End Using
+                             img.Add("1").ImageJpeg = photo
+                             img.fnDrawImage(dnt, 40)
+                             Dim isRed = Function(c As Color) c.R > 200 AndAlso c.G < 60
+                             Dim x As Integer = Enumerable.Range(0, 2970).First(Function(i) isRed(img.BmpObject.GetPixel(i, 1050))) + 20
+                             Return New Point(x, Enumerable.Range(0, 2100).First(Function(i) isRed(img.BmpObject.GetPixel(x, i))))
+                         End Function
+            Dim still As Point = corner(0, 0)
+            Assert.Equal(New Point(still.X + 50, still.Y + 30), corner(5, 3))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SavedImagesLoadBackWithThePageSize()
         Using tmp As New TempFolder
             Dim dnt As New DntData
