@@ -198,11 +198,11 @@ Public Class clsCsvDatas
                 End While
             End Using
         Catch ex As Exception
-
+            intRow = -1
         End Try
 
         ' After any error, the rows already read stay in the collections, including a partly
-        ' filled row, and their count is returned.
+        ' filled row, and -1 is returned.
         Return intRow
     End Function
 

@@ -374,7 +374,7 @@ FindExit:
 			End If
 			
 			objTmpObj = objDr("DntImgJpeg")
-			If Not ("" & objTmpObj = "") Then
+			If Not objTmpObj Is Nothing AndAlso Not IsDBNull(objTmpObj) Then
 				objTmp.DntImgJpeg = CType(objDr("DntImgJpeg"), Byte())
 			End If
 			
@@ -955,7 +955,8 @@ fnUpDateExit:
             '----新ID判断用のデータが数字かをチェック
             If IsNumeric(strTmpData(0)) Then
                 lngRet = Find(strTmpData(0))
-                objTmp = New clsRepUpLoadDnt
+                ' The found row is the base, so the columns the line does not hold keep their values.
+                If lngRet > 0 Then objTmp = mCol.Item(1) Else objTmp = New clsRepUpLoadDnt
                 objTmp.Key = CStr(shtCntDp)
                 objTmp.RepID = Val(strTmpData(0))
 

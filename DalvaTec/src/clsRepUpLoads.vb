@@ -1131,9 +1131,10 @@ ErrorHandler:
             ' Lines with a non-numeric first field, such as a header, are skipped but still
             ' counted.
             If IsNumeric(strSplitWork(0)) Then
-                ' As a side effect, Find replaces the collection's contents with this record.
+                ' Find replaces the collection's contents with this record, which is the base, so
+                ' the columns the line does not hold keep their values.
                 lngIReturn = Find(strSplitWork(0))
-                objWork = New clsRepUpLoad
+                If lngIReturn > 0 Then objWork = mCol.Item(1) Else objWork = New clsRepUpLoad
                 ' The key is the line number in the file.
                 objWork.Key = nInx
                 objWork.RepID = Val(strSplitWork(0))

@@ -498,7 +498,7 @@ Public Class clsZalviNixDB
             strFieldStr = strFieldStr & objFields.FieldName & " " & strTypeStr
 
         Next
-        strMySqlSentence = "CREATE TABLE " & strTableName & " (" & strFieldStr & ", PRIMARY KEY(" & strKeyFieldName & ")); "
+        strMySqlSentence = "CREATE TABLE " & strTableName & " (" & strFieldStr & VB.IIf(strKeyFieldName <> "", ", PRIMARY KEY(" & strKeyFieldName & ")", "") & "); "
         lngRtn = fnCreateDataTable(strMySqlSentence)
 
         CreatDataTable = lngRtn

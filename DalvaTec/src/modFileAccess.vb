@@ -81,11 +81,11 @@ Module modFileAccess
             End Using
 
         Catch ex As Exception
-
+            lngCnt = -1
         End Try
 
         ' Returns the record count including the header, or 0 for an empty file. An exception is
-        ' caught and the count so far is returned, with rows already added kept.
+        ' caught and -1 is returned, with rows already added kept.
         Return lngCnt
 
     End Function

@@ -133,6 +133,11 @@ Public Class DatabaseTests
             Assert.Equal(1, db.RepDatas.GetFileInport(db.RepFields, tableName, 1, "101", csv, db.SysLogs, 8, "b.dnt", atNo))
             Assert.Equal(1, db.RepDatas.Find(db.RepFields, tableName, CStr(atNo)))
             Assert.Equal("-5", db.RepDatas(CStr(atNo)).DataValues("F_2_1_N_5").DataValue)
+
+            ' A quote left open fails the read.
+            File.WriteAllText(csv, "Name,Qty" & vbCrLf & """Pear,5" & vbCrLf)
+            Dim headers As clsCsvDatas = Nothing, rows As clsCsvDatas = Nothing
+            Assert.Equal(-1L, New clsCsvDatas().GetCsvFileData(csv, headers, rows))
         End Using
     End Sub
 
@@ -155,6 +160,13 @@ Public Class DatabaseTests
             Assert.Equal(1, db.RepUpLoads.Find("", "", "", "", "", "2024/01/15", "2024/01/16"))
             Assert.Equal(0, db.RepUpLoads.Find("", "", "", "", "", "2024/01/16", "2024/01/17"))
             Assert.Equal(0, db.RepUpLoads.Find("", "", "2024", "2"))
+
+            ' An imported line updates its record and keeps the columns it does not hold.
+            File.WriteAllText(tmp.File("up.csv"), "1,x" & vbCrLf)
+            Assert.Equal(1, db.RepUpLoads.GetFileInport(tmp.File("up.csv")))
+            Assert.Equal(1, db.RepUpLoads.Find("1"))
+            Assert.Equal("Sato", db.RepUpLoads("1").username)
+            Assert.Equal("a.dnt", db.RepUpLoads("1").DntFileName)
         End Using
     End Sub
 
