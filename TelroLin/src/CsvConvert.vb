@@ -403,8 +403,8 @@ Public Class clsCsvDatas
 
         Try
             If My.Computer.FileSystem.FileExists(strFileName) = False Then
-                ' -1 is returned only when the file does not exist. Every other outcome,
-                ' including a failure during the read, returns a count of zero or more.
+                ' -1 is returned when the file does not exist or the read fails; otherwise
+                ' the count of rows read, zero or more.
                 GetCsvFileData = -1
                 Exit Function
             End If
@@ -469,11 +469,10 @@ Public Class clsCsvDatas
             End Using
 
         Catch ex As Exception
+            ' A failed read is not passed off as a complete one; the rows read so far stay.
+            lngCsvDataCount = -1
         End Try
 
-        ' Any exception is swallowed here, and the count reached so far is returned. A caller
-        ' cannot tell a partial read from a complete one, and the last row may hold only some
-        ' of its fields.
         Return lngCsvDataCount
     End Function
 End Class

@@ -92,6 +92,9 @@ Public Class ReaderTests
             Assert.Equal("'x", rows("3").DataValues(3).DataValue)
 
             Assert.Equal(-1, New clsCsvDatas().GetCsvFileData(tmp.File("none.csv"), headers, rows))
+            ' A quote left open fails the read.
+            IO.File.WriteAllText(file, "a,b" & vbCrLf & """c,d" & vbCrLf)
+            Assert.Equal(-1, New clsCsvDatas().GetCsvFileData(file, Nothing, Nothing))
         End Using
     End Sub
 
