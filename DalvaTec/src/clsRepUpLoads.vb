@@ -441,6 +441,7 @@ ErrorHandler:
             objWork.userid = Trim("" & dr.Item("userid"))
             objWork.username = Trim("" & dr.Item("username"))
             objWork.RepID = Trim("" & dr.Item("RepID"))
+            objWork.RepAtID = Val("" & dr.Item("RepAtID"))
             objWork.RepName = Trim("" & dr.Item("RepName"))
             objWork.UpLoadDate = VB6.Format(dr.Item("UpLoadDate"), "yyyy/MM/dd HH:mm:ss")
             strWork = Trim("" & dr.Item("DntFileName"))
@@ -637,6 +638,7 @@ ErrorHandler:
         strSql = strSql & " tbl_repupload.userid AS UserID, "
         strSql = strSql & " tbl_repupload.username	As UserName, "
         strSql = strSql & " tbl_repupload.RepID AS RepID, "
+        strSql = strSql & " tbl_repupload.RepAtID AS RepAtID, "
         strSql = strSql & " tbl_repupload.RepName AS RepName, "
         strSql = strSql & " tbl_repupload.UpLoadDate AS UpLoadDate, "
         strSql = strSql & " tbl_repupload.DntFileName AS DntFileName, "
