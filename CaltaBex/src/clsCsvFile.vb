@@ -39,7 +39,7 @@ Public Class clsCsvFile
 	
 	''' <summary>
 	''' Returns the row count including the header, 0 for an empty file, or -1 if the file is
-	''' missing. If parsing stops with an error, the rows read so far stay loaded and are counted.
+	''' missing. If parsing stops with an error, the rows read so far stay loaded and -1 is returned.
 	''' </summary>
 	Public Function GetCsvFileData(ByVal strFileName As String) As Long
 		Dim intRow As Integer
@@ -92,7 +92,7 @@ Public Class clsCsvFile
             End Using
 
         Catch ex As Exception
-
+            intRow = -1
         End Try
 
         Return intRow

@@ -546,7 +546,7 @@ Public Class frmConvData
         End If
     End Sub
     ''' <summary>
-    ''' Writes the edited values back by deleting the stored record and writing it again. Returns
+    ''' Writes the edited values back by writing the record again and then deleting the stored one. Returns
     ''' True only when the update reports 1.
     ''' </summary>
     Private Function sbDataSave() As Boolean
@@ -572,13 +572,12 @@ Public Class frmConvData
             Return False
         End If
         ' Reloads the stored record first. Its in-memory copy is what gets edited and written
-        ' after the delete, so this must come before DeleteAtNo.
+        ' again; the stored record is deleted only once that write succeeded.
         lngReturn = gobjRMData.RepDatas.Find(gobjRMData.RepFields, mstrTableName, mlngDataAtNo, mstrRepID, "", "", False, 100, "")
         ' Val turns a non-numeric offset into 0.
         fltX = Val(tlsXAxisDef.Text)
         fltY = Val(tlsYAxisDef.Text)
 
-        lngReturn = gobjRMData.RepDatas.DeleteAtNo(mlngDataAtNo, mstrTableName)
         '  ---変更部分をデータベースに書き込む-----
         For lngRow = 10 To FpSpread1_Sheet1.RowCount - 1
             lngCount = lngCount + 1
@@ -602,6 +601,9 @@ Public Class frmConvData
                             Case DalvaTec.modVeldeBexEnum.enmDBDataType.TypeLong, DalvaTec.modVeldeBexEnum.enmDBDataType.TypeDOUBLE, DalvaTec.modVeldeBexEnum.enmDBDataType.TypeUnSignLong
                                 ' Val turns non-numeric text into 0.
                                 objDataV.DataValue = Val(objVal)
+                            Case DalvaTec.modVeldeBexEnum.enmDBDataType.TypeYesNo
+                                ' A checked box is stored as 1, as fnSetSpreadData reads it back.
+                                objDataV.DataValue = IIf(CBool(objVal), 1, 0)
                             Case DalvaTec.modVeldeBexEnum.enmDBDataType.TypeImageString
                                 ' The image path comes from column 6, since the cell in column 0
                                 ' holds the image itself.
@@ -623,6 +625,7 @@ Public Class frmConvData
         '  登録処理の実行
         lngI = 0
         lngI = gobjRMData.RepDatas.Update(gobjRMData.RepFields, mstrTableName, "")
+        If lngI = 1 Then lngReturn = gobjRMData.RepDatas.DeleteAtNo(mlngDataAtNo, mstrTableName)
         If lngDntUpLog > 0 Then
             lngReturn = fnUpdateUpLog(lngDntUpLog, fltX, fltY)
         End If

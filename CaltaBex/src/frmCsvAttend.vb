@@ -439,6 +439,11 @@ errExit:
 
             Next
 
+            ' Stored fields beyond the grid's rows are removed, so a shorter CSV leaves none behind.
+            For lngRow = objCsvFields.Count To 1 Step -1
+                If objCsvFields(lngRow).FIndexNo > lngRowColCount Then lngRet = objCsvFields.Delete(lngRow)
+            Next
+
             '---更新
             lngRet = objCsvFields.Update()
 

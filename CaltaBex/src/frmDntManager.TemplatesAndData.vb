@@ -613,12 +613,12 @@ Partial Public Class frmDntManager
 
         'テーブル名検索
         For Each objRepList In gobjRMData.RepLists
-            If objRepList.RepCode = strTempID Then
+            If objRepList.RepID = strTempID Then
                 strTableName = objRepList.RepTableName
                 Exit For
             End If
         Next
-        ' An ID with no matching RepCode ends here with no message or log.
+        ' An ID with no matching template ends here with no message or log.
         If strTableName.Length = 0 Then Exit Sub
 
         lngRC = gobjRMData.RepDatas.DeleteAtNo(lngAtNo, strTableName)

@@ -1009,6 +1009,9 @@ Public Class frmMain
                         If blnFind Then
                             blnResult = False
                             blnTrance = False
+                            ' A row that fails below keeps its own pen file and no image.
+                            strOldFileBackup = strDntFileName
+                            strJpgFile = ""
 
                             ' The CSV takes the temp copy's base name and goes to the temp folder. Its
                             ' extension is spelled as fnCopyCsvAndImageFileToServer moves it, so that the
@@ -1111,7 +1114,7 @@ Public Class frmMain
 
                             ' Each path recorded for the result row is the file as it exists now,
                             ' or empty when it is not found.
-                            strCheckFile = Path.GetDirectoryName(strOldFileBackup) & "\" & Path.GetFileName(strResCsvFile)
+                            strCheckFile = strOutputPath & "\" & Path.GetFileName(strResCsvFile)
                             If System.IO.File.Exists(strCheckFile) Then
                                 strResCsv = strCheckFile
                             Else
@@ -1144,7 +1147,8 @@ Public Class frmMain
                                                                  strOldFileBackup, _
                                                                  strResImgFile, _
                                                                  sngxaxis, _
-                                                                 sngYaxis)
+                                                                 sngYaxis, _
+                                                                 lngRepAtid)
                             If blnResult Then
                                 objFrm.DntFileName = strDntFileName
                                 objFrm.Msg = "変換結果をデータベースに登録中..."
@@ -1431,12 +1435,12 @@ Public Class frmMain
                                             ByVal strDntFileName As String, _
                                             ByVal strImgFileName As String, _
                                             ByVal sngX As Single, _
-                                            ByVal sngY As Single) As Long
+                                            ByVal sngY As Single, _
+                                            ByVal lngRepAtID As Long) As Long
         ' Adds one row to the result list and writes one upload record describing this conversion.
         ' Returns the record number, which the conversion loop passes on to the CSV import.
         On Error Resume Next
         Dim lngAtNo As Long
-        Dim lngRepAtID As Long
         Dim objNewList As ListViewItem
         Dim objUpLoad As clsRepUpLoad
         Dim objUser As clsUser

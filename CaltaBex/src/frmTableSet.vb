@@ -1088,7 +1088,8 @@ cmdApply_Click_Exit:
 
         intRow = FpSpread1.ActiveSheet.ActiveRow.Index
 
-        If intRow <= mlngBASE_DATA_CNT And intRow = (FpSpread1.ActiveSheet.RowCount - 1) Then
+        ' The fixed rows 0 to 9 and the last row do not move down.
+        If intRow < mlngBASE_DATA_CNT Or intRow = (FpSpread1.ActiveSheet.RowCount - 1) Then
             Exit Sub
         End If
         FpSpread1.ActiveSheet.MoveRow(intRow, intRow + 1, True)
@@ -1184,9 +1185,9 @@ cmdApply_Click_Exit:
 
         strFName = strLorralorFullPath
 
-        ' When txtLorralor had text, the relative text is kept, and the prefix cut below applies only
-        ' if that file was not found.
-        strLorralorFullPath = IIf(strLorralorFile.Length > 0, strLorralorFile, strLorralorFullPath)
+        ' When txtLorralor's file was found, its relative text is kept; otherwise the chosen file's
+        ' copy is shown without the base folder.
+        strLorralorFullPath = IIf(blnBuf, strLorralorFile, strLorralorFullPath)
 
         intLorralorStartPoint = InStr(strLorralorFullPath, mstrDefFolder)
         intLorralorStartPoint = Len(mstrDefFolder) + 1

@@ -147,6 +147,20 @@ Public Class FileOutputTests
                 End Sub)
             Assert.Equal(1, modCommonRef.gobjRMData.CsvFields.Find("", "", "", "", "1"))
             Assert.Equal("Qty", modCommonRef.gobjRMData.CsvFields(1).ColHeader)
+
+            ' A shorter sample read again on edit leaves no stored field beyond it.
+            File.WriteAllText(sample, "Name,Qty" & vbCrLf & "Apple,1" & vbCrLf, SJis)
+            InManager(session,
+                Sub(m)
+                    m.lstCsv.Items(0).Focused = True
+                    session.Click(m.tlsCsvUpDate,
+                        Sub(f As Form)
+                            Dim a As frmCsvAttend = CType(f, frmCsvAttend)
+                            session.Click(a.cmdLoadCsv, ProgramSession.Choose(sample))
+                            session.Click(a.cmdApply, ProgramSession.Press(DialogResult.OK))
+                        End Sub)
+                End Sub)
+            Assert.Equal(2, modCommonRef.gobjRMData.CsvFields.Find("", "1"))
         End Using
     End Sub
 

@@ -107,6 +107,8 @@ Public Class MainWindowTests
         Next
         Try
             Using session As New ProgramSession
+                ' Pen files are kept in the target's Dnt folder.
+                SaveSetting(session.AppName, "STD_SEC", "TranceDnt", "1")
                 Dim main As frmMain = session.Start()
                 Dim db As DalvaTec.clsZalviNixDB = modCommonRef.gobjRMData
                 Assert.Equal(4, db.RepLists.Find())
@@ -122,6 +124,8 @@ Public Class MainWindowTests
                 Assert.Equal("○○memo.DNT001", String.Concat(main.lstTranceResult.Items(0).SubItems(1).Text, main.lstTranceResult.Items(0).SubItems(2).Text, main.lstTranceResult.Items(0).SubItems(3).Text, main.lstTranceResult.Items(0).SubItems(5).Text))
                 Assert.Equal(1, db.RepDatas.FindCount("tbl_RepData_1"))
                 Assert.Equal(1, db.RepUpLoads.Find("", "", "", "", "", "", "", "", ""))
+                Assert.Equal(Path.Combine(session.Tmp.File("target"), "Dnt"), Path.GetDirectoryName(db.RepUpLoads(1).DntFileName.Replace("\", "/")))
+                Assert.True(File.Exists(db.RepUpLoads(1).CSVFileName))
             End Using
         Finally
             For Each f As String In pack
@@ -185,6 +189,8 @@ Public Class MainWindowTests
             Assert.Equal(1, db.Users.Find("0007", "", "", "", "", False))
             Assert.Equal(2, db.RepUpLoads.Find("", "", "", "", "", "", "", "", ""))
             Assert.All(db.RepUpLoads.Cast(Of DalvaTec.clsRepUpLoad)(), Sub(u) Assert.True(File.Exists(u.CSVFileName) AndAlso File.Exists(u.ImgFileName) AndAlso u.username = "Ito"))
+            ' Each upload names its template.
+            Assert.Equal({1L, 2L}, db.RepUpLoads.Cast(Of DalvaTec.clsRepUpLoad)().Select(Function(u) u.RepAtID).OrderBy(Function(n) n))
             Assert.Equal({1, 1}, tables.Select(Function(t) db.RepDatas.FindCount(t)))
 
             ' Double-clicking a result row opens its record in frmConvData; the window comes back after.
@@ -205,6 +211,20 @@ Public Class MainWindowTests
             main = session.Start()
             main.cboUserID.SelectedItem = "0007"
             Assert.Equal("Ito", main.txtUserName.Text)
+
+            ' A page whose form file is gone fails after one that converts; its upload keeps its own pen file and no image.
+            File.Delete(Path.Combine(session.AppPath, "LORRALOR_Form", "MemoA4H.Lorralor"))
+            Directory.Delete(session.Tmp.File("pens"), True)
+            Reload(session, Pens(session, "id9.DNT", "memo9.dnt"), True)
+            main.lstFile.FocusedItem = main.lstFile.Items(0)
+            session.Click(main.cmnSelectData)
+            session.Click(main.cmdExchange, ProgramSession.Press(DialogResult.OK))
+            Assert.Equal(4, db.RepUpLoads.Find("", "", "", "", "", "", "", "", ""))
+            Assert.Contains("××memo9.dnt001", main.lstTranceResult.Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(1).Text & i.SubItems(2).Text & i.SubItems(3).Text & i.SubItems(5).Text))
+            Dim uploads As List(Of DalvaTec.clsRepUpLoad) = db.RepUpLoads.Cast(Of DalvaTec.clsRepUpLoad)().ToList()
+            Dim failed As DalvaTec.clsRepUpLoad = uploads.Last(Function(u) u.RepID = "001")
+            Assert.Equal("", failed.ImgFileName)
+            Assert.DoesNotContain(uploads, Function(u) u IsNot failed AndAlso u.DntFileName = failed.DntFileName)
         End Using
     End Sub
 

@@ -53,6 +53,12 @@ Public Class ManagerTests
         Using session As New ProgramSession
             session.Start()
             ManagerData.AddTemplate(session, "2,10", "3,9")
+            ' The template's code differs from its ID, as the memo pack's do.
+            With modCommonRef.gobjRMData.RepLists
+                Assert.Equal(1, .Find("", "101"))
+                .Item(1).RepCode = "1"
+                Assert.Equal(1, .Update(""))
+            End With
             ManagerData.InManager(session, Sub(m)
                 m.cboDataTemplate.SelectedIndex = 1
                 session.Click(m.tlsExportCsv, ProgramSession.Choose(session.Tmp.File("list.csv")), ManagerData.Says("出力しました"))
@@ -124,7 +130,10 @@ Public Class ManagerTests
                     session.Click(t.cmdRef_Lorralor, ProgramSession.Choose(Path.Combine(src, "G.Lorralor")))
                     Assert.Equal({"\G.Lorralor", "\G.pdf", "\G.tif"}, {t.txtLorralor.Text, t.txtPdfFile.Text, t.txtTif.Text})
                     Assert.True(File.Exists(Path.Combine(session.AppPath, "LORRALOR_Form", "G.tif")))
-                    session.Click(t.Button1)
+                    ' A form file that is gone is asked for again, and the chosen file's copy is named.
+                    t.txtLorralor.Text = "\Gone.Lorralor"
+                    session.Click(t.Button1, ProgramSession.Choose(Path.Combine(src, "G.Lorralor")))
+                    Assert.Equal("\G.Lorralor", t.txtLorralor.Text)
                     Assert.Equal(12, t.FpSpread1_Sheet1.RowCount)
                     Assert.Equal({"C_11", "Name", "10", "40"}, {1, 4, 9, 12}.Select(Function(c) CStr(t.FpSpread1_Sheet1.GetValue(10, c))))
                     session.Click(t.cmdRef_Pdf, ProgramSession.Choose(Path.Combine(session.AppPath, "LORRALOR_Form", "G.pdf")))
@@ -152,6 +161,10 @@ Public Class ManagerTests
                     t.cmdAllCheck.PerformClick()
                     session.Perform(Sub() ManagerData.Raise(t.lblLockReset, "OnMouseDoubleClick", New MouseEventArgs(MouseButtons.Left, 2, 1, 1, 0)), ProgramSession.Press(DialogResult.Yes))
                     t.FpSpread1_Sheet1.SetValue(11, 1, "C_20")
+                    ' A fixed row does not move down among the user rows.
+                    t.FpSpread1_Sheet1.SetActiveCell(9, 0)
+                    t.ToolStripMenuItem2.PerformClick()
+                    Assert.Equal("Renewal", CStr(t.FpSpread1_Sheet1.GetValue(9, 1)))
                     session.Click(t.cmdApply, ManagerData.Says("登録しました"))
                 End Sub))
                 Assert.Equal(1, db.RepLists.Find("", "201", "", "", "", ""))

@@ -89,6 +89,18 @@ Public Class RecordEditorTests
             Assert.Equal("5", db.RepDatas(1).DataValues("C_12").DataValue)
             Assert.Equal(1, db.RepUpLoads.Find("1"))
             Assert.Equal(4.0F, db.RepUpLoads(1).XAxis)
+            Assert.Equal(1L, db.RepUpLoads(1).RepAtID)
+
+            ' A yes/no field's box, once checked, is saved as 1.
+            Assert.Equal(13, db.RepFields.Find("", "1"))
+            db.RepFields(11).DataType = 5
+            Assert.Equal(13, db.RepFields.Update(""))
+            InEditor(session, Sub(c)
+                                  c.FpSpread1_Sheet1.SetValue(10, 0, True)
+                                  session.Click(c.tlsSaveImage, ManagerData.Says("更新しました"))
+                              End Sub)
+            Assert.Equal(1, db.RepDatas.Find(db.RepFields, "tbl_RepData_1", "", "101", "", "", False, 10, ""))
+            Assert.Equal("1", db.RepDatas(1).DataValues("C_11").DataValue)
         End Using
     End Sub
 
