@@ -294,6 +294,16 @@ namespace CallaVia.Tests
                 w.Menu("XMnuCreateNewFile", Yes, Window.Choose("out.csv"), Ok);
                 string csv = Path.Combine(w.Files.File("form"), "Result", "CSV", "out.csv");
                 Assert.StartsWith(list.LORRALORData.PageData[0].DNTFileName + ",7,1,", File.ReadAllLines(csv)[1]);
+
+                // A file that cannot be written is reported, and the new value still counts as unsaved.
+                w.Raise(grid, "OnCellMouseClick", new DataGridViewCellMouseEventArgs(1, 0, 5, 5, new MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)));
+                box.Text = "8";
+                w.Raise(box, "OnLeave", EventArgs.Empty);
+                using (File.Open(csv, FileMode.Open, FileAccess.Read, FileShare.None))
+                {
+                    w.Menu("XMnuAppend", Yes, Window.Choose("out.csv"), Ok);
+                }
+                w.Perform(w.Main.Close, Yes);
             }
         }
 

@@ -522,17 +522,18 @@ namespace CALLAVIA
 						sw.WriteLine(TheCSVLine);
 					}
 				}
+				// Resetting the baseline makes the close prompt treat the data as saved, so it
+				// follows a completed write only.
+				OldLORRALORData = LORRALORData.Clone();
 				MessageBox.Show(this, CClsCaption.GetCaption("CALLAVIA_SaveComplate"),
 					this.Text, MessageBoxButtons.OK, MessageBoxIcon.Asterisk);
             }
-			catch(Exception)
+			catch(Exception ex)
 			{
+				MessageBox.Show(this, ex.Message, this.Text, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
 			}
 			XStaProgressBar.Visible = false;
 			this.Cursor = Cursors.Default;
-            // Resetting the baseline makes the close prompt treat the data as saved. This runs
-            // even if writing the file threw.
-            OldLORRALORData = LORRALORData.Clone();
 
         }
 
