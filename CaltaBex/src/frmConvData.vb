@@ -546,8 +546,8 @@ Public Class frmConvData
         End If
     End Sub
     ''' <summary>
-    ''' Writes the edited values back by writing the record again and then deleting the stored one. Returns
-    ''' True only when the update reports 1.
+    ''' Writes the edited values back by writing the record again and then deleting the stored
+    ''' one. Returns True only when the update reports 1.
     ''' </summary>
     Private Function sbDataSave() As Boolean
         On Error Resume Next
