@@ -936,7 +936,7 @@ EndDraw:
     ''' </history>
     ''' ------------------------------------------------------------------------------
     Public Function fnSaveImage(ByVal strSaveFileName As String, ByVal intQuality As Integer, Optional ByVal intImgType As enmImgFileType = enmImgFileType.enmJpg) As Long
-        ' Returns 1 once SaveImage returns and -1 if it throws. SaveImage catches and logs its own
+        ' Returns 1 once SaveImage returns and -1 if it throws. SaveImage logs and rethrows its
         ' save errors, and an empty BmpObject returns without writing.
         fnSaveImage = 0
         Try
@@ -998,6 +998,7 @@ EndDraw:
             End Select
         Catch ex As Exception
             gobjLogging.ErrLog(-1, "ERR", " clsImgDatas.SaveImage[" & ex.Message & "]", Nothing)
+            Throw
         End Try
 
     End Sub

@@ -167,6 +167,7 @@ Public Class DntFileTests
 
             Assert.Equal(1L, img.fnSaveImage(tmp.Path & "\p.jpg", 80))
             Assert.Equal(1L, img.fnSaveImage(tmp.Path & "\p.tif", 80, enmImgFileType.enmTif))
+            Assert.Equal(-1L, img.fnSaveImage(tmp.Path & "\none\p.jpg", 80))
             Using jpg As Image = Image.FromFile(tmp.File("p.jpg")), tif As Image = Image.FromFile(tmp.File("p.tif"))
                 Assert.Equal(ImageFormat.Jpeg, jpg.RawFormat)
                 Assert.Equal(ImageFormat.Tiff, tif.RawFormat)
