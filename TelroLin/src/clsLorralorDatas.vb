@@ -255,21 +255,21 @@ Public Class clsLorralorDatas
                             objDt.ItemOption = strSetValue
 
                             If strSetValue.Length > 0 Then
-                                ' IndexOf > 0 means a keyword counts only when it is not at the
-                                ' very start of the text. For "半角数字（小数点）", 角数字 is at 1 and 小数点 is
-                                ' found, giving Single. 小数点 is tested before 電話番号 and Web.
-                                If strSetValue.IndexOf("角数字") > 0 Then
-                                    If strSetValue.IndexOf("小数点") > 0 Then
+                                ' A keyword counts wherever it stands in the text. For
+                                ' "半角数字（小数点）", 角数字 and 小数点 are found, giving Single. 小数点 is
+                                ' tested before 電話番号 and Web.
+                                If strSetValue.IndexOf("角数字") >= 0 Then
+                                    If strSetValue.IndexOf("小数点") >= 0 Then
                                         objDt.DataType = enmDataType.enmSingle
-                                    ElseIf strSetValue.IndexOf("電話番号") > 0 Then
+                                    ElseIf strSetValue.IndexOf("電話番号") >= 0 Then
                                         objDt.DataType = enmDataType.enmHalfVarChar
-                                    ElseIf strSetValue.IndexOf("Web") > 0 Then
+                                    ElseIf strSetValue.IndexOf("Web") >= 0 Then
                                         objDt.DataType = enmDataType.enmHalfVarChar
                                     Else
                                         objDt.DataType = enmDataType.enmLong
                                     End If
-                                ElseIf strSetValue.IndexOf("数値") > 0 Then
-                                    ' Reached only when 角数字 is absent or at position 0.
+                                ElseIf strSetValue.IndexOf("数値") >= 0 Then
+                                    ' Reached only when 角数字 is absent.
                                     objDt.DataType = enmDataType.enmSingle
                                 Else
                                     objDt.DataType = enmDataType.enmVarChar

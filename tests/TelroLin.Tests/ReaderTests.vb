@@ -40,10 +40,12 @@ Public Class ReaderTests
     <InlineData("半角数字（電話番号）", enmDataType.enmHalfVarChar)>
     <InlineData("全角数値", enmDataType.enmSingle)>
     <InlineData("ひらがな", enmDataType.enmVarChar)>
+    <InlineData("数値", enmDataType.enmSingle)>
+    <InlineData("電話番号（半角数字・括弧・ハイフン）", enmDataType.enmHalfVarChar)>
     Public Sub ItemOptionWordsChooseTheDataType(ByVal opt As String, ByVal expected As enmDataType)
         Using tmp As New TempFolder
             Dim file As String = tmp.File("form.Lorralor")
-            IO.File.WriteAllText(file, "<LORRALORData><LORRALORItemData><ItemName>A</ItemName><ItemType>MTEXT</ItemType><ItemOption>種別=" & opt & "</ItemOption></LORRALORItemData></LORRALORData>", Encoding.UTF8)
+            IO.File.WriteAllText(file, "<LORRALORData><LORRALORItemData><ItemName>A</ItemName><ItemType>MTEXT</ItemType><ItemOption>" & opt & "</ItemOption></LORRALORItemData></LORRALORData>", Encoding.UTF8)
             Dim items As New clsLorralorDatas
             items.fnGetXmlLorralorFile(file, items)
             Assert.Equal(expected, items(1).DataType)
