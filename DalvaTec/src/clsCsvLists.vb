@@ -700,7 +700,7 @@ UpdateError:
                     'コレクションに追加
                     mCol.Add(objCsv, VB6.Format(objCsv.CsvCode, ""))
                     'DB更新
-                    strSql = Me.fnGetSelectSQL("", strCsvCode, "", True, strWhereSql)
+                    strSql = Me.fnGetSelectSQL("", objCsv.CsvCode, "", True, strWhereSql)
                     If strSql <> "" Then
                         VarRtn = fnCreateDynaset(strSql, objDtp, mstrTABLE_NAME)
                     Else
@@ -820,7 +820,7 @@ GetFileinputError:
                     'コレクションに追加
                     mCol.Add(objField, VB6.Format(objField.CsvCode, ""))
                     'DB更新
-                    strSql = Me.fnGetSelectSQL("", strCsvCode, "", True, strWhereSql)
+                    strSql = Me.fnGetSelectSQL("", objField.CsvCode, "", True, strWhereSql)
                     If strSql <> "" Then
                         varRtn = fnCreateDynaset(strSql, objDtp, mstrTABLE_NAME)
                     Else
