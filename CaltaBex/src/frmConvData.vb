@@ -1437,7 +1437,7 @@ Public Class frmConvData
             objImg.Style = FarPoint.Win.RenderStyle.Stretch
             objImgFile = System.IO.File.Open(strFilePath, IO.FileMode.Open)
             objList.Cells(intRow, intCol).CellType = objImg
-            objList.Cells(intRow, intCol).Value = System.Drawing.Image.FromStream(objImgFile)
+            objList.Cells(intRow, intCol).Value = New System.Drawing.Bitmap(System.Drawing.Image.FromStream(objImgFile))
             lngH = objList.Columns(intCol).Width
             objList.SetRowHeight(intRow, lngH)
             objImgFile.Close()

@@ -1033,9 +1033,9 @@ cmdApply_Click_Exit:
             ' This replaces the DataType read from column 2 a few lines up. Callers that want the
             ' combo value must set it again afterwards, as cmdApply_Click does.
             .DataType = Val(Me.FpSpread1.ActiveSheet.Cells(intRow, 18).Value)
-            ' Rows 0 to 10 take ItemName from the header column. Later rows take it from hidden
-            ' column 15, which holds the LORRALOR item name.
-            If intRow < 11 Then
+            ' The ten fixed rows take ItemName from the header column. User rows take it from
+            ' hidden column 15, which holds the LORRALOR item name.
+            If intRow < mlngBASE_DATA_CNT Then
                 .ItemName = Trim(CStr(Me.FpSpread1.ActiveSheet.Cells(intRow, 4).Value))
             Else
                 .ItemName = Trim(CStr(Me.FpSpread1.ActiveSheet.Cells(intRow, 15).Value))
@@ -1238,14 +1238,14 @@ cmdApply_Click_Exit:
 
                 strBuf = fnSplitDataField(strTName, strPrintData, strFormat, strValue, strMode, strFindKey, lngDataLen, objDataType)
 
-                ' Matching uses the parsed print name against column 1. That column is overwritten
-                ' with "C_n" further down.
+                ' Matching uses the item name against the user rows' hidden column 15, which keeps
+                ' it after column 1 is overwritten with "C_n" further down.
                 blnBuf = False
                 '
-                For i = 0 To FpSpread1.ActiveSheet.RowCount - 1
+                For i = mlngBASE_DATA_CNT To FpSpread1.ActiveSheet.RowCount - 1
                     ChkCnt = i
-                    strBuf3 = FpSpread1.ActiveSheet.Cells(ChkCnt, 1).Text
-                    If StrConv(strPrintData, VbStrConv.Lowercase) = StrConv(strBuf3, VbStrConv.Lowercase) Then
+                    strBuf3 = FpSpread1.ActiveSheet.Cells(ChkCnt, 15).Text
+                    If StrConv(strTName, VbStrConv.Lowercase) = StrConv(strBuf3, VbStrConv.Lowercase) Then
                         blnBuf = True
                         Exit For
                     End If

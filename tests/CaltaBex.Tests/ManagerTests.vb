@@ -136,6 +136,10 @@ Public Class ManagerTests
                     Assert.Equal("\G.Lorralor", t.txtLorralor.Text)
                     Assert.Equal(12, t.FpSpread1_Sheet1.RowCount)
                     Assert.Equal({"C_11", "Name", "10", "40"}, {1, 4, 9, 12}.Select(Function(c) CStr(t.FpSpread1_Sheet1.GetValue(10, c))))
+                    ' Reading it again updates the same rows; a renamed header keeps the item name.
+                    session.Click(t.Button1)
+                    Assert.Equal(12, t.FpSpread1_Sheet1.RowCount)
+                    t.FpSpread1_Sheet1.SetValue(10, 4, "品名")
                     session.Click(t.cmdRef_Pdf, ProgramSession.Choose(Path.Combine(session.AppPath, "LORRALOR_Form", "G.pdf")))
                     Assert.Equal("/G.pdf", t.txtPdfFile.Text)
                     ' Search on, shown and output off for the user rows.
@@ -151,6 +155,7 @@ Public Class ManagerTests
                 Assert.True(File.Exists(Path.Combine(session.Tmp.File("db"), "tbl_RepData_1.mdb")))
                 Assert.Equal(12, db.RepFields.Find("", "1", "", "", "", False))
                 Assert.Equal({1, 0, 0}, {db.RepFields(11).FindKey, db.RepFields(11).ViewField, db.RepFields(11).SumData})
+                Assert.Equal({"品名", "Name"}, {db.RepFields(11).ColHeader, db.RepFields(11).ItemName})
 
                 ' Edit: the name and the shown columns change; a field renamed after unlocking gets its column in the table.
                 m.lstTemplate.Items(0).Focused = True
